@@ -1,0 +1,54 @@
+Partial Class frm_Start
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tbox_DoNotUse As System.Windows.Forms.TextBox
+    Friend WithEvents lbl_Info0vrf As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info6 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info5 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info4 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info3 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info0 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info2 As System.Windows.Forms.Label
+    Friend WithEvents lbl_Info1 As System.Windows.Forms.Label
+    Friend WithEvents mnst_MainMenu As System.Windows.Forms.MenuStrip
+    Friend WithEvents M0 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_FileCreateNewComp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_FileOpenComp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_FileCloseComp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_DeleteFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImportExportToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_ImportCompetition As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_ExportCompetition As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents M0_ConfigureRaces As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_RaceCust As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_RaceDom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M0_ConfCols As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ConfHatColSeq As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PreDefCols As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CinfigureEquipmentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M0_ConfEquip_Int As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M0_ConfEquip_Dom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M0_ConfEquip_Pony As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents M0_GlobalParameters As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpgradeFromV3V4ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_ShowPrintedDocuments As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ForAllCompetToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ThisCompetitionOnlyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmi_ConfLanguages As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CreateNewLanguageToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_ChooseLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_LguComp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_LguRaces As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_ConfPrintLanguages As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_CreateNewPrintLanguage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Backup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnu_File_Restore As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tss_BeforeFileExit As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnu_File_Exit As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_M1_Export As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi_M1_Import As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmi2 As System.Windows.Forms.ToolStripMenuItem
+End Class

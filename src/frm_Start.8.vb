@@ -1,0 +1,4 @@
+Partial Public Class frm_Start
+    Inherits System.Windows.Forms.Form
+
+End Class
