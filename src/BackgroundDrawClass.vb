@@ -55,6 +55,16 @@ Public Class BackgroundDrawClass
     Private R1BD As Short
     Private R2BD As Short
     Private BestDraw As Boolean
+    Private BD() As BestDrawNumbers
+
+    ''' <summary>
+    ''' One known good draw: the line count of each heat and its two scores.
+    ''' </summary>
+    Private Structure BestDrawNumbers
+        Public Lines() As Short
+        Public R1Num As Short
+        Public R2Num As Short
+    End Structure
 
     Public Sub Draw234Sessions()
 
@@ -589,6 +599,7 @@ Public Class BackgroundDrawClass
     Private Sub LoadBestDrawNumbers(ByRef R1 As Short, ByRef R2 As Short)
 
         ReDim BD(10)
+        ReDim BD(1).Lines(3)
 
         BD(1).Lines(1) = 5
         BD(1).Lines(2) = 4

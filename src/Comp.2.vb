@@ -1131,10 +1131,7 @@ Partial Public NotInheritable Class Comp
 
 
     Private Shared ReadOnly _riderAge As New Dictionary(Of String, String)
-    ''' <summary>
-    ''' RiderAge has no setter here, so this property only reads what is already in _riderAge.
-    ''' </summary>
-    Public Shared ReadOnly Property RiderAge(ByVal u As String, ByVal y As Integer) As String
+    Public Shared Property RiderAge(ByVal u As String, ByVal y As Integer) As String
         Get
             If tpAutoTest Then
                 If IsNumeric(u) Then
@@ -1154,6 +1151,28 @@ Partial Public NotInheritable Class Comp
                 End If
             End If
         End Get
+        Set(value As String)
+            ' In test mode a purely numeric u only raises a message box. The call still goes on and stores under
+            ' whatever key Comp.Key builds, so the unprefixed value is not rejected.
+            If tpAutoTest Then
+                If IsNumeric(u) Then MsgBox("RiderAge: UnitID is NOT prefixed with a 'u'")
+            End If
+
+            Dim itemKey As String
+
+            itemKey = Comp.Key(u, y)
+
+            ' Add when absent and overwrite when present, so repeated sets never throw on a
+            ' duplicate key and the last value written wins. Every setter in this class follows
+            ' the same pattern.
+            If (Not (_riderAge.ContainsKey(itemKey))) Then
+                _riderAge.Add(itemKey, value)
+            Else
+                _riderAge(itemKey) = value
+            End If
+
+        End Set
+
     End Property
 
 #End Region ' r.T.r.T.r.oP.r.T.r.T.r.oProperty for Rider Table r.T.r.oP.r.T.r.T.r.T.roP.r.T.r.T.r.T.roP.r.T.r.T.r.T.roP.r.T.r.T.r.T.roP.r.T.r.T.r.T.ro

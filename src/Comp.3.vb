@@ -3,71 +3,44 @@ Partial Public NotInheritable Class Comp
     ' === rider properties ===
     ''' <summary>
     ''' All these dictionaries are Shared, so the whole process has one store for the competition.
-    ''' Each must be assigned before any accessor runs, because every getter and setter calls
-    ''' ContainsKey on it directly. Two calls whose Comp.Key results match share one entry.
+    ''' Two calls whose Comp.Key results match share one entry.
     ''' </summary>
-    Private Shared _riderPhone As Dictionary(Of String, String)
-    Private Shared _riderEmail As Dictionary(Of String, String)
-    Private Shared _riderHeight As Dictionary(Of String, String)
-    Private Shared _riderWeight As Dictionary(Of String, String)
+    Private Shared _riderPhone As New Dictionary(Of String, String)
+    Private Shared _riderEmail As New Dictionary(Of String, String)
+    Private Shared _riderHeight As New Dictionary(Of String, String)
+    Private Shared _riderWeight As New Dictionary(Of String, String)
 
     ' === pony properties ===
-    Private Shared _ponyName As Dictionary(Of String, String)
-    Private Shared _ponyLicence As Dictionary(Of String, String)
-    Private Shared _ponyAge As Dictionary(Of String, String)
-    Private Shared _ponyHeight As Dictionary(Of String, String)
-    Private Shared _ponySex As Dictionary(Of String, String)
-    Private Shared _ponyOwner As Dictionary(Of String, String)
+    Private Shared _ponyName As New Dictionary(Of String, String)
+    Private Shared _ponyLicence As New Dictionary(Of String, String)
+    Private Shared _ponyAge As New Dictionary(Of String, String)
+    Private Shared _ponyHeight As New Dictionary(Of String, String)
+    Private Shared _ponySex As New Dictionary(Of String, String)
+    Private Shared _ponyOwner As New Dictionary(Of String, String)
 
     ' === guardian ===
-    Private Shared _guardianName As Dictionary(Of String, String)
-    Private Shared _guardianPhone As Dictionary(Of String, String)
-    Private Shared _guardianEmail As Dictionary(Of String, String)
+    Private Shared _guardianName As New Dictionary(Of String, String)
+    Private Shared _guardianPhone As New Dictionary(Of String, String)
+    Private Shared _guardianEmail As New Dictionary(Of String, String)
 
     ' === groom ===
-    Private Shared _groomName As Dictionary(Of String, String)
-    Private Shared _groomPhone As Dictionary(Of String, String)
-    Private Shared _groomEmail As Dictionary(Of String, String)
+    Private Shared _groomName As New Dictionary(Of String, String)
+    Private Shared _groomPhone As New Dictionary(Of String, String)
+    Private Shared _groomEmail As New Dictionary(Of String, String)
 
     ' === arena party ===
-    Private Shared _arenaPartyName As Dictionary(Of String, String)
-    Private Shared _arenaPartyClub As Dictionary(Of String, String)
+    Private Shared _arenaPartyName As New Dictionary(Of String, String)
+    Private Shared _arenaPartyClub As New Dictionary(Of String, String)
 
     ' === Assistant referee ===
-    Private Shared _assRefName As Dictionary(Of String, String)
-    Private Shared _assRefClub As Dictionary(Of String, String)
+    Private Shared _assRefName As New Dictionary(Of String, String)
+    Private Shared _assRefClub As New Dictionary(Of String, String)
 
     ' ==========================================================================================
     ' rider properties beyond these should go in the unit record
     ' ==========================================================================================
 
-    ' RiderAge
-    Public Shared WriteOnly Property RiderAge(u As String, y As Integer) As String
-        Set(value As String)
 
-            ' RiderAge is write-only: nothing in this class returns a stored age. In test mode a
-            ' purely numeric u only raises a message box. The call still goes on and stores under
-            ' whatever key Comp.Key builds, so the unprefixed value is not rejected.
-            If tpAutoTest Then
-                If IsNumeric(u) Then MsgBox("RiderAge: UnitID is NOT prefixed with a 'u'")
-            End If
-
-            Dim itemKey As String
-
-            itemKey = Comp.Key(u, y)
-
-            ' Add when absent and overwrite when present, so repeated sets never throw on a
-            ' duplicate key and the last value written wins. Every setter in this class follows
-            ' the same pattern.
-            If (Not (_riderAge.ContainsKey(itemKey))) Then
-                _riderAge.Add(itemKey, value)
-            Else
-                _riderAge(itemKey) = value
-            End If
-
-        End Set
-
-    End Property
 
     ' RiderPhone
     Public Shared Property RiderPhone(u As String, y As Integer) As String

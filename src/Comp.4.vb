@@ -2,6 +2,7 @@ Partial Public NotInheritable Class Comp
 
 #Region "New Form 10 / 14 / 22"
 
+    Private Shared _assRefLevel As New Dictionary(Of String, String)
     Shared Property AssRefLevel(u As String, y As Integer) As String
         Get
             ' Only warns when a bare number is passed instead of a "u" ID; the lookup still goes
@@ -31,6 +32,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _assRefAge As New Dictionary(Of String, String)
     Shared Property AssRefAge(u As String, y As Integer) As String
         Get
             If tpAutoTest AndAlso IsNumeric(u) Then
@@ -57,6 +59,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _addInfo As New Dictionary(Of String, String)
     ''' <summary>
     ''' Keyed by the unitID alone, so there is one entry per unit, not one per rider.
     ''' </summary>
@@ -88,6 +91,7 @@ Partial Public NotInheritable Class Comp
 #End Region
 
 #Region "UnitPanel / RiderPanel / PonyPanel / (Ass)RefPanel InputDialogs"
+    Private Shared _riderStartNumber As New Dictionary(Of String, String)
     Shared Property RiderStartNumber(u As String, y As Integer) As String
         Get
             If tpAutoTest AndAlso IsNumeric(u) Then
@@ -114,6 +118,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _nationality As New Dictionary(Of String, String)
     Shared Property Nationality(u As String, y As Integer) As String
 
         Get
@@ -175,9 +180,10 @@ Partial Public NotInheritable Class Comp
         Return _unitName.FirstOrDefault(Function(KeyValue) KeyValue.Value = unitName).Key
     End Function
 
+    Private Shared _unitID As New List(Of String)
     ' Includes the RiderStart numbers for the RiderStarts it contains
     ' u1, 2, 3, 4, 5, 6, ....,with Base=1
-    Shared Function UnitIdFromIndex(index As Integer, base As Byte) As String
+    Shared Function UnitIdFromIndex(index As Integer, Optional base As Byte = 1) As String
         ' An empty list gives Nothing. An index outside the list throws
         ' ArgumentOutOfRangeException.
         If _unitID.Count = 0 Then Return Nothing
@@ -290,6 +296,7 @@ Partial Public NotInheritable Class Comp
         _unitID.RemoveAt(index)
     End Function
 
+    Private Shared _lastAddedUnitID As Integer
     Shared Function NextFreeUnitID() As String
         ' The addition binds tighter than the concatenation, so a counter of 7 gives "u8".
         ' Deleting units leaves the counter alone, so a deleted ID is not handed out again here.
@@ -324,6 +331,7 @@ Partial Public NotInheritable Class Comp
     End Sub
 #End Region
 
+    Private Shared _lastAddedRiderStartNumber As Integer
     Shared WriteOnly Property RiderStartNumberStart As Integer
         Set(value As Integer)
             ' Stores one less than the start, because NextFreeRiderStartNumber increments before
@@ -451,6 +459,7 @@ Partial Public NotInheritable Class Comp
 #End Region
 
 #Region "Form3 Only"
+    Private Shared _f3BulkReadConfig As New Dictionary(Of String, String)
     Shared Property F3BulkReadConfig(x As String) As String
         Get
             Dim configKey = Comp.Key(x)
@@ -620,6 +629,7 @@ Partial Public NotInheritable Class Comp
     End Function
 #Region "DataPanelState form4"
 
+    Private Shared _DataPanelStateHighForm4 As Boolean
     Shared Property DataPanelStateHighForm4 As Boolean
         Get
             Return _DataPanelStateHighForm4
@@ -631,6 +641,7 @@ Partial Public NotInheritable Class Comp
 
 #End Region
 
+    Private Shared _numHeats As New Dictionary(Of String, Integer)
     Public Shared Property NumHeats(s As Integer) As Integer
         Get
             ' The session number is the key as a string, so session 2 uses "2". An unset session
@@ -652,6 +663,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _numLines As New Dictionary(Of String, Integer)
     Public Shared Property NumLines(s As Integer, h As Integer) As Integer        ' Shortcut!
         Get
             ' An unset heat falls through without a Return, so it reads as 0 lines.
@@ -672,6 +684,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 #Region "Property AssistantRefereesType / ArenaPartyType"
+    Private Shared _assistantRefereesType As New Dictionary(Of String, String)
     Public Shared Property AssistantRefereesType(st As Integer) As String
         Get
             Dim typeKey As String = st ' Session Type Key
@@ -693,6 +706,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _arenaPartyType As New Dictionary(Of String, String)
     Public Shared Property ArenaPartyType(st As Integer) As String
         Get
             Dim typeKey As String = st ' Session Type Key
@@ -713,6 +727,7 @@ Partial Public NotInheritable Class Comp
     End Property
 #End Region
 
+    Private Shared _drawMode As String
     ' Draw ORDER either by Heats or by Gaiting Group
     Public Shared Property DrawMode As String
         Get
@@ -723,6 +738,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _imgaDrawPartsDone As Integer
     Public Shared Property IMGADrawPartsDone As Integer
         Get
             Return _imgaDrawPartsDone
@@ -764,6 +780,7 @@ Partial Public NotInheritable Class Comp
 
 #Region "Heat Draw Data & UnitDrawNumber"
 
+    Private Shared _drawNumber As New Dictionary(Of String, Integer)
     Public Shared Property DrawNumber(s As Integer, h As Integer, l As Integer) As Integer
         Get
             Dim i = Comp.Key(s, h, l)
@@ -780,6 +797,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _draw As New Dictionary(Of String, String)
     Public Shared Property Draw(s As Integer, h As Integer, l As Integer) As String
         Get
             Dim i = Comp.Key(s, h, l)
@@ -805,6 +823,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 
+    Private Shared _unitDrawNumber As New Dictionary(Of String, String)
     Public Shared Property UnitDrawNumber(u As String) As String
         Get
             If tpAutoTest AndAlso IsNumeric(u) Then

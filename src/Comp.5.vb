@@ -1,32 +1,6 @@
 Partial Public NotInheritable Class Comp
 
     'Heats and Draws
-    Public Shared Property UnitDrawNumber(u As String) As String
-        Get
-            ' Unknown units read as "". AllDrawNumbersAssigned treats that as a draw number not
-            ' yet assigned.
-            If _unitDrawNumber.ContainsKey(u) Then
-                Return _unitDrawNumber.Item(u)
-            Else
-                Return ""
-            End If
-        End Get
-        Set(value As String)
-            ' The 'u' prefix is checked only under tpAutoTest, and only with a message. A numeric
-            ' key is still stored as given.
-            If tpAutoTest Then
-                If IsNumeric(u) Then MsgBox("UnitDrawNumber: UnitID is NOT prefixed with a 'u'")
-            End If
-            ' An existing entry is overwritten, so assigning the same unit twice keeps the last
-            ' value.
-            Dim unitName = u
-            If Not _unitDrawNumber.ContainsKey(unitName) Then
-                _unitDrawNumber.Add(unitName, value)
-            Else
-                _unitDrawNumber.Item(unitName) = value
-            End If
-        End Set
-    End Property
 
     Public Shared Function DrawIsNotEmpty() As Boolean
         For s = 1 To NumSessions
@@ -125,6 +99,7 @@ Partial Public NotInheritable Class Comp
         _arenaPartyType.Clear()
     End Sub
 
+    Private Shared _DataPanelStateHighForm5 As Boolean
     'Semi-Final and Final configuration
     Public Shared Property DataPanelStateHighForm5() As Boolean     'Use highest Id used in Panel QUALIFICATION, result for data entry state
         Get
@@ -135,6 +110,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _sfAndOrFinalConfigHaveBeenUpdated As Boolean
     Public Shared Property SfAndOrFinalConfigHaveBeenUpdated() As Boolean     'This data may have been changed
         Get
             Return _sfAndOrFinalConfigHaveBeenUpdated
@@ -144,6 +120,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _lowerFinals As Boolean
     '[bracket-NumHeats-LowerFinals], when changed false->true will require a change for NumHeats
     Public Shared Property LowerFinals() As Boolean     'Broken into upper and lower finals
         Get
@@ -154,6 +131,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _numUpperFinals As Integer
     '[numHeats-NumHeats], (upper)
     Public Shared Property NumUpperFinals() As Integer     'Used if LowerFinals = true
         Get
@@ -164,6 +142,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _numLowerFinals As Integer
     '[numHeats-NumHeats], (lower)
     Public Shared Property NumLowerFinals() As Integer     'Used if LowerFinals = true
         Get
@@ -174,6 +153,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _b_FinalNum As Integer
     '[bracket-DrawUnits]
     Public Shared Property B_FinalNum() As Integer     'Used if LowerFinals = false
         Get
@@ -184,6 +164,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _finalCheckForTieBreaks As Boolean
     Public Shared Property FinalCheckForTieBreaks As Boolean
         Get
             Return _finalCheckForTieBreaks
@@ -208,6 +189,7 @@ Partial Public NotInheritable Class Comp
         _finalCheckForTieBreaks = False
     End Sub
 
+    Private Shared _DataPanelStateHighForm6 As Boolean
     Public Shared Property DataPanelStateHighForm6() As Boolean     'Use highest Id used in Panel QUALIFICATION, result for data entry state
         Get
             Return _DataPanelStateHighForm6
@@ -217,6 +199,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossStatus As Integer
     Public Shared Property OssStatus As Integer   'CompOssStatus = 0,1
         Get
             Return _ossStatus
@@ -226,6 +209,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossNumHeats As New Dictionary(Of String, Integer)
     Public Shared Property OssNumHeats(s As Integer) As Integer   'Input when preparing, imported here when completing
         Get
             Dim keyX As String = Key(s)
@@ -247,6 +231,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossNumRaces As New Dictionary(Of String, Integer)
     Public Shared Property OssNumRaces(s As Integer) As Integer   'Input when preparing if multiple heats, imported here when completing
         Get
             Dim keyX As String = Key(s)
@@ -266,6 +251,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _osxNumRaces As New Dictionary(Of String, Integer)
     ''' <summary>
     ''' Unlike OssNumRaces, which holds one count per session, this count is kept for each heat
     ''' within a session.
@@ -289,6 +275,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossNumLines As New Dictionary(Of String, Integer)
     Public Shared Property OssNumLines(s As Integer, h As Integer) As Integer    'for completing, it can be collected using h=1 for the 1st heat
         Get
             Dim keyX As String = Key(s, h)
@@ -308,6 +295,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossHS As New Dictionary(Of String, M14.HeatStatus)
     ''' <summary>
     ''' A heat with no stored status reads as NotOpenedYet, so untouched heats need no entry.
     ''' </summary>
@@ -330,6 +318,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossRS As New Dictionary(Of String, M14.RaceStatus)
     ''' <summary>
     ''' A race with no stored status reads as NotOpenedYet. The key has session, heat and race but
     ''' no unit.
@@ -353,6 +342,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossRaces As New Dictionary(Of String, String)
     ''' <summary>
     ''' Keyed by session and race, with no heat. A missing entry reads as Nothing, not "" as most
     ''' getters here, so String methods on the result would throw.
@@ -376,6 +366,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _osxAdvancedRacesMode As New Dictionary(Of String, Boolean)
     Public Shared Property OsxAdvancedRacesMode(x As Integer) As Boolean ' Finals input when preparing
         Get
             Dim keyX As String = Key(x)
@@ -395,6 +386,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _osxRaces As New Dictionary(Of String, String)
     Public Shared Property OsxRaces(s As Integer, h As Integer, r As Integer) As String 'Finals input, not imported, when completing
         Get
             Dim keyX As String = Key(s, h, r)
@@ -414,6 +406,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossDraw As New Dictionary(Of String, String)
     Public Shared Property OssDraw(s As Integer, h As Integer, l As Integer) As String    'for completing
         Get
             Dim keyX As String = Key(s, h, l)
@@ -457,6 +450,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossRRE As New Dictionary(Of String, String)
     Public Shared Property OssRRE(u As String, s As Integer, r As Integer) As String   'for completing
         Get
             Dim keyX As String = Key(u, s, r)
@@ -506,6 +500,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossTRRE As New Dictionary(Of String, String)
     ''' <summary>
     ''' Unlike most results here, this one is keyed by session, heat and lane. It stays with the
     ''' lane when the draw changes and does not follow the unit.
@@ -529,6 +524,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossRRS As New Dictionary(Of String, String)
     Public Shared Property OssRRS(u As String, s As Integer, r As Integer) As String    'for completing
         Get
             Dim keyX As String = Key(u, s, r)
@@ -573,6 +569,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossUsePP As New Dictionary(Of String, Boolean)
     Public Shared Property OssUsePP(s As Integer, h As Integer) As Boolean        'used in comp? Y/N (for any unit in the heat)
         Get
             Dim keyX As String = Key(s, h)                  'for completing
@@ -593,6 +590,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 
+    Private Shared _ossPP As New Dictionary(Of String, String)
     ''' <summary>
     ''' This property and the Total, CF, GT and Pos properties below are keyed by unit and session
     ''' only. A unit has one value per session across all its heats, so lanes that resolve to the
@@ -639,6 +637,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossTotal As New Dictionary(Of String, String)
     Public Shared Property OssTotal(u As String, s As Integer) As String  'for completing
         Get
             Dim keyX As String = Key(u, s)
@@ -680,6 +679,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossCF As New Dictionary(Of String, String)
     Public Shared Property OssCF(u As String, s As Integer) As String   'for completing   This is the rank
         Get
             Dim keyX As String = Key(u, s)
@@ -721,6 +721,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossGT As New Dictionary(Of String, String)
     Public Shared Property OssGT(u As String, s As Integer) As String  'for completing, not used in Finals.
         Get
             Dim keyX As String = Key(u, s)
@@ -763,6 +764,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossPos As New Dictionary(Of String, String)
     Public Shared Property OssPos(u As String, s As Integer) As String  'for completing
         Get
             Dim keyX As String = Key(u, s)

@@ -161,7 +161,7 @@ Partial Public NotInheritable Class Comp
 
 #Region "TPI variables and access methods (OssTPIName"
     Private Shared _totNumTPIs As Integer 'Tab1
-    Private Shared _ossTPIName As Dictionary(Of String, String) 'Tab1: Session, TPI
+    Private Shared _ossTPIName As New Dictionary(Of String, String) 'Tab1: Session, TPI
 
 
     ''' <summary>
@@ -231,7 +231,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb1_NumTPIinGroups As Dictionary(Of String, Integer)
+    Private Shared _tb1_NumTPIinGroups As New Dictionary(Of String, Integer)
     ''' <summary>
     ''' An unset group reads as 0 TPIs, so a group that was never filled looks empty rather than
     ''' failing.
@@ -255,7 +255,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb1_GroupDescription As Dictionary(Of String, String)
+    Private Shared _tb1_GroupDescription As New Dictionary(Of String, String)
     Public Shared Property TB1_GroupDescription(ByVal tbg As Integer) As String
         Get
             Dim k As String = Key(tbg)
@@ -275,7 +275,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb1_StartLowestFinal As Dictionary(Of String, String)
+    Private Shared _tb1_StartLowestFinal As New Dictionary(Of String, String)
     Public Shared Property TB1_StartLowestFinal(ByVal tbg As Integer) As String
         Get
             Dim k As String = Key(tbg)
@@ -295,7 +295,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb1_Processed As Dictionary(Of String, Boolean)
+    Private Shared _tb1_Processed As New Dictionary(Of String, Boolean)
     ''' <summary>
     ''' An unset group reads as False, the same as a group explicitly marked not processed.
     ''' </summary>
@@ -319,7 +319,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 
-    Private Shared _tb1_Pos As Dictionary(Of String, String) 'Tb1: TBPos for a Unit (position for Final for Heats results).  Note: Tb1_Pos is only used for heats results. 
+    Private Shared _tb1_Pos As New Dictionary(Of String, String) 'Tb1: TBPos for a Unit (position for Final for Heats results).  Note: Tb1_Pos is only used for heats results. 
     ''' <summary>
     ''' Keyed on the pair (tbg, tb) through Key(tbg, tb). The same tb under two groups is two
     ''' separate entries.
@@ -342,7 +342,7 @@ Partial Public NotInheritable Class Comp
             End If
         End Set
     End Property
-    Private Shared _tb1_UnitID As Dictionary(Of String, String)
+    Private Shared _tb1_UnitID As New Dictionary(Of String, String)
     Public Shared Property TB1_UnitID(ByVal tbg As Integer, ByVal tb As Integer) As String
         Get
             Dim k As String = Key(tbg, tb)
@@ -398,7 +398,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb2_NumTPIinGroups As Dictionary(Of String, Integer)
+    Private Shared _tb2_NumTPIinGroups As New Dictionary(Of String, Integer)
     Public Shared Property TB2_NumTPIinGroups(ByVal tbg As Integer) As Integer
         Get
             Dim k As String = Key(tbg)
@@ -418,7 +418,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb2_GroupDescription As Dictionary(Of String, String)
+    Private Shared _tb2_GroupDescription As New Dictionary(Of String, String)
     Public Shared Property TB2_GroupDescription(ByVal tbg As Integer) As String
         Get
             Dim k As String = Key(tbg)
@@ -438,7 +438,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb2_StartLowestFinal As Dictionary(Of String, String)
+    Private Shared _tb2_StartLowestFinal As New Dictionary(Of String, String)
     Public Shared Property TB2_StartLowestFinal(ByVal tbg As Integer) As String
         Get
             Dim k As String = Key(tbg)
@@ -458,7 +458,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tb2_Processed As Dictionary(Of String, Boolean)
+    Private Shared _tb2_Processed As New Dictionary(Of String, Boolean)
     ''' <summary>
     ''' Same rule as TB1_Processed: unset and not processed both read as False.
     ''' </summary>
@@ -482,7 +482,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 
-    Private Shared _tb2_Pos As Dictionary(Of String, String)
+    Private Shared _tb2_Pos As New Dictionary(Of String, String)
     ''' <summary>
     ''' Keyed on the pair (tbg, tb), like TB1_Pos, but in its own dictionary. Tiebreaker 1 and 2
     ''' positions never overwrite each other.
@@ -505,7 +505,7 @@ Partial Public NotInheritable Class Comp
             End If
         End Set
     End Property
-    Private Shared _tb2_UnitID As Dictionary(Of String, String)
+    Private Shared _tb2_UnitID As New Dictionary(Of String, String)
     Public Shared Property TB2_UnitID(ByVal tbg As Integer, ByVal tb As Integer) As String
         Get
             Dim k As String = Key(tbg, tb)
@@ -530,7 +530,7 @@ Partial Public NotInheritable Class Comp
     ' Tiebreak event finals
     '------------------------
 #Region "Tiebreak event finals methods: TBeF, etc."
-    Private Shared _tbeF As Dictionary(Of String, Boolean) 'Key: Final (not Comp.Draw.row)
+    Private Shared _tbeF As New Dictionary(Of String, Boolean) 'Key: Final (not Comp.Draw.row)
     ''' <summary>
     ''' An unset final reads as False.
     ''' </summary>
@@ -554,7 +554,7 @@ Partial Public NotInheritable Class Comp
     End Property
 
 
-    Private Shared _tbeFPos As Dictionary(Of String, String)
+    Private Shared _tbeFPos As New Dictionary(Of String, String)
     ''' <summary>
     ''' TBeFPos(u) and TBeFPos(h, l) share _tbeFPos, and both key it by unit id. A position written
     ''' through one overload is read back through the other.
@@ -606,7 +606,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _tbeFGroup As Dictionary(Of String, String)
+    Private Shared _tbeFGroup As New Dictionary(Of String, String)
     Public Shared Property TBeFGroup(ByVal u As String) As String
         Get
             Dim k As String = Key(u)
@@ -779,6 +779,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _cftoFinals As Boolean
     Public Shared Property CFtoFinals() As Boolean
         Get
             Return _cftoFinals
@@ -788,6 +789,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _posMode As Boolean
     Public Shared Property PosMode() As Boolean
         Get
             Return _posMode
@@ -797,6 +799,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _totalsOnly As Boolean
     Public Shared Property TotalsOnly() As Boolean
         Get
             Return _totalsOnly
@@ -806,6 +809,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossTPIIDType As Integer
     Public Shared Property OSSTPIIDType() As Integer
         Get
             Return _ossTPIIDType
@@ -815,7 +819,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _ossTPIHatColName As Dictionary(Of String, String) 'Dict - key: Long TPI#
+    Private Shared _ossTPIHatColName As New Dictionary(Of String, String) 'Dict - key: Long TPI#
     Public Shared Property OSSTPIHatColName(ByVal l As Integer) As String
         Get
             Dim k As String = Key(l)
@@ -835,7 +839,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _ossTPIHatColShortCode As Dictionary(Of String, String) 'Dict - key: Long TPI#
+    Private Shared _ossTPIHatColShortCode As New Dictionary(Of String, String) 'Dict - key: Long TPI#
     Public Shared Property OSSTPIHatColShortCode(ByVal l As Integer) As String
         Get
             Dim k As String = Key(l)
@@ -855,7 +859,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _ossTPIHatColor As Dictionary(Of String, Color) 'Dict - key: Long TPI#
+    Private Shared _ossTPIHatColor As New Dictionary(Of String, Color) 'Dict - key: Long TPI#
     ''' <summary>
     ''' An unset TPI returns Nothing, which for the Color structure is Color.Empty. Check IsEmpty
     ''' rather than comparing with a named colour.
@@ -879,6 +883,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    Private Shared _ossTPICustomIDUsed As Boolean
     Public Shared Property OSSTPICustomIDUsed() As Boolean
         Get
             Return _ossTPICustomIDUsed
@@ -888,7 +893,7 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
-    Private Shared _ossTPICustomID As Dictionary(Of String, String) 'Dict - key: Long TPI#
+    Private Shared _ossTPICustomID As New Dictionary(Of String, String) 'Dict - key: Long TPI#
     Public Shared Property OSSTPICustomID(ByVal l As Integer) As String
         Get
             Dim k As String = Key(l)
@@ -922,8 +927,7 @@ Partial Public NotInheritable Class Comp
     ''' <summary>
     ''' Returns the Form6 state to a new-competition state. Dictionaries are cleared in place rather
     ''' than replaced, so any reference already handed out by an All* function stays the same object
-    ''' but now holds no entries. Every dictionary cleared here must already exist: a Nothing one
-    ''' throws NullReferenceException at its Clear, and everything after it stays uncleared.
+    ''' but now holds no entries.
     ''' _numHeats, _numLines and _draw are not touched by this method.
     ''' </summary>
     Public Shared Sub ClearComp460_Form6()
@@ -1359,22 +1363,7 @@ Partial Public NotInheritable Class Comp
     'Use ApX set in f7Heats only - to record the number of heats from the Program -- this is useful to keep if a multi-round event has > 1 TPI in the first round
     'and only  1 TPI in later rounds (figure #Competitors/#heats in the session to get TPI - works with open/slug races, but...
     'could fail with >1 TPI in the session -- 9 in 1...9 in 2...2 in 3 always gets #heats in 3 = 1 = number of Qual Cmps. This info in the Comp, better in Program)
-    Private Shared _apNumHeats As Dictionary(Of String, Integer) 'Key: s - session
-    ''' <summary>
-    ''' Read-only. An unknown session gives 0, the same as a session with no heats recorded.
-    ''' </summary>
-    Public Shared ReadOnly Property ApNumHeats(ByVal s As Integer) As Integer
-        Get
-            ' Keyed by CStr(s), e.g. session 3 gives "3", not through Key(s) like the other maps.
-            ' Entries must be written under this same plain form to be found.
-            Dim k As String = CStr(s)
-            If _apNumHeats.ContainsKey(k) Then
-                Return _apNumHeats(k)
-            Else
-                Return 0
-            End If
-        End Get
-    End Property
+    Private Shared _apNumHeats As New Dictionary(Of String, Integer) 'Key: s - session
 
 #End Region
 

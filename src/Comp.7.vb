@@ -4,7 +4,7 @@ Partial Public NotInheritable Class Comp
 
 #Region " *** Comp 460_Form12 ***"
 
-    Private Shared _apNumLines As Dictionary(Of String, Integer)
+    Private Shared _apNumLines As New Dictionary(Of String, Integer)
     Private Shared _apMaxNumHeats As Integer
     Private Shared _apMaxGenLines As Integer
     Private Shared _apMaxNumLines As Integer
@@ -13,7 +13,7 @@ Partial Public NotInheritable Class Comp
     Private Shared _apMaxNumLinesFin As Integer
 
 
-    Private Shared _ap As Dictionary(Of String, String)
+    Private Shared _ap As New Dictionary(Of String, String)
 
 #End Region
 
@@ -30,8 +30,8 @@ Partial Public NotInheritable Class Comp
     Private Shared _arDistSfDouble As Integer
     Private Shared _arDistFinDouble As Integer
 
-    Private Shared _arNumHeats As Dictionary(Of String, Integer)
-    Private Shared _arNumLines As Dictionary(Of String, Integer)
+    Private Shared _arNumHeats As New Dictionary(Of String, Integer)
+    Private Shared _arNumLines As New Dictionary(Of String, Integer)
     Private Shared _arMaxNumHeats As Integer
     Private Shared _arMaxGenLines As Integer
     Private Shared _arMaxNumLines As Integer
@@ -40,7 +40,7 @@ Partial Public NotInheritable Class Comp
     Private Shared _arMaxNumLinesFin As Integer
 
 
-    Private Shared _ar As Dictionary(Of String, String)
+    Private Shared _ar As New Dictionary(Of String, String)
 #End Region
 
 
@@ -52,15 +52,15 @@ Partial Public NotInheritable Class Comp
     Private Shared _defaultStartWeekday As String
     Private Shared _defaultStartTime As Date
     Private Shared _defaultArena As String
-    Private Shared _sessionLabelF14 As Dictionary(Of String, String)
-    Private Shared _heatLabelF14 As Dictionary(Of String, String)
-    Private Shared _numHeatsF14 As Dictionary(Of String, Integer)
-    Private Shared _heatStartWeekday As Dictionary(Of String, String)
-    Private Shared _heatStartTime As Dictionary(Of String, Date)
-    Private Shared _heatArena As Dictionary(Of String, String)
-    Private Shared _startWeekdayManuallyUpdated As Dictionary(Of String, Boolean)
-    Private Shared _startTimeManuallyUpdated As Dictionary(Of String, Boolean)
-    Private Shared _arenaManuallyUpdated As Dictionary(Of String, Boolean)
+    Private Shared _sessionLabelF14 As New Dictionary(Of String, String)
+    Private Shared _heatLabelF14 As New Dictionary(Of String, String)
+    Private Shared _numHeatsF14 As New Dictionary(Of String, Integer)
+    Private Shared _heatStartWeekday As New Dictionary(Of String, String)
+    Private Shared _heatStartTime As New Dictionary(Of String, Date)
+    Private Shared _heatArena As New Dictionary(Of String, String)
+    Private Shared _startWeekdayManuallyUpdated As New Dictionary(Of String, Boolean)
+    Private Shared _startTimeManuallyUpdated As New Dictionary(Of String, Boolean)
+    Private Shared _arenaManuallyUpdated As New Dictionary(Of String, Boolean)
     Private Shared _TotNumSessionsF14 As Integer
 
     Private Shared _DataPanelStateHighForm14 As Boolean

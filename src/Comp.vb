@@ -54,6 +54,26 @@ Partial Public NotInheritable Class Comp
         End Set
     End Property
 
+    ''' <summary>
+    ''' Maps a form's short name to its form number, the index used by FormIsSaved and by the
+    ''' Frm(1, n) slots. An unknown name gives 0.
+    ''' </summary>
+    Public Shared Function FrmNum(ByVal name As String) As Integer
+        Select Case name
+            Case "Comp" : Return 1
+            Case "Race" : Return 2
+            Case "TPI" : Return 3
+            Case "Draw" : Return 4
+            Case "Final" : Return 5
+            Case "OSS" : Return 6
+            Case "Signs" : Return 11
+            Case "AP" : Return 12
+            Case "AR" : Return 13
+            Case "TimeArena" : Return 14
+        End Select
+        Return 0
+    End Function
+
     Private Shared _gpVersion As Integer
     Public Shared Property GpVersion As Integer
         Get

@@ -70,8 +70,8 @@ Partial Public NotInheritable Class Comp
     End Function
 
 
-    Public Shared Function HeatDesc(ByVal s As Integer, ByVal h As Integer, ByVal totNumHeats As Integer, ByVal foreward As Boolean, ByVal standaloneSession As Boolean,
-                             ByVal standaloneDblFin As Boolean, ByVal useDeterminer As Boolean) As String
+    Public Shared Function HeatDesc(ByVal s As Integer, ByVal h As Integer, ByVal totNumHeats As Integer, ByVal foreward As Boolean, Optional ByVal standaloneSession As Boolean = False,
+                             Optional ByVal standaloneDblFin As Boolean = False, Optional ByVal useDeterminer As Boolean = False) As String
         'use to get desc for a given heat
         'Works for sessions, SF and Finals
         'Works for lowerFinals

@@ -258,5 +258,27 @@ Module M12
     ''' ArgumentException.
     ''' </summary>
     Public MembersOfBRADANEX As New Dictionary(Of String, String)
+    Public MembersOfIMGA As New Dictionary(Of String, String)
+
+    ''' <summary>
+    ''' Print languages, 0 to spNumPrintLanguages; PL(0) holds the built-in texts.
+    ''' </summary>
+    Public PL() As PrintLanguage
+    ''' <summary>
+    ''' The recently used competitions, used from index 1.
+    ''' </summary>
+    Public LUCs(0) As LastUsedComps
+    Public xGPColors() As M13.xColors
+
+    ''' <summary>
+    ''' Pending unit actions, (1, n) with n from 1; row 1 is the one in use.
+    ''' </summary>
+    Public sp_xAction(,) As spActionEntry
+
+    Public Structure spActionEntry
+        Public Action As String
+        Public Parameter1 As String
+        Public Parameter2 As String
+    End Structure
 
 End Module

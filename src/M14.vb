@@ -29,11 +29,13 @@ Public Module M14
         NotOpenedYet
         Open
         Closed
+        Disabled
     End Enum
 
     Public Enum SFPopulationMethod
         Draw
         Seeding
+        NotUsed
     End Enum
 
     Public Enum SessionType
@@ -76,6 +78,8 @@ Public Module M14
         Active
         Closed
         ClosedSorted
+        Disabled
+        NotLoaded
     End Enum
 
     '====================================================== ZMIENNE
@@ -100,5 +104,43 @@ Public Module M14
         Question
         [Stop]
         Warning
+    End Enum
+
+    ''' <summary>
+    ''' The values are the button numbers that gpMsgBox takes as its default button.
+    ''' </summary>
+    Public Enum gpMsgBoxDefaultButton
+        Button1 = 1
+        Button2 = 2
+    End Enum
+
+    ''' <summary>
+    ''' Form numbers as used by Frm(1, n), FormIsSaved(n) and sp_ActiveFormNum: 2 is the races form,
+    ''' 6 the online score sheets form.
+    ''' </summary>
+    Public Enum eForm
+        Form6 = 6
+    End Enum
+
+    Public Enum FormNum
+        Race = 2
+    End Enum
+
+    ''' <summary>
+    ''' UPA_Setup is the online score sheets form, whose save sets up the race results.
+    ''' </summary>
+    Public Enum cfn
+        UPA_Setup = 6
+    End Enum
+
+    Public Enum OSSTPIIDTypes
+        TPI = 1
+    End Enum
+
+    ''' <summary>
+    ''' The value is the number of rules that frm_ChOssMsg shows for the message.
+    ''' </summary>
+    Public Enum eMsgType
+        AccessRestricted = 1
     End Enum
 End Module

@@ -754,4 +754,11 @@ Public Module M3b
 
     End Class
 
+    ''' <summary>
+    ''' The kind of finals that frm_WorkerP lays out: semi-finals and finals in two rows.
+    ''' </summary>
+    Public Enum enumFinalType
+        SemiAndFinal = 1
+    End Enum
+
 End Module

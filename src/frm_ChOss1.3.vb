@@ -2,6 +2,7 @@ Imports System.Drawing
 Imports System.Drawing.Printing
 Imports System.Windows.Forms
 Imports System.IO
+Imports ElteLix.ChOss
 Partial Public Class frm_ChOss1
     Inherits System.Windows.Forms.Form
 

@@ -1,4 +1,5 @@
 Imports System.IO
+Imports ElteLix.ChOss
 
 Partial Public Class frm_ChOss1
     Inherits System.Windows.Forms.Form

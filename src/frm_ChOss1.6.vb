@@ -1,3 +1,5 @@
+Imports ElteLix.ChOss
+
 Partial Public Class frm_ChOss1
     Inherits System.Windows.Forms.Form
 

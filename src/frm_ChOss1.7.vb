@@ -1,5 +1,6 @@
 Imports ElteLix.M12
 Imports ElteLix.M14
+Imports ElteLix.ChOss
 
 Partial Public Class frm_ChOss1
     Inherits System.Windows.Forms.Form
@@ -607,7 +608,7 @@ Partial Public Class frm_ChOss1
         Else
             btn_AddExistingTPI.ForeColor = DisabledButtonForeColor
         End If
-        For cC = 1 To NumLines(cS, cH)
+        For cC As Integer = 1 To NumLines(cS, cH)
             If EnabledFunctionGroup3(cS, cH) Then
                 btn_DelTPI(cC).ForeColor = EnabledButtonForeColor
             Else
@@ -619,14 +620,14 @@ Partial Public Class frm_ChOss1
         Else
             btn_RenameTPI.ForeColor = DisabledButtonForeColor
         End If
-        For cC = 1 To NumLines(cS, cH)
+        For cC As Integer = 1 To NumLines(cS, cH)
             If EnabledFunctionGroup5(cS, cH) Then
                 btn_MoveTPItoLine(cC).ForeColor = EnabledButtonForeColor
             Else
                 btn_MoveTPItoLine(cC).ForeColor = DisabledButtonForeColor
             End If
         Next
-        For cC = 1 To NumLines(cS, cH)
+        For cC As Integer = 1 To NumLines(cS, cH)
             If EnabledFunctionGroup6(cS, cH) Then
                 btn_MoveTPItoHeat(cC).ForeColor = EnabledButtonForeColor
             Else

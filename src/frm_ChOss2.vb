@@ -1,3 +1,5 @@
+Imports ElteLix.ChOss
+
 Public Class frm_ChOss2
 
     ''' <summary>

@@ -129,9 +129,9 @@ Partial Public Class frm_Draw
                         ' In Seeding mode neither branch runs, so nothing is written here. An IMGA
                         ' draw stores only the number and clears the name; names are added later
                         ' through Allocate Names.
-                        If DrawMode = "NormalDraw" Then
+                        If Comp.DrawMode = "NormalDraw" Then
                             Draw(Se, H, L) = UnitIdFromIndex(D(Se, posi), 1)
-                        ElseIf DrawMode = "IMGADraw" Then
+                        ElseIf Comp.DrawMode = "IMGADraw" Then
                             DrawNumber(Se, H, L) = D(Se, posi)
                             Draw(Se, H, L) = ""
                         End If
@@ -174,7 +174,7 @@ Partial Public Class frm_Draw
 
     Private Sub Final_Validation()
 
-        If DrawMode = "IMGADraw" Then
+        If Comp.DrawMode = "IMGADraw" Then
             Dim TestNames As Boolean = False
             ' TestNames is False here, so only the numbers are checked, not the names.
             If NumberDraw_OK(TestNames) = False Then
@@ -194,7 +194,7 @@ Partial Public Class frm_Draw
         ' Tests whether the data in the Draw table
         ' is a valid draw.
 
-        If DrawMode = "IMGADraw" Then
+        If Comp.DrawMode = "IMGADraw" Then
             MsgBox("Illegal call to DrawOK. This is a Number Draw!")
         End If
 
@@ -214,7 +214,7 @@ Partial Public Class frm_Draw
 
         SessionMax = NumSessions
         ' In Seeding mode only session 1 is checked.
-        If DrawMode = "Seeding" Then
+        If Comp.DrawMode = "Seeding" Then
             SessionMax = 1
         End If
 
@@ -303,7 +303,7 @@ Partial Public Class frm_Draw
         ' routine checks whether all the teams have been
         ' selected as required.
 
-        If DrawMode = "NormalDraw" Or DrawMode = "Seeding" Then
+        If Comp.DrawMode = "NormalDraw" Or Comp.DrawMode = "Seeding" Then
             MsgBox("Illegal call to DrawOK. This is a Normal/Seeding Number!")
         End If
 
@@ -526,7 +526,7 @@ Partial Public Class frm_Draw
         ' AccessibleName holds the same strings DrawMode uses ("NormalDraw", "Seeding",
         ' "IMGADraw"). Clicking the current mode does nothing.
         Dim rbtnDrawModeValue As String = CType(sender, RadioButton).AccessibleName
-        If rbtnDrawModeValue <> DrawMode Then
+        If rbtnDrawModeValue <> Comp.DrawMode Then
             rbtn_DrawModeNormalDraw_ExecuteCode2 = False
             rbtn_DrawModeSeeding_ExecuteCode2 = False
             rbtn_DrawModeIMGADraw_ExecuteCode2 = False
@@ -558,7 +558,7 @@ Partial Public Class frm_Draw
         ElseIf e.KeyCode = Keys.Space Or e.KeyCode = Keys.Enter Then
             ' Space and Enter change the mode the same way a mouse click does; arrow keys only
             ' show a message.
-            If rbtnDrawModeValue <> DrawMode Then
+            If rbtnDrawModeValue <> Comp.DrawMode Then
                 rbtn_DrawModeNormalDraw_ExecuteCode2 = False
                 rbtn_DrawModeSeeding_ExecuteCode2 = False
                 rbtn_DrawModeIMGADraw_ExecuteCode2 = False
@@ -651,11 +651,11 @@ Partial Public Class frm_Draw
         ' The click has already checked the new radio button, so on cancel the button for the
         ' current DrawMode is checked again to keep the display in step.
         If UserDialogResult = DialogResult.Cancel Then
-            If DrawMode = "NormalDraw" Then
+            If Comp.DrawMode = "NormalDraw" Then
                 rbtn_DrawModeNormalDraw.Checked = True
-            ElseIf DrawMode = "Seeding" Then
+            ElseIf Comp.DrawMode = "Seeding" Then
                 rbtn_DrawModeSeeding.Checked = True
-            ElseIf DrawMode = "IMGADraw" Then
+            ElseIf Comp.DrawMode = "IMGADraw" Then
                 rbtn_DrawModeIMGADraw.Checked = True
             End If
         End If
@@ -669,11 +669,11 @@ Partial Public Class frm_Draw
             ' The new mode is read from the checked radio button, not from cX, which is only
             ' validated above.
             If rbtn_DrawModeNormalDraw.Checked Then
-                DrawMode = "NormalDraw"
+                Comp.DrawMode = "NormalDraw"
             ElseIf rbtn_DrawModeSeeding.Checked Then
-                DrawMode = "Seeding"
+                Comp.DrawMode = "Seeding"
             ElseIf rbtn_DrawModeIMGADraw.Checked Then
-                DrawMode = "IMGADraw"
+                Comp.DrawMode = "IMGADraw"
             Else
                 MsgBox("Internal Error")
             End If

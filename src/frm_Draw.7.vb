@@ -146,7 +146,7 @@ Partial Public Class frm_Draw
         If ans <> DialogResult.Cancel Then
 
             ' Names cannot be entered directly in an IMGA draw
-            If (InfoType = "Name" AndAlso DrawMode = "IMGADraw") Then
+            If (InfoType = "Name" AndAlso Comp.DrawMode = "IMGADraw") Then
                 Dim MessageBoxTitle As String = "IMGA Draw - Special Requirements"
                 Dim messageBoxText As String = "This is an IMGA Draw! " &
                                                "Names can only be added using the 'Allocate Names' button." + vbCrLf + vbCrLf

@@ -336,7 +336,7 @@ Partial Public Class frm_Draw
                     InternalError(20200507010101)
                 End If
             End If
-            RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
+            MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
         End If
     End Sub
     Private Sub btn_CtrlLow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_CtrlLow.Click
@@ -347,14 +347,14 @@ Partial Public Class frm_Draw
                     InternalError(20200507010102)
                 End If
             End If
-            RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
+            MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
         End If
     End Sub
     Private Sub pnl_FormHeader_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pnl_FormHeader.Click
         If MovePanel.InProgress = False Then
             ' Moves down only when the data panel is level with or above the control panel.
             If pnl_FormData.Location.Y <= pnl_FormCtrl.Location.Y Then
-                RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
+                MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
             End If
         End If
     End Sub
@@ -363,7 +363,7 @@ Partial Public Class frm_Draw
             ' At equal Y both this check and the header click qualify, so the panel clicked
             ' decides the direction.
             If pnl_FormData.Location.Y >= pnl_FormCtrl.Location.Y Then
-                RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
+                MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
             End If
         End If
     End Sub
@@ -378,12 +378,12 @@ Partial Public Class frm_Draw
                 ' The key is suppressed only when a move actually starts; otherwise PageDown and
                 ' PageUp still reach the focused control.
                 e.SuppressKeyPress = True
-                RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
+                MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
             End If
             If e.KeyCode = Keys.PageUp Then
                 If pnl_FormData.Location.Y >= pnl_FormCtrl.Location.Y Then
                     e.SuppressKeyPress = True
-                    RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
+                    MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
                 End If
             End If
         End If

@@ -3,8 +3,11 @@ Imports System.IO
 Partial Public Class frm_GlobalParameters
     Inherits System.Windows.Forms.Form
 
+    Private TabControlMargin As Integer = 10
+    Private TabControlMarginTop As Integer = 100
+
     'First we set the properties we wnat to start with. The rest we do after this
-    Private Sub frm_GlobalParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frm_GlobalParameters_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ApplyLanguage()
         ' The heading goes behind the tab control, so the tab control is drawn on top wherever the
         ' two overlap.

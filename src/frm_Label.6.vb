@@ -225,7 +225,7 @@ Partial Public Class frm_Label
 
         Dim Fname As String
         Dim SText1, SText2, cText As String
-        Dim SL As IO.StreamWriter
+        Dim SL As System.IO.StreamWriter
 
         'This procedure dumps the current form selections & settings to a file
         'for test purposes.
@@ -239,12 +239,12 @@ Partial Public Class frm_Label
         SText2 = "All dumps are done whenever an update was performed & saved."
 
         'If file does not exist, open file and display header
-        If Not IO.File.Exists(Fname) Then
+        If Not System.IO.File.Exists(Fname) Then
             ' spFullPrintFolderName must end with a path separator, since the file name is joined
             ' to it directly. The folder is created first because File.AppendText does not create
             ' missing directories; the header is written only when the file is new.
-            IO.Directory.CreateDirectory(spFullPrintFolderName)
-            SL = IO.File.AppendText(Fname)
+            System.IO.Directory.CreateDirectory(spFullPrintFolderName)
+            SL = System.IO.File.AppendText(Fname)
             SL.WriteLine(SText1)
             SL.WriteLine(SText2)
             SL.WriteLine()
@@ -253,7 +253,7 @@ Partial Public Class frm_Label
         End If
 
         'Start writing output to file
-        SL = IO.File.AppendText(Fname)
+        SL = System.IO.File.AppendText(Fname)
         SL.WriteLine("**************************************************************************************************************************************************************************************")
 
         'Display whether or not the form was displayed

@@ -12,6 +12,9 @@ Partial Public Class frm_Label
     Friend WithEvents lbl_FormID As System.Windows.Forms.Label
 
     Private FormNum As Integer
+    Private chbox_xxxx_ExecuteCode As Boolean
+    Private SupressStdHeadingRbtn As Boolean
+    Private SupressCanceledHeadingRbtnPressed As Boolean
 #Region " Form Object Declarations "
     Private tmr_MoveDataPanelUp As System.Windows.Forms.Timer
     Private tmr_MoveDataPanelDown As System.Windows.Forms.Timer

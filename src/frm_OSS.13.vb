@@ -475,7 +475,7 @@ Partial Public Class frm_OSS
                     FindSessionResults(CurrentlyDisplayedSession)
                     ' With seeding, the next session's draw is filled from this session's results,
                     ' but only when a further session exists.
-                    If DrawMode = "Seeding" And CurrentlyDisplayedSession < NumSessions Then PopulateSeedingNextSession(CurrentlyDisplayedSession + 1)
+                    If Comp.DrawMode = "Seeding" And CurrentlyDisplayedSession < NumSessions Then PopulateSeedingNextSession(CurrentlyDisplayedSession + 1)
                     EnablePrintButtons(CurrentlyDisplayedSession, CurrentlyDisplayedHeat, False)
                 End If
                 'Find B-Final teams if necessary

@@ -7,6 +7,8 @@ Partial Public Class frm_OSS
     '----------------------------------------------------------------------------------
 
     Dim NumAdds As Integer              ' # of Added Components to this form
+    Dim NumCtrls As Integer
+    Dim CtrlInitialVisibleState As Boolean
 
     Dim lbl_TBG_Status(,) As System.Windows.Forms.Label         ' Holds the Status of the TBG (PanelTieBreak)
     Dim lbl_TBG_Title(,) As System.Windows.Forms.Label          ' Holds the TBG Title (PanelTieBreak)
@@ -20,6 +22,9 @@ Partial Public Class frm_OSS
 
     Dim X1 As Integer
     Dim Y1 As Integer
+    Dim X2, X3, X5, X6 As Integer
+    Dim Y2, Y3, Y4, Y5 As Integer
+    Dim YCL As Integer
     Dim Z1 As Integer
     Dim Z3 As Integer
 

@@ -371,7 +371,7 @@ Partial Public Class frm_OSS
             ' because members of a tie group share one score.
             For i = 1 To TB_NumTPIinGroups(xPanel, TBG)
                 cbox_TB_Pos(xPanel, TBG, i).Text = TB_Pos(xPanel, TBG, i)
-                lbl_TB_Name(xPanel, TBG, i).Text = Comp.get_UnitName(TB_UnitID(xPanel, TBG, i))
+                lbl_TB_Name(xPanel, TBG, i).Text = Comp.UnitName(TB_UnitID(xPanel, TBG, i))
             Next
 
             ' Panel 1 uses the last heat session. Panel 2 uses the session after one semifinal, or

@@ -70,7 +70,7 @@ Partial Public Class frm_OSS
         If TB0Type = "Seeding" Then
 
             ' *** Check for Recover Seeding ***
-            If Not (DrawMode = "Seeding" AndAlso isEF(cS) = False AndAlso (isSemiFinal(cS) Or isFinal(cS)) = False AndAlso _
+            If Not (Comp.DrawMode = "Seeding" AndAlso isEF(cS) = False AndAlso (isSemiFinal(cS) Or isFinal(cS)) = False AndAlso _
                 (SessionStatus(cS + 1) = "OpenStarted" Or SessionStatus(cS + 1) = "Closed") = False) Then Exit Sub
 
             ' *** Check for PlacingsOnly ***
@@ -252,7 +252,7 @@ Partial Public Class frm_OSS
                         If i1 = 1 And i = 1 Then    ' *** Increase NumberOfRacedParticipants once for each race ***
                             NumUsed = NumUsed + 1
                         End If
-                        Sum = M004_Common_Procedures.GPC_StrToSng(OssRRE(cS1, FromLine, tn, ToLine, False))
+                        Sum = GPC_StrToSng(OssRRE(cS1, FromLine, tn, ToLine, False))
                         tmpCol.Clear()
                         ' The 999 sentinel is a Single, like every other item, so ArrayList.Sort
                         ' compares like types; a boxed Double or Integer here makes Sort throw. As
@@ -262,7 +262,7 @@ Partial Public Class frm_OSS
                         ' place.
                         tmpCol.Add(999.0!)
                         For cL1 = 1 To NumLines(cS1, FromLine)
-                            tmpCol.Add(M004_Common_Procedures.GPC_StrToSng(OssRRE(cS1, FromLine, tn, cL1, False)))
+                            tmpCol.Add(GPC_StrToSng(OssRRE(cS1, FromLine, tn, cL1, False)))
                         Next
                         ' *** Sort all vaules in descending order ***
                         tmpCol.Sort()

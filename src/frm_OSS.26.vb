@@ -17,11 +17,11 @@ Partial Public Class frm_OSS
         Dim tmpBrush As PdfSharp.Drawing.XSolidBrush
         Select Case FieldType
             Case "Race Result"
-                tmpPoints = Text2Double(get_OssRRE(S, H, R, L, False)) 'Original points (shift)
+                tmpPoints = Text2Double(Comp.OssRRE(S, H, R, L, False)) 'Original points (shift)
                 tmpFontSize = 12
                 tmpBrush = PdfSharp.Drawing.XBrushes.Red
             Case "Race Sum"
-                tmpPoints = Text2Double(get_OssRRS(S, H, R, L, False)) 'Original points (shift)
+                tmpPoints = Text2Double(Comp.OssRRS(S, H, R, L, False)) 'Original points (shift)
                 tmpFontSize = 12
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case Else
@@ -44,13 +44,13 @@ Partial Public Class frm_OSS
                 ' 70%, both vertically centred. Example: X 100 and xLength 50 give 115 and 135.
                 tmpX = X + 0.3 * xLength
                 tmpY = Y + 0.5 * yHeight
-                tmpPoints = Text2Double(get_OssRRE(S, H, R, L, False)) 'Original points (shift)
+                tmpPoints = Text2Double(Comp.OssRRE(S, H, R, L, False)) 'Original points (shift)
                 tmpFontSize = 12
                 tmpBrush = PdfSharp.Drawing.XBrushes.Red
             Case "Race Sum"
                 tmpX = X + 0.7 * xLength
                 tmpY = Y + 0.5 * yHeight
-                tmpPoints = Text2Double(get_OssRRS(S, H, R, L, False)) 'Original points (shift)
+                tmpPoints = Text2Double(Comp.OssRRS(S, H, R, L, False)) 'Original points (shift)
                 tmpFontSize = 12
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case Else
@@ -74,23 +74,23 @@ Partial Public Class frm_OSS
         Dim tmpBrush As PdfSharp.Drawing.XSolidBrush
         Select Case FieldType
             Case "Penalty Points"
-                tmpValue = Text2Double(get_OssPP(S, H, L, False))
+                tmpValue = Text2Double(Comp.OssPP(S, H, L, False))
                 tmpFontSize = 16
                 tmpBrush = PdfSharp.Drawing.XBrushes.Red
             Case "Totals"
-                tmpValue = Text2Double(get_OssTotal(S, H, L, False))
+                tmpValue = Text2Double(Comp.OssTotal(S, H, L, False))
                 tmpFontSize = 16
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case "Carried Forward"
-                tmpValue = Text2Double(get_OssCF(S, H, L, False))
+                tmpValue = Text2Double(Comp.OssCF(S, H, L, False))
                 tmpFontSize = 16
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case "Grand Totals"
-                tmpValue = Text2Double(get_OssGT(S, H, L, False))
+                tmpValue = Text2Double(Comp.OssGT(S, H, L, False))
                 tmpFontSize = 16
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case "Position"
-                tmpValue = Text2Double(get_OssPos(S, H, L, False))
+                tmpValue = Text2Double(Comp.OssPos(S, H, L, False))
                 tmpFontSize = 16
                 tmpBrush = PdfSharp.Drawing.XBrushes.Blue
             Case Else
@@ -260,19 +260,19 @@ Partial Public Class frm_OSS
                     PageX0 = PageX0 + PonyNameH + 15
                 End If
                 Paper(NumPages).DrawString(ValPrtTxt(PLI & ")"), RaceTextFont, PdfSharp.Drawing.XBrushes.Black, TPNX, PageX0, PdfSharp.Drawing.XStringFormats.TopCenter)
-                Dim tmpRiderName As String = get_RiderName(PPN, ThisPony)
+                Dim tmpRiderName As String = Comp.RiderName(PPN, ThisPony)
                 ' The start number is added in brackets and the licence after a slash, each only
                 ' when not empty.
-                If Not String.IsNullOrEmpty(get_RiderStartNumber(PPN, ThisPony)) Then tmpRiderName = tmpRiderName & " (" & get_RiderStartNumber(PPN, ThisPony) & ")"
-                If Not String.IsNullOrEmpty(get_RiderLicence(PPN, ThisPony)) Then tmpRiderName = tmpRiderName & " / " & get_RiderLicence(PPN, ThisPony)
+                If Not String.IsNullOrEmpty(Comp.RiderStartNumber(PPN, ThisPony)) Then tmpRiderName = tmpRiderName & " (" & Comp.RiderStartNumber(PPN, ThisPony) & ")"
+                If Not String.IsNullOrEmpty(Comp.RiderLicence(PPN, ThisPony)) Then tmpRiderName = tmpRiderName & " / " & Comp.RiderLicence(PPN, ThisPony)
                 Paper(NumPages).DrawString(ValPrtTxt(tmpRiderName), RaceTextFont, PdfSharp.Drawing.XBrushes.Black, RaceX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
 
-                Paper(NumPages).DrawString(ValPrtTxt(get_PonyName(PPN, ThisPony)), RaceTextFont, PdfSharp.Drawing.XBrushes.Black, RacePX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
+                Paper(NumPages).DrawString(ValPrtTxt(Comp.PonyName(PPN, ThisPony)), RaceTextFont, PdfSharp.Drawing.XBrushes.Black, RacePX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
                 Paper(NumPages).DrawString(ValPrtTxt(R9 & ", " & SesPreResPoints(Comp.TotNumSessions, ThisTPI) & " points"), RaceTextFont, PdfSharp.Drawing.XBrushes.Black, RaceTP, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
 
                 PageX0 = PageX0 + RaceH
-                Paper(NumPages).DrawString(ValPrtTxt(get_RiderClub(PPN, ThisPony)), NumbersTextFont, PdfSharp.Drawing.XBrushes.Black, SecondLineX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
-                Dim tmpPonyStringa As String = get_PonySex(PPN, ThisPony) & " / " & get_PonyLicence(PPN, ThisPony) & " / " & get_PonyAge(PPN, ThisPony) & " / " & get_PonyOwner(PPN, ThisPony)
+                Paper(NumPages).DrawString(ValPrtTxt(Comp.RiderClub(PPN, ThisPony)), NumbersTextFont, PdfSharp.Drawing.XBrushes.Black, SecondLineX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
+                Dim tmpPonyStringa As String = Comp.PonySex(PPN, ThisPony) & " / " & Comp.PonyLicence(PPN, ThisPony) & " / " & Comp.PonyAge(PPN, ThisPony) & " / " & Comp.PonyOwner(PPN, ThisPony)
                 Paper(NumPages).DrawString(ValPrtTxt(tmpPonyStringa), NumbersTextFont, PdfSharp.Drawing.XBrushes.Black, NumbersX, PageX0, PdfSharp.Drawing.XStringFormats.TopLeft)
 
                 PageX0 = PageX0 + NumbersH + LineHeight5
@@ -289,7 +289,7 @@ Partial Public Class frm_OSS
             ' 1 has 4 lines, units 1 to 4 carry heat 1's letter and the fifth moves ThisH to 2 and
             ' refreshes R9. This assumes the ranking lists units heat by heat.
             ThisS += 1
-            If ThisS > get_NumLines(Comp.TotNumSessions, ThisH) Then
+            If ThisS > Comp.NumLines(Comp.TotNumSessions, ThisH) Then
                 ThisS = 1
                 ThisH += 1
                 R9 = FinalLetter2(True, ThisH)
@@ -332,7 +332,7 @@ Partial Public Class frm_OSS
         tmpString = tmpString & NumSemiFinals & vbCrLf
         tmpString = tmpString & NumFinals & vbCrLf
         If NumFinals > 0 Then       ' Number of heats in the first final
-            tmpString = tmpString & get_NumHeats(FirstFinal()) & vbCrLf
+            tmpString = tmpString & Comp.NumHeats(FirstFinal()) & vbCrLf
         Else
             tmpString = tmpString & 0 & vbCrLf
         End If
@@ -344,8 +344,8 @@ Partial Public Class frm_OSS
         ' Only the heats of the first final list their line counts, while the heat descriptions
         ' below cover every final.
         If NumFinals > 0 Then           ' Lists the number of riders in each heat of the final
-            For hn = 1 To get_NumHeats(FirstFinal()) Step 1
-                tmpString = tmpString & get_NumLines(FirstFinal(), hn) & vbCrLf
+            For hn = 1 To Comp.NumHeats(FirstFinal()) Step 1
+                tmpString = tmpString & Comp.NumLines(FirstFinal(), hn) & vbCrLf
             Next hn
         End If
 
@@ -360,9 +360,9 @@ Partial Public Class frm_OSS
         Next sn
 
         For sn = NumSessions + NumSemiFinals + 1 To NumSessions + NumSemiFinals + NumFinals Step 1
-            Dim tmpNumHeats As Integer = get_NumHeats(sn)
+            Dim tmpNumHeats As Integer = Comp.NumHeats(sn)
             For hn = 1 To tmpNumHeats Step 1
-                tmpString = tmpString & HeatDesc(sn, hn, get_NumHeats(sn), True, False, True, False) & vbCrLf
+                tmpString = tmpString & HeatDesc(sn, hn, Comp.NumHeats(sn), True, False, True, False) & vbCrLf
             Next hn
         Next sn
 
@@ -386,11 +386,11 @@ Partial Public Class frm_OSS
         Next
 
         For sn = NumSessions + NumSemiFinals + 1 To NumSessions + NumSemiFinals + NumFinals Step 1
-            Dim tmpNumHeats As Integer = get_NumHeats(sn)
+            Dim tmpNumHeats As Integer = Comp.NumHeats(sn)
             For hn = 1 To tmpNumHeats Step 1
                 ' ClosedSorted counts as closed, the same as in the results loop below, so both
                 ' conditions must stay in step.
-                If (get_OssHS(sn, hn) = HeatStatus.Closed) Or (get_OssHS(sn, hn) = HeatStatus.ClosedSorted) Then
+                If (Comp.OssHS(sn, hn) = HeatStatus.Closed) Or (Comp.OssHS(sn, hn) = HeatStatus.ClosedSorted) Then
                     tmpString = tmpString & "True" & vbCrLf
                 Else
                     tmpString = tmpString & "False" & vbCrLf
@@ -404,29 +404,29 @@ Partial Public Class frm_OSS
             If SessionClosed(sn) Then
                 Dim ntpi As Integer = NumTPI(sn)
                 For i = 1 To ntpi Step 1
-                    tmpString = tmpString & get_UnitName(SesPreResUnitID(sn, i)) & vbCrLf
-                    tmpString = tmpString & get_OssTotal(SesPreResUnitID(sn, i), sn) & vbCrLf
+                    tmpString = tmpString & Comp.UnitName(SesPreResUnitID(sn, i)) & vbCrLf
+                    tmpString = tmpString & Comp.OssTotal(SesPreResUnitID(sn, i), sn) & vbCrLf
                     If hasCF(sn) Then
                         'need to also record carry forward points to use
-                        tmpString = tmpString & get_OssCF(SesPreResUnitID(sn, i), sn) & vbCrLf
-                        tmpString = tmpString & get_OssGT(SesPreResUnitID(sn, i), sn) & vbCrLf
+                        tmpString = tmpString & Comp.OssCF(SesPreResUnitID(sn, i), sn) & vbCrLf
+                        tmpString = tmpString & Comp.OssGT(SesPreResUnitID(sn, i), sn) & vbCrLf
                     End If
                 Next i
             End If
         Next sn
 
         For sn = NumSessions + NumSemiFinals + 1 To NumSessions + NumSemiFinals + NumFinals Step 1
-            Dim tmpNumHeats As Integer = get_NumHeats(sn)
+            Dim tmpNumHeats As Integer = Comp.NumHeats(sn)
             For hn = 1 To tmpNumHeats Step 1
-                If (get_OssHS(sn, hn) = HeatStatus.Closed) Or (get_OssHS(sn, hn) = HeatStatus.ClosedSorted) Then
-                    Dim ntpi As Integer = get_NumLines(sn, hn)
+                If (Comp.OssHS(sn, hn) = HeatStatus.Closed) Or (Comp.OssHS(sn, hn) = HeatStatus.ClosedSorted) Then
+                    Dim ntpi As Integer = Comp.NumLines(sn, hn)
                     For i = 1 To ntpi Step 1
-                        tmpString = tmpString & get_OssUnitName(sn, hn, i) & vbCrLf
-                        tmpString = tmpString & get_OssTotal(sn, hn, i, False) & vbCrLf
+                        tmpString = tmpString & Comp.OssUnitName(sn, hn, i) & vbCrLf
+                        tmpString = tmpString & Comp.OssTotal(sn, hn, i, False) & vbCrLf
                         If hasCF(sn) Then
                             'need to also record carry forward points to use
-                            tmpString = tmpString & get_OssCF(sn, hn, i, False) & vbCrLf
-                            tmpString = tmpString & get_OssGT(sn, hn, i, False) & vbCrLf
+                            tmpString = tmpString & Comp.OssCF(sn, hn, i, False) & vbCrLf
+                            tmpString = tmpString & Comp.OssGT(sn, hn, i, False) & vbCrLf
                         End If
 
                     Next i

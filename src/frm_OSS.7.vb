@@ -1,5 +1,5 @@
 Imports M12 = ElteLix.Module12_Main
-Imports M15 = ElteLix.Module15_Text
+Imports M15 = ElteLix.M15
 Imports M14 = ElteLix.Module14_Globals
 Imports M3 = ElteLix.Module03_ReadWriteCompFile
 
@@ -13,6 +13,7 @@ Partial Public Class frm_OSS
 
     Private ColorPanelOpen As Color
     Private ColorPanelClosed As Color
+    Private ColorPanelStart As Color
     Private ColorButtonPanelViewed As Color
     Private ColorButtonPanelNotViewed As Color
 

@@ -19,6 +19,10 @@ Partial Public Class frm_OSS
 
     Private ColorInputBoxOpen As Color
     Private ColorInputBoxClosed As Color
+    Private ColorInputBoxStart As Color
+    Private ColorSumBoxStart As Color
+    Private ColorSumBoxOpen As Color
+    Private ColorSumBoxClosed As Color
     Private RacePointsEntered As Boolean
     Private pnl_PaintS As Int32
     Private pnl_PaintH As Int32

@@ -11,6 +11,7 @@ Partial Public Class frm_OSS
     Private btn_TieBreakOK2(,) As Button
 
     Private OSS As OnlineScoreSheet
+    Private TranOss As New OnlineScoreSheet
 
 #Region "Set Switches 2"
 

@@ -733,7 +733,7 @@ Partial Public Class frm_Race
         RaceTypeName = RE.AccessibleName
 
         ' If user click on the radio button that is already checked => do not execute code
-        If RaceTypeName = RaceType Then
+        If RaceTypeName = Comp.RaceType Then
             Exit Sub
         End If
 
@@ -795,7 +795,7 @@ Partial Public Class frm_Race
         ' User press Space or Enter
         ' If user press Space or Enter when the radio button is already checked => do not execute code
         If e.KeyCode = Keys.Space Or e.KeyCode = Keys.Enter Then
-            If RaceTypeName <> RaceType Then
+            If RaceTypeName <> Comp.RaceType Then
 
                 rbtn_RaceType_Dom_ExecuteCode2 = False
                 rbtn_RaceType_Int_ExecuteCode2 = False

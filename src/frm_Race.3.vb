@@ -24,6 +24,12 @@ Partial Public Class frm_Race
     ''' </summary>
     Public RaceListStoreAllFilenames() As String
     Public RaceListStoreCurFilename As String
+    ''' <summary>
+    ''' The official IMGA race file in the IMGA folder of the Info-Centre download area, named like
+    ''' RemoteBradanexRacesFile in M12. The Test file is used in auto-test runs.
+    ''' </summary>
+    Private RemoteImgaRacesFile As String = "New_Official_IMGA_Races_Since_2010_Prod.txt"
+    Private RemoteImgaRacesFileTest As String = "New_Official_IMGA_Races_Since_2010_Test.txt"
 #End Region
 #Region "<Form - ProcessUserInput>"
     ''' <summary>

@@ -44,7 +44,7 @@ Partial Public Class frm_Race
         MLT(0) = ""
         ' Extra languages and their race files are considered only for "Int" races with
         ' multi-language prints enabled. In every other case only slot 0 is printed.
-        If RaceType = "Int" And UseMultiLguPrints = True Then
+        If Comp.RaceType = "Int" And UseMultiLguPrints = True Then
             Dim f_MLP As New frm_MLP
             Dim res As DialogResult
             res = f_MLP.ShowDialog()
@@ -64,12 +64,12 @@ Partial Public Class frm_Race
             End Select
             ' The base race file name is built as "Races_" & Type & "_" & RaceType & ".dat". xRE
             ' is filled only in this branch.
-            Call xReadAllRaces("Races_" & Type & "_" & RaceType & ".dat", xRE(0), False)
+            Call xReadAllRaces("Races_" & Comp.Type & "_" & Comp.RaceType & ".dat", xRE(0), False)
             For k = 1 To spNumPrintLanguages
                 If spUseThisLanguage(k) = True Then
                     ' A race table is read only for chosen languages. Unread slots are never used,
                     ' because their language is not printed.
-                    Call xReadAllRaces("Races_" & Type & "_" & "PL_" & PL(k).LanguageName & ".dat", xRE(k), False)
+                    Call xReadAllRaces("Races_" & Comp.Type & "_" & "PL_" & PL(k).LanguageName & ".dat", xRE(k), False)
                 End If
             Next
         End If

@@ -12,6 +12,130 @@ Partial Public Class frm_Race
     Friend WithEvents btn_CtrlLow As System.Windows.Forms.Button
     Friend WithEvents lbl_FormID As System.Windows.Forms.Label
 
+    ''' <summary>
+    ''' Builds the race grid and the control area, then shows the stored race setup. A race form
+    ''' never saved is first given the start-up defaults (race type and races per class) and saved
+    ''' once through SaveDefaultMandentoryValues. Redraw of the MDI area stays off until Shown.
+    ''' </summary>
+    Private Sub frm_Race_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+        'frm_Race_Load
+        Dim RC, RN As Integer
+
+        SendMessage(MyMdiClient.Handle, WM_SETREDRAW, 0, 0)
+
+        lbl_CompName.Font = New Font(spScreenFontName, spFormHeaderFontSizeLine1, FontStyle.Bold Or FontStyle.Italic)
+        lbl_CompPlaceDate.Font = New Font(spScreenFontName, spFormHeaderFontSizeLine2, FontStyle.Bold Or FontStyle.Italic)
+        Me.KeyPreview = True
+        Me.Text = ""
+
+        InitializeMainFormsMainPanels(Me, pnl_FormHeader, pnl_FormCtrl, pnl_FormData)
+
+        ApplyLanguage()
+
+        If Comp.FormIsSaved(2) = False Then
+            Comp.ClearComp460_Form2()
+            Comp.RaceType = GlobVar.RaceType
+            Comp.SpecifyRacesIndividualy = GlobConst.SpecifyRacesIndividualy
+            For RC = Comp.FirstSession To Comp.LastSession
+                Comp.NumRaces(RC) = GlobVar.NumRacesSes
+            Next
+            For RC = Comp.FirstSemiFinal To Comp.LastSemiFinal
+                Comp.NumRaces(RC) = GlobConst.NumRacesSemiFin
+            Next
+            For RC = Comp.FirstFinal To Comp.LastFinal
+                Comp.NumRaces(RC) = GlobVar.NumRacesFin
+            Next
+        End If
+        SpecifyRacesIndividualy = Comp.SpecifyRacesIndividualy
+
+        CreateRaceBoxes()
+        Define_gbox_NumRacesIndividualy()
+        ReLoadRaceBoxItems2(Comp.RaceType)
+
+        ' The general boxes offer the same counts as the per-class boxes.
+        For Each cbox As ComboBox In New ComboBox() {cbox_NumRaceSes, cbox_NumRaceSemiFin, cbox_NumRaceFin}
+            cbox.Items.Clear()
+            For q As Integer = sp_MinNumRaces To sp_MaxNumRaces
+                cbox.Items.Add(q.ToString)
+            Next
+            cbox.MaxDropDownItems = sp_MaxNumRaces - sp_MinNumRaces + 1
+        Next
+        cbox_NumRaceSes.Text = CStr(Comp.NumRaces(1))
+        If Comp.NumSemiFinals > 0 Then cbox_NumRaceSemiFin.Text = CStr(Comp.NumRaces(Comp.FirstSemiFinal))
+        If Comp.NumFinals > 0 Then cbox_NumRaceFin.Text = CStr(Comp.NumRaces(Comp.FirstFinal))
+        ' No ExecuteCode2 flag is raised here, so setting the controls below processes nothing.
+        chbox_SpecifyIndividualy.Checked = Comp.SpecifyRacesIndividualy
+        If Comp.SpecifyRacesIndividualy Then
+            For RC = 1 To TotSessions
+                cbox_NumRacesIndividualy(RC).Visible = True
+                cbox_NumRacesIndividualy(RC).Text = CStr(Comp.NumRaces(RC))
+            Next
+            cbox_NumRaceSes.Enabled = False
+            cbox_NumRaceSemiFin.Enabled = False
+            cbox_NumRaceFin.Enabled = False
+        End If
+
+        Select Case Comp.RaceType
+            Case "Int" : rbtn_RaceType_Int.Checked = True
+            Case "Dom" : rbtn_RaceType_Dom.Checked = True
+            Case "Pony" : rbtn_RaceType_Pony.Checked = True
+            Case "Cust" : rbtn_RaceType_Cust.Checked = True
+        End Select
+
+        Select Case Comp.NumTBRaces
+            Case 0 : rbtn_NumTBRaces0.Checked = True
+            Case 1 : rbtn_NumTBRaces1.Checked = True
+            Case 2 : rbtn_NumTBRaces2.Checked = True
+            Case 3 : rbtn_NumTBRaces3.Checked = True
+        End Select
+
+        ' A stored race that is no longer in the race file is added to its box and reported in Shown.
+        For RC = 1 To TotSessions
+            For RN = 1 To Comp.NumRaces(RC)
+                If Comp.RaceName(RC, RN) <> "" Then AddMissingRaceToDropDownListPart1(cbox_Race(RC, RN), Comp.RaceName(RC, RN), AnyMissingRaces, MissingRaces)
+                cbox_Race(RC, RN).Text = Comp.RaceName(RC, RN)
+                If chbox_AfinalOnly(RC, RN) IsNot Nothing Then chbox_AfinalOnly(RC, RN).Checked = Comp.AfinalOnly(RC, RN)
+            Next
+        Next
+        For RN = 1 To Comp.NumTBRaces
+            If Comp.TB_Race(RN) <> "" Then AddMissingRaceToDropDownListPart1(cbox_TieBreakRace(RN), Comp.TB_Race(RN), AnyMissingRaces, MissingRaces)
+            cbox_TieBreakRace(RN).Text = Comp.TB_Race(RN)
+        Next
+
+        If Comp.UseSwapRacesInEvenHeats = 0 Then
+            rbtn_Swap.Enabled = False
+            rbtn_ReverseOrder.Enabled = False
+        Else
+            chbox_UseSwapRacesInEvenHeats.Checked = True
+            If Comp.UseSwapRacesInEvenHeats = 1 Then
+                rbtn_Swap.Checked = True
+                For RC = 1 To TotSessions
+                    chbox_SwapRacesInEvenHeats(RC).Visible = True
+                    chbox_SwapRacesInEvenHeats(RC).Checked = Comp.SwapRacesInThisSession(RC)
+                    If tpAutoTest Then
+                        chbox_SwapRacesInEvenHeats(RC).Text = "Swap" & RC
+                    Else
+                        chbox_SwapRacesInEvenHeats(RC).Text = txtF02T162
+                    End If
+                Next
+            Else
+                rbtn_ReverseOrder.Checked = True
+            End If
+        End If
+
+        Sett_RaceBokser_Visible()
+        ApplyLanguage2()
+        ConfigCtrlArea()
+        Read_All_Stored_RaceList_Names()
+        VerifyData()
+
+        If Comp.FormIsSaved(2) = False Then
+            SaveDefaultMandentoryValues()
+        End If
+
+        DumpNewUserInputControlInfoRace("BEFORE")
+    End Sub
+
     Private Sub frm_Race_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
         'frm_Race_Shown
 
@@ -359,6 +483,35 @@ Partial Public Class frm_Race
 
     Public Sub ReadRacesFromFile_OLD(ByVal FileName As String)
         'ReadRacesFromFile_OLD
+    End Sub
+
+    ''' <summary>
+    ''' Loads a race list written by SaveRacesToFile back into the race boxes and the first
+    ''' tie-break box. FileName is a full path from RaceListStoreAllFilenames; xReadRaceListStore
+    ''' looks in spRaceListFolder, so only the name is passed on. A stored list may hold another
+    ''' race count per class than the competition; only races present in both are shown.
+    ''' </summary>
+    Public Sub ReadRacesFromFile(ByVal FileName As String)
+        'ReadRacesFromFile
+        Dim RC As Integer
+        Dim RN As Integer
+        Dim RaceIndex As Integer = 0
+        Dim xFS As New xRaceListStore
+        Dim ReadOK As Boolean
+
+        xReadRaceListStore(FindFileName(FileName, False), xFS, ReadOK)
+        If Not ReadOK Then Exit Sub
+
+        ' Races are stored in one flat, 1-based array, class by class, as SaveRacesToFile wrote them.
+        For RC = 1 To Comp.NumSessions + Comp.NumSemiFinals + Comp.NumFinals
+            For RN = 1 To xFS.NumRaces(RC)
+                RaceIndex = RaceIndex + 1
+                If RN <= Comp.NumRaces(RC) Then cbox_Race(RC, RN).Text = xFS.Races(RaceIndex)
+            Next
+        Next
+        ' The slot after the last race holds the tie-break race.
+        RaceIndex = RaceIndex + 1
+        cbox_TieBreakRace(1).Text = xFS.Races(RaceIndex)
     End Sub
 
     Public Sub SaveRacesToFile(ByVal FileNameSuffix As String)

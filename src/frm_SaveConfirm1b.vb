@@ -20,6 +20,7 @@ Public Class frm_SaveConfirm1b
     ''' </summary>
     Dim wrk_ActionType As Integer
     Dim wrk_OSSExists As Boolean
+    Const FORM_ID_OSS As Integer = 6
 
     '===================================================================================================================================================
 

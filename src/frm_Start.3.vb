@@ -516,8 +516,8 @@ Handles tsmi_EquLayoutIntInd.Click
             ' rarely collide on one name.
             Dim t_Filename01 As String = CreateFileName()
             Dim request As System.Net.FtpWebRequest = _
-            CType(WebRequest.Create(FtpPathUploadTest & t_Filename01), FtpWebRequest)
-            request.Credentials = New Net.NetworkCredential(FtpSite, spFtpPwdEncrypted)
+            CType(WebRequest.Create(GlobConst.FtpPathUploadTest & t_Filename01), FtpWebRequest)
+            request.Credentials = New Net.NetworkCredential(GlobVar.FtpSite, spFtpPwdEncrypted)
             request.Method = System.Net.WebRequestMethods.Ftp.UploadFile
             Dim streamLength As Integer
             Dim stream As System.IO.Stream
@@ -553,8 +553,8 @@ Handles tsmi_EquLayoutIntInd.Click
         End If
         t_FileName = "NewTeamRaces.txt"
         Dim request02 As FtpWebRequest = _
-                 CType(WebRequest.Create(FtpPathDownload & t_FileName), FtpWebRequest)
-        request02.Credentials = New NetworkCredential(FtpSite, spFtpPwdEncrypted)
+                 CType(WebRequest.Create(GlobConst.FtpPathDownload & t_FileName), FtpWebRequest)
+        request02.Credentials = New NetworkCredential(GlobVar.FtpSite, spFtpPwdEncrypted)
         ' KeepAlive False closes the FTP control connection once this single download ends.
         request02.KeepAlive = False
         request02.UseBinary = True
@@ -562,8 +562,8 @@ Handles tsmi_EquLayoutIntInd.Click
         Try
             Using Response As FtpWebResponse =
                CType(request02.GetResponse, System.Net.FtpWebResponse)
-                Using responseStream As IO.Stream = Response.GetResponseStream()
-                    Using Reader As New IO.StreamReader(responseStream)
+                Using responseStream As System.IO.Stream = Response.GetResponseStream()
+                    Using Reader As New System.IO.StreamReader(responseStream)
                         ' The whole remote file is read as one string. It is split into lines
                         ' further down.
                         uploadResponse = Reader.ReadToEnd()

@@ -28,6 +28,7 @@ Partial Public Class frm_Start
     Private tsmiEnabeledSubMenuBackup As Boolean
     Private tsmiEnabeledSubMenuRestore As Boolean
     Private tsmiEnabeledSubMenuGP As Boolean
+    Private Const CR As String = vbCrLf
 
 #End Region
 

@@ -27,7 +27,7 @@ Partial Public Class frm_TPI
         ' In Seeding only session 1 holds unit ids, so a delete searches just that session.
         Dim TotSessions As Integer = NumSessions
 
-        If DrawMode = "Seeding" Then
+        If Comp.DrawMode = "Seeding" Then
             TotSessions = 1
         End If
 
@@ -38,7 +38,7 @@ Partial Public Class frm_TPI
                 ' Check if UnitIdToProcess exist i in the Draw,
                 ' if so remove the uniId
                 Dim IdFound As Boolean
-                If DrawMode = "NormalDraw" Or DrawMode = "Seeding" Then
+                If Comp.DrawMode = "NormalDraw" Or Comp.DrawMode = "Seeding" Then
                     For SessionIX = 1 To TotSessions
                         ' Reset per session, so at most one occurrence is removed in each session.
                         ' The exits below stop the search after the first match.
@@ -69,7 +69,7 @@ Partial Public Class frm_TPI
                     ' shortened to match the smaller entry. The heat chosen is the last one with
                     ' as many lines as heat 1. Example: counts 4,4,3 become 4,3,3. Heat 1 always
                     ' matches itself, so exactly one heat is shortened.
-                    If DrawMode = "Seeding" Then
+                    If Comp.DrawMode = "Seeding" Then
                         For SessionIX = 2 To NumSessions
                             For HeatIX = NumHeats(SessionIX) To 1 Step -1
                                 If NumLines(SessionIX, HeatIX) = NumLines(SessionIX, 1) Then
@@ -81,7 +81,7 @@ Partial Public Class frm_TPI
                             Next HeatIX
                         Next SessionIX
                     End If
-                ElseIf DrawMode = "IMGADraw" Then
+                ElseIf Comp.DrawMode = "IMGADraw" Then
                     ' In this case only one session - the UnitId is allocated to a IMGA number
                     ' Home many are deleted?
                     Dim FoundImgADrawNumber As Integer = 0
@@ -192,18 +192,18 @@ Partial Public Class frm_TPI
                               NumLines(SessionIX, FewestOccupiedLines(SessionIX)) + 1
                 Next SessionIX
                 'Fill in the new players Unit ID in the new Heat if model normaldraw or Seeding
-                If DrawMode = "NormalDraw" Or DrawMode = "Seeding" Then
+                If Comp.DrawMode = "NormalDraw" Or Comp.DrawMode = "Seeding" Then
                     For SessionIX = 1 To NumSessions
-                        If DrawMode <> "Seeding" Then
+                        If Comp.DrawMode <> "Seeding" Then
                             Draw(SessionIX, FewestOccupiedLines(SessionIX), _
                                           NumLines(SessionIX, FewestOccupiedLines(SessionIX))) = UnitIdToProcess
-                        ElseIf DrawMode = "Seeding" AndAlso SessionIX = 1 Then
+                        ElseIf Comp.DrawMode = "Seeding" AndAlso SessionIX = 1 Then
                             Draw(SessionIX, FewestOccupiedLines(SessionIX), _
                                           NumLines(SessionIX, FewestOccupiedLines(SessionIX))) = UnitIdToProcess
                         End If
                     Next SessionIX
 
-                ElseIf DrawMode = "IMGADraw" Then
+                ElseIf Comp.DrawMode = "IMGADraw" Then
                     ' By definition the unit has not yet been alloted a IMGA number
                     ' Get highest number and add one.
                     Dim HighestImgADrawNumber As Integer = 0
@@ -251,6 +251,11 @@ Partial Public Class frm_TPI
     Private Sub BringForewardChangesToOSS()
         ' No action, OSSs are saved when requested, but are
         ' recreated later instead of being updated.
+    End Sub
+
+    Private Sub BringForewardChangesToGrandPrix(ByVal slot As String)
+        ' No action: the program has no Grand Prix form holding its own copy of the participants.
+        ' Flags are read from Comp whenever they are displayed or printed.
     End Sub
 
     ''' <summary>

@@ -48,7 +48,7 @@ Partial Public Class frm_TPI
         '=========================================================================================================
         ' Determine print format for different TPI types
         '=========================================================================================================
-        Dim tpType As String = CompTpi.Type
+        Dim tpType As String = Comp.Type
         ' Only "Ind", "Pair" and "Team" produce pages. Any other type leaves fname unset and adds
         ' no page.
         Select Case tpType
@@ -59,7 +59,7 @@ Partial Public Class frm_TPI
                 ' before the first DrawString. With no entries no page is added and lastPageIndex
                 ' stays 0.
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     ' Any PaperType other than "A4" or "Letter" keeps the font sizes at 20, 16 and
                     ' 12 and all three spacing values at 0, so entries are spaced only by font
                     ' size.
@@ -78,7 +78,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 4
                         blankLines = 0
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 14 riders. On A4 each rider moves y down by 12 + 14 + 0 + 12 +
                     ' 7 = 45 points, so 630 points per full page. On Letter it is 8 + 14 + 0 + 11
                     ' + 4 = 37, so 518 points.
@@ -95,11 +95,11 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     ' The colour starts 30 points right of the unit name's measured width in
                     ' fontAdmin, so it follows names of any length.
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '=================================================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -109,9 +109,9 @@ Partial Public Class frm_TPI
                     ' from the right page edge, whatever the name lengths.
                     nextBlockX1 = paperWidth - 200
                     x = x + indent2
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                     x = nextBlockX1
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     y = y + pdfFontSize3 + lineBetwnBlocks
                     '=====================================================
                     row = row + 1 'increment record count
@@ -121,7 +121,7 @@ Partial Public Class frm_TPI
                 fname = "Pairs"
                 anotherPage = 0
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     Case "A4"
                         pdfFontSize1 = 18 ' special for riders and certain teams
                         pdfFontSize2 = 14 ' typo=13 fro riders and certain teams
@@ -137,7 +137,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 10 pairs. On A4 each pair moves y down by 15 + 18 + 2 + 2 x (12
                     ' + 3) = 65 points, so 650 per full page. On Letter it is 10 + 16 + 2 + 30 =
                     ' 58, so 580. Changing a spacing value or this limit changes how far down the
@@ -152,9 +152,9 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '=================================================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -165,11 +165,11 @@ Partial Public Class frm_TPI
                     nextBlockX1 = paperWidth - 170
                     For j = 1 To 2
                         x = spPaperMargin + indent1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                         x = x + indent2
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         x = nextBlockX1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         y = y + pdfFontSize3 + lineBetwnBlocks
                     Next j
                     '=====================================================
@@ -180,7 +180,7 @@ Partial Public Class frm_TPI
                 fname = "Teams"
                 anotherPage = 0
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     Case "A4"
                         pdfFontSize1 = 20 ' special for riders and certain teams
                         pdfFontSize2 = 16 ' typo=15 fro riders and certain teams
@@ -196,7 +196,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 5 teams. On A4 each team moves y down by 15 + 20 + 3 + 6 x (12
                     ' + 4) = 134 points, so 670 per full page. On Letter it is 10 + 16 + 2 + 6 x
                     ' 15 = 118, so 590.
@@ -210,9 +210,9 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '===============================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -230,11 +230,11 @@ Partial Public Class frm_TPI
                     For j = 1 To 6
 
                         x = spPaperMargin + indent1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                         x = x + indent2
-                        If j <> 1 Then gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        If j <> 1 Then gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         x = nextBlockX1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         y = y + pdfFontSize3 + lineBetwnBlocks
                     Next j
                     'https://stackoverflow.com/questions/28978394/vb-net-how-to-align-print-text-to-the-middle
@@ -271,16 +271,16 @@ Partial Public Class frm_TPI
             '=============================================
             Dim tw As StreamWriter = File.CreateText(spFullPrintFolderName & "03TPI_Info.txt")
             tw.WriteLine("This file containes a snapshot of the current partisipant list.")
-            For i = 1 To (CompTpi.TotNumTPIs)
+            For i = 1 To (Comp.TotNumTPIs)
                 ' All three types write only the unit name, one per line. Any other type leaves
                 ' just the heading line.
-                Select Case CompTpi.Type
+                Select Case Comp.Type
                     Case "Ind"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                     Case "Pair"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                     Case "Team"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                 End Select
             Next i
             tw.Close()
@@ -326,7 +326,7 @@ Partial Public Class frm_TPI
         '=========================================================================================================
         ' Determine print format for different TPI types
         '=========================================================================================================
-        Dim tpType As String = CompTpi.Type
+        Dim tpType As String = Comp.Type
         ' Types other than "Ind", "Pair" and "Team" add no page and leave fname unset.
         Select Case tpType
             Case "Ind"
@@ -335,7 +335,7 @@ Partial Public Class frm_TPI
                 ' 999 forces a new page before the first entry, so gr(anotherPage) is set before
                 ' any drawing. With no entries no page is created.
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     ' A PaperType other than "A4" or "Letter" leaves the spacing values at 0 and
                     ' the font sizes at their starting values.
                     Case "A4"
@@ -353,7 +353,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 4
                         blankLines = 0
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' 14 riders per page. On A4 each takes 45 points (12 + 14 + 0 + 12 + 7), and
                     ' on Letter 37 (8 + 14 + 0 + 11 + 4).
                     If row >= 14 Then
@@ -368,10 +368,10 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     ' The colour is placed 30 points right of the measured width of the unit name.
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '=================================================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -379,9 +379,9 @@ Partial Public Class frm_TPI
                     indent2 = 100
                     nextBlockX1 = paperWidth - 200
                     x = x + indent2
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                     x = nextBlockX1
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), 1)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     y = y + pdfFontSize3 + lineBetwnBlocks
                     '=====================================================
                     row = row + 1 'increment record count
@@ -391,7 +391,7 @@ Partial Public Class frm_TPI
                 fname = "Pairs"
                 anotherPage = 0
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     Case "A4"
                         pdfFontSize1 = 18 ' special for riders and certain teams
                         pdfFontSize2 = 14 ' typo=13 fro riders and certain teams
@@ -407,7 +407,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' 10 pairs per page. On A4 each takes 65 points (15 + 18 + 2 + 2 x 15), and on
                     ' Letter 58 (10 + 16 + 2 + 2 x 15).
                     If row >= 10 Then
@@ -420,9 +420,9 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '=================================================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -431,11 +431,11 @@ Partial Public Class frm_TPI
                     nextBlockX1 = paperWidth - 170
                     For j = 1 To 2
                         x = spPaperMargin + indent1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                         x = x + indent2
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         x = nextBlockX1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         y = y + pdfFontSize3 + lineBetwnBlocks
                     Next j
                     '=====================================================
@@ -446,7 +446,7 @@ Partial Public Class frm_TPI
                 fname = "Teams"
                 anotherPage = 0
                 row = 999
-                Select Case PaperType
+                Select Case GlobVar.PaperType
                     Case "A4"
                         pdfFontSize1 = 20 ' special for riders and certain teams
                         pdfFontSize2 = 16 ' typo=15 fro riders and certain teams
@@ -462,7 +462,7 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
-                For i = 1 To (CompTpi.TotNumTPIs)
+                For i = 1 To (Comp.TotNumTPIs)
                     ' 5 teams per page. On A4 each takes 134 points: 15 + 20 + 3, the trainer row
                     ' of 12 + 4, and five rider rows of 16.
                     If row >= 5 Then
@@ -475,9 +475,9 @@ Partial Public Class frm_TPI
                     End If
                     y = y + lineBetwnFonts
                     x = spPaperMargin
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
-                    x = x + FindPrintLineXSize(CompTpi.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
-                    gr(anotherPage).DrawString("(" & CompTpi.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.UnitName(UnitIdFromIndex(i))), fontAdmin, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    x = x + FindPrintLineXSize(Comp.UnitName(UnitIdFromIndex(i)), fontAdmin).Width + 30
+                    gr(anotherPage).DrawString("(" & Comp.RidingColor(UnitIdFromIndex(i)) & ")", fontEvtName, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     '===============================================================================
                     y = y + pdfFontSize1 + blankLines
                     x = spPaperMargin
@@ -493,19 +493,19 @@ Partial Public Class frm_TPI
                     x = spPaperMargin + indent1
                     ' Trainer name and phone share the Trainer: row. The step after them brings y
                     ' to the Riders: row, where slot 1 is drawn.
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.TrainerName(UnitIdFromIndex(i))), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.TrainerName(UnitIdFromIndex(i))), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     x = nextBlockX1
-                    gr(anotherPage).DrawString(ValPrtTxt(CompTpi.TrainerPhone(UnitIdFromIndex(i))), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    gr(anotherPage).DrawString(ValPrtTxt(Comp.TrainerPhone(UnitIdFromIndex(i))), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                     y = y + pdfFontSize3 + lineBetwnBlocks
                     ' Rider slots 1 to 5 each print rider, pony and phone on their own row.
                     For j = 1 To 5
 
                         x = spPaperMargin + indent1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft) '+3
                         x = x + indent2
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.PonyName(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         x = nextBlockX1
-                        gr(anotherPage).DrawString(ValPrtTxt(CompTpi.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        gr(anotherPage).DrawString(ValPrtTxt(Comp.RiderPhone(UnitIdFromIndex(i), j)), fontColumns, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
                         y = y + pdfFontSize3 + lineBetwnBlocks
                     Next j
                     'https://stackoverflow.com/questions/28978394/vb-net-how-to-align-print-text-to-the-middle
@@ -540,15 +540,15 @@ Partial Public Class frm_TPI
             '=============================================
             Dim tw As StreamWriter = File.CreateText(spFullPrintFolderName & "03TPI_Info.txt")
             tw.WriteLine("This file containes a snapshot of the current partisipant list.")
-            For i = 1 To (CompTpi.TotNumTPIs)
+            For i = 1 To (Comp.TotNumTPIs)
                 ' Every known type writes just the unit name, one line each.
-                Select Case CompTpi.Type
+                Select Case Comp.Type
                     Case "Ind"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                     Case "Pair"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                     Case "Team"
-                        tw.WriteLine($"{CompTpi.UnitName(UnitIdFromIndex(i))}")
+                        tw.WriteLine($"{Comp.UnitName(UnitIdFromIndex(i))}")
                 End Select
             Next i
             tw.Close()

@@ -14,15 +14,6 @@ Partial Public Class frm_TPI
 
     'Required to define the individual TPI numbers
 
-    Dim tbox2_UnitName, tbox2_UnitClub, tbox2_UnitColor, tbox2_UnitPhone, _
-        tbox2_UnitEmail As TextBox
-
-    ''' <summary>
-    ''' These arrays are filled from index 1; the Individual layout creates only index 1.
-    ''' </summary>
-    Dim tbox2_RiderStartNum(), tbox2_RiderName(), tbox2_RiderClub(), _
-        tbox2_RiderLicence(), tbox2_RiderAge(), tbox2_RiderPhone(), tbox2_RiderEmail(), _
-        tbox2_RiderHeight(), tbox2_RiderWeight() As TextBox
 
     Private Sub btn_PrintMasterList_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_PrintMasterList.Click
         Dim CapTextHead1 As String = "Master List"
@@ -289,7 +280,7 @@ Partial Public Class frm_TPI
 
         ' Only "Ind", "Pair" and "Team" build controls. Any other Type leaves the input panels
         ' uncreated.
-        Select Case Type
+        Select Case Comp.Type
             Case "Ind" 'Determine if this is for Individual
                 CreateControlsInd(myBorders, myBackColor, fontDefaultLeftHeaderLabel, fontUnitNameLabel, fontUnitNameTextBox, fontDefaultLabel, fontDefaultTextBox)
                 Exit Select

@@ -458,6 +458,122 @@ Partial Public Class frm_TPI
         lbl2_ArenaParty.Location = New Point(5, 2 + lbl2_ArenaPartyName.Height + (2 * (tbox2_ArenaPartyName(1).Height + 5)) - lbl2_ArenaParty.Height - 5)
     End Sub
 
+    ''' <summary>
+    ''' Builds the assistant referee panel: two fixed rows (referees 1 and 2) of name, club, grade
+    ''' and age boxes, named "AssRefName.n", "AssRefClub.n", "AssRefLevel.n" and "AssRefAge.n".
+    ''' Each call adds new boxes and handlers, so call it once per form.
+    ''' </summary>
+    Private Sub CreateAssRefPanel(ByVal myBorders As BorderStyle, ByVal myBackColor As Color, ByVal fontDefaultLeftHeaderLabel As Font, ByVal fontDefaultLabel As Font, _
+                                  ByVal fontDefaultTextBox As Font)
+
+        '   Panel:
+        pnl2_AssRef.BorderStyle = myBorders
+        pnl2_AssRef.BackColor = myBackColor
+        pnl_FormDataInfo.Controls.Add(pnl2_AssRef)
+        '      Panel Label:
+        lbl2_AssRef.Font = fontDefaultLeftHeaderLabel
+        lbl2_AssRef.Text = "Assistant" & ControlChars.NewLine & "Referees:"
+        lbl2_AssRef.AutoSize = True
+        pnl2_AssRef.Controls.Add(lbl2_AssRef)
+
+        '   Column Labels across top of Panel: "Name", "Club", "Grade", "Age"
+        lbl2_AssRefName.Font = fontDefaultLabel
+        lbl2_AssRefName.Text = "Name:"
+        lbl2_AssRefName.AutoSize = True
+        pnl2_AssRef.Controls.Add(lbl2_AssRefName)
+
+        lbl2_AssRefClub.Font = fontDefaultLabel
+        lbl2_AssRefClub.Text = "Club:"
+        lbl2_AssRefClub.AutoSize = True
+        pnl2_AssRef.Controls.Add(lbl2_AssRefClub)
+
+        lbl2_AssRefLevel.Font = fontDefaultLabel
+        lbl2_AssRefLevel.Text = "Grade:"
+        lbl2_AssRefLevel.AutoSize = True
+        pnl2_AssRef.Controls.Add(lbl2_AssRefLevel)
+
+        lbl2_AssRefAge.Font = fontDefaultLabel
+        lbl2_AssRefAge.Text = "Age/Born:"
+        lbl2_AssRefAge.AutoSize = True
+        pnl2_AssRef.Controls.Add(lbl2_AssRefAge)
+
+        '   Textboxes:
+        For n As Integer = 1 To 2
+            '      Assistant referee name
+            tbox2_AssRefName(n) = New TextBox
+            tbox2_AssRefName(n).Name = "AssRefName." & n
+            tbox2_AssRefName(n).Font = fontDefaultTextBox
+            AddHandler tbox2_AssRefName(n).MouseDown, AddressOf CommonHandler_tbox_SubData_MouseDown
+            AddHandler tbox2_AssRefName(n).KeyPress, AddressOf CommonHandler_tbox_SubData_KeyPress
+            AddHandler tbox2_AssRefName(n).Leave, AddressOf CommonHandler_tbox_SubData_Leave
+            pnl2_AssRef.Controls.Add(tbox2_AssRefName(n))
+
+            '      Assistant referee club
+            tbox2_AssRefClub(n) = New TextBox
+            tbox2_AssRefClub(n).Name = "AssRefClub." & n
+            tbox2_AssRefClub(n).Font = fontDefaultTextBox
+            AddHandler tbox2_AssRefClub(n).MouseDown, AddressOf CommonHandler_tbox_SubData_MouseDown
+            AddHandler tbox2_AssRefClub(n).KeyPress, AddressOf CommonHandler_tbox_SubData_KeyPress
+            AddHandler tbox2_AssRefClub(n).Leave, AddressOf CommonHandler_tbox_SubData_Leave
+            pnl2_AssRef.Controls.Add(tbox2_AssRefClub(n))
+
+            '      Assistant referee grade
+            tbox2_AssRefLevel(n) = New TextBox
+            tbox2_AssRefLevel(n).Name = "AssRefLevel." & n
+            tbox2_AssRefLevel(n).Font = fontDefaultTextBox
+            AddHandler tbox2_AssRefLevel(n).MouseDown, AddressOf CommonHandler_tbox_SubData_MouseDown
+            AddHandler tbox2_AssRefLevel(n).KeyPress, AddressOf CommonHandler_tbox_SubData_KeyPress
+            AddHandler tbox2_AssRefLevel(n).Leave, AddressOf CommonHandler_tbox_SubData_Leave
+            pnl2_AssRef.Controls.Add(tbox2_AssRefLevel(n))
+
+            '      Assistant referee age (when born)
+            tbox2_AssRefAge(n) = New TextBox
+            tbox2_AssRefAge(n).Name = "AssRefAge." & n
+            tbox2_AssRefAge(n).Font = fontDefaultTextBox
+            AddHandler tbox2_AssRefAge(n).MouseDown, AddressOf CommonHandler_tbox_SubData_MouseDown
+            AddHandler tbox2_AssRefAge(n).KeyPress, AddressOf CommonHandler_tbox_SubData_KeyPress
+            AddHandler tbox2_AssRefAge(n).Leave, AddressOf CommonHandler_tbox_SubData_Leave
+            pnl2_AssRef.Controls.Add(tbox2_AssRefAge(n))
+        Next n
+
+        ' Fixed at two rows, sized and header-aligned like the arena party panel.
+        pnl2_AssRef.Height = 2 + lbl2_AssRefName.Height + (2 * (tbox2_AssRefName(1).Height + 5))
+        lbl2_AssRef.Location = New Point(5, 2 + lbl2_AssRefName.Height + (2 * (tbox2_AssRefName(1).Height + 5)) - lbl2_AssRef.Height - 5)
+    End Sub
+
+    ''' <summary>
+    ''' Builds the additional information panel: one multiline box named "AddInfo.1" after a
+    ''' two-line header. The box is as tall as the header (ReDisplayPanelsInternally keeps it so).
+    ''' Each call adds new handlers, so call it once per form.
+    ''' </summary>
+    Private Sub CreateAddInfoPanel(ByVal myBorders As BorderStyle, ByVal myBackColor As Color, ByVal fontDefaultLeftHeaderLabel As Font, ByVal fontDefaultLabel As Font, _
+                                   ByVal fontDefaultTextBox As Font)
+
+        '   Panel:
+        pnl2_AddInfo.BorderStyle = myBorders
+        pnl2_AddInfo.BackColor = myBackColor
+        pnl_FormDataInfo.Controls.Add(pnl2_AddInfo)
+        '      Panel Label:
+        lbl2_AddInfo.Font = fontDefaultLeftHeaderLabel
+        lbl2_AddInfo.Text = "Additional" & ControlChars.NewLine & "Info:"
+        lbl2_AddInfo.AutoSize = True
+        pnl2_AddInfo.Controls.Add(lbl2_AddInfo)
+
+        '   Textbox: (Multiline, so that its height can follow the two-line header)
+        tbox2_AddInfo.Name = "AddInfo." & 1 'Single box therefore index is always 1
+        tbox2_AddInfo.Font = fontDefaultTextBox
+        tbox2_AddInfo.Multiline = True
+        tbox2_AddInfo.Height = lbl2_AddInfo.Height
+        AddHandler tbox2_AddInfo.MouseDown, AddressOf CommonHandler_tbox_SubData_MouseDown
+        AddHandler tbox2_AddInfo.KeyPress, AddressOf CommonHandler_tbox_SubData_KeyPress
+        AddHandler tbox2_AddInfo.Leave, AddressOf CommonHandler_tbox_SubData_Leave
+        pnl2_AddInfo.Controls.Add(tbox2_AddInfo)
+
+        ' One row: 5 + box height + 5, with the header level with the box.
+        pnl2_AddInfo.Height = 5 + tbox2_AddInfo.Height + 5
+        lbl2_AddInfo.Location = New Point(5, 5)
+    End Sub
+
 #End Region 'Form Data Information (Panel) Subroutines for Creating Panels and Labels, and Textboxes on Form Load that are displayed on both the Organization TPI and Athlete TPI forms [Trainer, Ponies, Parents, Grooms, Arena Party]
 
 End Class

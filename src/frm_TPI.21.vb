@@ -1732,4 +1732,40 @@ Partial Public Class frm_TPI
             tbox2_NationalFlag(1).Width = maxwidth
         End If
 	End Sub
+
+	''' <summary>
+	''' Shows the input panels the competition uses and stacks them from the top of
+	''' pnl_FormDataInfo: unit and ponies always, riders for Pair and Team, and trainer, parents,
+	''' grooms, arena party, assistant referees and additional info as chosen in frm_03TPIExt. The
+	''' panels share the width left of the national flag panel, which sits at the top right and
+	''' shows its flag boxes only while national flags are used. The boxes inside the panels are
+	''' then laid out by ReDisplayPanelsInternally.
+	''' </summary>
+	Private Sub ReDisplayPanels()
+        Dim Gap As Integer = 5
+        Dim Panels() As Panel = {pnl2_Unit, pnl2_Riders, pnl2_Ponies, pnl2_Trainer, pnl2_Parents, pnl2_Grooms, pnl2_ArenaParty, pnl2_AssRef, pnl2_AddInfo}
+        Dim UsePanel() As Boolean = {True, Comp.Type = "Pair" Or Comp.Type = "Team", True, Comp.UseF3TrainerPanel, Comp.UseF3ParentPanel, Comp.UseGroom, Comp.UseArenaParty, Comp.UseAssRef, Comp.UseAddInfo}
+        Dim PanelWidth As Integer = pnl_FormDataInfo.ClientSize.Width - pnl2_NationalFlag.Width - 3 * Gap
+        Dim NextTop As Integer = Gap
+
+        ' Child locations in a scrolled panel are relative to the scroll offset, so scroll back first.
+        pnl_FormDataInfo.AutoScrollPosition = New Point(0, 0)
+        For p As Integer = 0 To Panels.Length - 1
+            Panels(p).Visible = UsePanel(p)
+            If UsePanel(p) Then
+                Panels(p).Location = New Point(Gap, NextTop)
+                Panels(p).Width = PanelWidth
+                NextTop = NextTop + Panels(p).Height + Gap
+            End If
+        Next
+
+        pnl2_NationalFlag.Location = New Point(Gap + PanelWidth + Gap, Gap)
+        pnl2_NationalFlag.Visible = True
+        lbl2_NationalFlag.Visible = Comp.UseNationalFlags And Comp.Type <> "Ind"
+        tbox2_NationalFlag(1).Visible = Comp.UseNationalFlags
+        pbox2_NationalFlag(1).Visible = Comp.UseNationalFlags
+        If Comp.Type = "Pair" Then tbox2_NationalFlag(2).Visible = Comp.UseNationalFlags : pbox2_NationalFlag(2).Visible = Comp.UseNationalFlags
+
+        ReDisplayPanelsInternally()
+	End Sub
 End Class

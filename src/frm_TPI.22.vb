@@ -138,7 +138,7 @@ Partial Public Class frm_TPI
             BitMapNationalFlag = New Bitmap(pbox2_NationalFlag(1).Width _
                 , pbox2_NationalFlag(1).Height)
             Dim g As Graphics = Graphics.FromImage(BitMapNationalFlag)
-            Dim fnt As New Drawing.Font("Microsoft Sans Serif", 12 _
+            Dim fnt As New System.Drawing.Font("Microsoft Sans Serif", 12 _
                     , FontStyle.Bold Or FontStyle.Italic)
             TextRenderer.DrawText(g, "No Flag Found!", fnt _
                         , New Point(0, 20), Color.Black)
@@ -168,7 +168,7 @@ Partial Public Class frm_TPI
             BitMapNationalFlag = New Bitmap(pbox2_NationalFlag(1).Width _
                 , pbox2_NationalFlag(1).Height)
             Dim g As Graphics = Graphics.FromImage(BitMapNationalFlag)
-            Dim fnt As New Drawing.Font("Microsoft Sans Serif", 12 _
+            Dim fnt As New System.Drawing.Font("Microsoft Sans Serif", 12 _
                     , FontStyle.Bold Or FontStyle.Italic)
             TextRenderer.DrawText(g, "No Flag Found!", fnt _
                         , New Point(0, 20), Color.Black)
@@ -533,6 +533,236 @@ Partial Public Class frm_TPI
             ReadError = True
 
         End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' Reads a key-value (.gprf) Individual registration file into RF, as the Pair and Team GPRF
+    ''' readers do. The rider is rider 1 of the form and also the unit: "Rider 1 Name", Club, Phone
+    ''' and Email give the unit's name, club, phone and email. A form of another competition type
+    ''' sets WrongCompType; a version above 30, an unknown type, a blank rider name or any
+    ''' exception sets ReadError. Flags are only set True here, so callers pass them in as False.
+    ''' </summary>
+    Private Sub Read_One_Ind_RegForm_GPRF(ByVal FileName As String, ByRef ReadError As Boolean, ByRef WrongCompType As Boolean, ByRef NotRegForm As Boolean)
+        Try
+
+            GPRF.ClearAll()
+
+            For Each line As String In File.ReadAllLines(FileName)
+                ' Lines without the delimiter, such as blank lines, are ignored.
+                If line.Contains(spGPRFDelimeter) Then
+                    GPRF.GprfInput(GprfKey(line)) = GprfValue(line)
+                End If
+            Next
+
+            If CInt(GPRF.GprfInput("GPRF version")) > 30 Then
+                ReadError = True
+                Exit Sub
+            End If
+
+            If GPRF.GprfInput("Competition Type") <> "Individual" _
+             And GPRF.GprfInput("Competition Type") <> "Pair" _
+             And GPRF.GprfInput("Competition Type") <> "Team" _
+             And GPRF.GprfInput("Competition Type") <> "" Then
+                ReadError = True
+                Exit Sub
+            End If
+
+            If IsRegForm(GPRF.GprfInput("Competition Type"), GPRF.GprfInput("Competition Type")) Then
+                If GPRF.GprfInput("Competition Type") <> "Individual" Then WrongCompType = True
+            Else
+                ReadError = True
+            End If
+
+            If WrongCompType Or ReadError Then Exit Sub
+
+            'Rider (the unit)
+            RF.UnitName = GPRF.GprfInput("Rider 1 Name")
+            If RF.UnitName = "" Then
+                ReadError = True
+                Exit Sub
+            End If
+            RF.UnitColor = GPRF.GprfInput("Riding Colour")
+            RF.UnitClub = GPRF.GprfInput("Rider 1 Club")
+            RF.UnitPhone = GPRF.GprfInput("Rider 1 Phone")
+            RF.UnitEmail = GPRF.GprfInput("Rider 1 Email")
+            RF.RiderAge(1) = GPRF.GprfInput("Rider 1 Age")
+            RF.RiderLicence(1) = GPRF.GprfInput("Rider 1 Licence")
+            RF.RiderHeight(1) = GPRF.GprfInput("Rider 1 Height")
+            RF.RiderWeight(1) = GPRF.GprfInput("Rider 1 Weight")
+
+            'Trainer
+            RF.TrainerName = GPRF.GprfInput("Trainer Name")
+            RF.TrainerEmail = GPRF.GprfInput("Trainer Email")
+            RF.TrainerAge = GPRF.GprfInput("Trainer Age")
+            RF.TrainerPhone = GPRF.GprfInput("Trainer Phone")
+            RF.TrainerClub = GPRF.GprfInput("Trainer Club")
+            RF.TrainerLicence = GPRF.GprfInput("Trainer Licence")
+
+            'Pony
+            RF.PonyName(1) = GPRF.GprfInput("Pony 1 Name")
+            RF.PonySex(1) = GPRF.GprfInput("Pony 1 Sex")
+            RF.PonyAge(1) = GPRF.GprfInput("Pony 1 Born Year")
+            RF.PonyID(1) = GPRF.GprfInput("Pony 1 ID")
+            RF.PonyHeight(1) = GPRF.GprfInput("Pony 1 Height")
+            RF.PonyOwner(1) = GPRF.GprfInput("Pony 1 Owner")
+
+            'Parent and Groom
+            RF.GuardianName(1) = GPRF.GprfInput("Parent 1 Name")
+            RF.GuardianPhone(1) = GPRF.GprfInput("Parent 1 Phone")
+            RF.GuardianEmail(1) = GPRF.GprfInput("Parent 1 Email")
+            RF.GroomName(1) = GPRF.GprfInput("Groom 1 Name")
+            RF.GroomPhone(1) = GPRF.GprfInput("Groom 1 Phone")
+            RF.GroomEmail(1) = GPRF.GprfInput("Groom 1 Email")
+
+            'Arena Party and Assistant Referees (two each)
+            For n As Integer = 1 To 2
+                RF.ArenaPartyName(n) = GPRF.GprfInput("Arena Party " & n & " Name")
+                RF.ArenaPartyClub(n) = GPRF.GprfInput("Arena Party " & n & " Club")
+                RF.AssRefName(n) = GPRF.GprfInput("Assistant Referee " & n & " Name")
+                RF.AssRefClub(n) = GPRF.GprfInput("Assistant Referee " & n & " Club")
+                RF.AssRefLevel(n) = GPRF.GprfInput("Assistant Referee " & n & " Grade")
+                RF.AssRefAge(n) = GPRF.GprfInput("Assistant Referee " & n & " Age")
+                RF.Nationality(n) = GPRF.GprfInput("Nationality " & n)
+            Next
+
+            RF.AddInfo = GPRF.GprfInput("Additional Info")
+
+        Catch ex As Exception
+            ReadError = True
+        End Try
+
+    End Sub
+#End Region
+
+#Region "Pair and Team"
+
+    ''' <summary>
+    ''' Imports every Pair registration form (xls, xlsx, ods or gprf) in FolderPath as a new pair.
+    ''' StatusMsg is filled as by Read_Ind_RegForms.
+    ''' </summary>
+    Private Sub Read_Pair_RegForms(ByVal FolderPath As String, ByRef StatusMsg() As String)
+        Read_PairTeam_RegForms(FolderPath, StatusMsg, "Pair")
+    End Sub
+
+    ''' <summary>
+    ''' Imports every Team registration form (xls, xlsx, ods or gprf) in FolderPath as a new team.
+    ''' StatusMsg is filled as by Read_Ind_RegForms.
+    ''' </summary>
+    Private Sub Read_Team_RegForms(ByVal FolderPath As String, ByRef StatusMsg() As String)
+        Read_PairTeam_RegForms(FolderPath, StatusMsg, "Team")
+    End Sub
+
+    ''' <summary>
+    ''' Works as Read_Ind_RegForms, but reads each file with the Pair or Team reader chosen by
+    ''' FormType and stores riders, ponies, parents and grooms 1 to Comp.NumRidersInUnit. Sub-folders
+    ''' go to ErrorString(1), unknown extensions to (4), wrong competition type to (5) and
+    ''' unreadable forms to (7), each on its own line.
+    ''' </summary>
+    Private Sub Read_PairTeam_RegForms(ByVal FolderToUse As String, ByRef ErrorString() As String, ByVal FormType As String)
+
+        Dim Items = Directory.GetFiles(FolderToUse)
+        Dim ReadError As Boolean = False
+        Dim WrongCompType As Boolean = False
+        Dim NotRegForm As Boolean = False
+
+        For Each subdir As String In Directory.GetDirectories(FolderToUse)
+            ErrorString(1) = ErrorString(1) & vbCrLf & subdir
+        Next
+
+        Dim pls As New PleaseWait
+        pls.Show()
+
+        For Each Item As String In Items
+
+            RF.ClearAll()
+            ReadError = False
+            WrongCompType = False
+            NotRegForm = False
+
+            Select Case M4.FindFileExtention(Item)
+                Case "xls", "xlsx", "ods"
+                    If FormType = "Pair" Then Read_One_Pair_RegForm_SpreadSheet(Item, ReadError, WrongCompType, NotRegForm)
+                    If FormType = "Team" Then Read_One_Team_RegForm_SpreadSheet(Item, ReadError, WrongCompType, NotRegForm)
+                Case "gprf"
+                    If FormType = "Pair" Then Read_One_Pair_RegForm_GPRF(Item, ReadError, WrongCompType, NotRegForm)
+                    If FormType = "Team" Then Read_One_Team_RegForm_GPRF(Item, ReadError, WrongCompType, NotRegForm)
+                Case Else
+                    ErrorString(4) = ErrorString(4) & vbCrLf & Item
+                    Continue For
+            End Select
+
+            If WrongCompType Then
+                ErrorString(5) = ErrorString(5) & vbCrLf & Item
+            ElseIf ReadError Then
+                ErrorString(7) = ErrorString(7) & vbCrLf & Item
+            Else
+                Dim idx As String = Comp.NextFreeUnitID
+                Comp.AddNewUniqueUnitID(idx)
+
+                Comp.UnitName(idx) = RF.UnitName
+                Comp.RidingColor(idx) = RF.UnitColor
+                Comp.UnitClub(idx) = RF.UnitClub
+                Comp.UnitPhone(idx) = RF.UnitPhone
+                Comp.UnitEmail(idx) = RF.UnitEmail
+
+                Comp.TrainerName(idx) = RF.TrainerName
+                Comp.TrainerEmail(idx) = RF.TrainerEmail
+                Comp.TrainerAge(idx) = RF.TrainerAge
+                Comp.TrainerPhone(idx) = RF.TrainerPhone
+                Comp.TrainerLicence(idx) = RF.TrainerLicence
+                Comp.TrainerClub(idx) = RF.TrainerClub
+
+                For rider = 1 To Comp.NumRidersInUnit
+                    If Comp.UseRiderStartNumbers Then Comp.RiderStartNumber(idx, rider) = Comp.NextFreeRiderStartNumber
+
+                    Comp.RiderName(idx, rider) = RF.RiderName(rider)
+                    Comp.RiderClub(idx, rider) = RF.RiderClub(rider)
+                    Comp.RiderLicence(idx, rider) = RF.RiderLicence(rider)
+                    Comp.RiderAge(idx, rider) = RF.RiderAge(rider)
+                    Comp.RiderPhone(idx, rider) = RF.RiderPhone(rider)
+                    Comp.RiderEmail(idx, rider) = RF.RiderEmail(rider)
+                    Comp.RiderHeight(idx, rider) = RF.RiderHeight(rider)
+                    Comp.RiderWeight(idx, rider) = RF.RiderWeight(rider)
+
+                    Comp.PonyName(idx, rider) = RF.PonyName(rider)
+                    Comp.PonyAge(idx, rider) = RF.PonyAge(rider)
+                    Comp.PonyLicence(idx, rider) = RF.PonyID(rider)
+                    Comp.PonyHeight(idx, rider) = RF.PonyHeight(rider)
+                    Comp.PonySex(idx, rider) = RF.PonySex(rider)
+                    Comp.PonyOwner(idx, rider) = RF.PonyOwner(rider)
+
+                    Comp.GuardianName(idx, rider) = RF.GuardianName(rider)
+                    Comp.GuardianPhone(idx, rider) = RF.GuardianPhone(rider)
+                    Comp.GuardianEmail(idx, rider) = RF.GuardianEmail(rider)
+
+                    Comp.GroomName(idx, rider) = RF.GroomName(rider)
+                    Comp.GroomPhone(idx, rider) = RF.GroomPhone(rider)
+                    Comp.GroomEmail(idx, rider) = RF.GroomEmail(rider)
+                Next
+
+                For n As Integer = 1 To 2
+                    Comp.ArenaPartyName(idx, n) = RF.ArenaPartyName(n)
+                    Comp.ArenaPartyClub(idx, n) = RF.ArenaPartyClub(n)
+                    Comp.AssRefName(idx, n) = RF.AssRefName(n)
+                    Comp.AssRefClub(idx, n) = RF.AssRefClub(n)
+                    Comp.AssRefLevel(idx, n) = RF.AssRefLevel(n)
+                    Comp.AssRefAge(idx, n) = RF.AssRefAge(n)
+                    Comp.Nationality(idx, n) = RF.Nationality(n)
+                Next
+
+                Comp.AddInfo(idx) = LineFeedToBells(RF.AddInfo)
+
+                If Comp.FormIsSaved(4) Then
+                    Dim NewAction = GetNewActionIndex()
+                    sp_xAction(1, NewAction).Action = "Add"
+                    sp_xAction(1, NewAction).Parameter1 = Comp.UnitName(idx)
+                End If
+            End If
+        Next
+
+        pls.Close()
+        pls = Nothing
 
     End Sub
 #End Region

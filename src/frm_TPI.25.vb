@@ -232,7 +232,7 @@ Partial Public Class frm_TPI
         Dim lText As String
 
         locDelimeter = InStr(textLine, M12.spGPRFDelimeter) - 1
-        lText = LTrim(RTrim(RTrim(Left(textLine, locDelimeter))))
+        lText = LTrim(RTrim(RTrim(Strings.Left(textLine, locDelimeter))))
         If Not String.IsNullOrEmpty(lText) Then
             GprfKey = lText
         Else
@@ -255,7 +255,7 @@ Partial Public Class frm_TPI
 
         locDelimeter = InStr(textLine, M12.spGPRFDelimeter)
         tLen = Len(textLine)
-        lText = LTrim(RTrim(Right(textLine, (tLen - locDelimeter))))
+        lText = LTrim(RTrim(Strings.Right(textLine, (tLen - locDelimeter))))
         If Not String.IsNullOrEmpty(lText) Then
             GprfValue = lText
         Else
@@ -305,7 +305,7 @@ Partial Public Class frm_TPI
         Dim LineLen As Integer
 
         LineLen = InStr(InLine, CStr(Delimeter)) - 2
-        If Left(InLine, LineLen) <> LeadingText Then
+        If Strings.Left(InLine, LineLen) <> LeadingText Then
             ReadError = True
             Exit Function
         End If
@@ -328,10 +328,11 @@ Partial Public Class frm_TPI
 
     ''' <summary>
     ''' Drops every CR and turns each LF into two Chr(7). "a" &amp; vbCrLf &amp; "b" becomes "a"
-    ''' &amp; Chr(7) &amp; Chr(7) &amp; "b". Empty input returns Nothing, not "".
+    ''' &amp; Chr(7) &amp; Chr(7) &amp; "b". Empty or Nothing input returns Nothing, not "".
     ''' </summary>
     Private Function LineFeedToBells(inText As String) As String
 
+        If inText Is Nothing Then Return Nothing
         Dim textCharArray() As Char = inText.ToCharArray
         Dim i As Char
         Dim textOutput As String = Nothing

@@ -229,6 +229,10 @@ Partial Public Class frm_TPI
     Private tmr_MoveDataPanelDown As New Timer
     Private BringForward As Boolean
     Private FirstTimeLoad As Boolean
+    Private Const iTPI As Integer = 3             ' Form (menu) number of frm_TPI
+    Private Const raceTypeInd As String = "Ind"
+    Private Const raceTypePair As String = "Pair"
+    Private Const raceTypeTeam As String = "Team"
 
     Public Sub New()
         InitializeComponent()

@@ -62,9 +62,9 @@ Public Class frm_TPIa
                       "it is recommenced to only use the rider’s first names (e.g. Peter & John)." & vbNewLine
         Dim text4 As String = "Using their full names will often result in names that are too long to be viewed correctly both online and in documents."
         ' Only a Pair gets the naming advice; any other Type leaves the info box empty.
-        If Type = "Ind" Or Type = "Team" Then
+        If Comp.Type = "Ind" Or Comp.Type = "Team" Then
             rtbox_Info.Text = text1 & text2
-        ElseIf Type = "Pair" Then
+        ElseIf Comp.Type = "Pair" Then
             rtbox_Info.Text = text1 & text2 & text3 & text4
         End If
 

@@ -477,7 +477,7 @@ Partial Public Class frm_Worker
         'Set ActiveFormNum to this form's FormNum and set Main Menu Item Status
         '----------------------------------------------------------
         sp_ActiveFormNum = FormNum
-        Call MainForm.UpdateMainMenuItems9()
+        Call M11.F0.UpdateMainMenuItems9()
 
         '-------------------------------------------------
         If tpAutoTest = True Then spDumpWhenBroughtToFront = False

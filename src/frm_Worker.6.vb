@@ -376,4 +376,150 @@ Partial Public Class frm_Worker
         Print("Finals")
     End Sub
 
+    ''' <summary>
+    ''' Writes the Arena Party or Assistant Referee list of the "Sessions", "Semi-Finals" or
+    ''' "Finals" (printType) to the PDF "Arena Party - Sessions", "Assistant Referees - Finals" and
+    ''' so on. Each session is a column headed by its screen label; each heat row shows the heat
+    ''' label and the stored names (Comp.AP or Comp.AR) of the heat's used lines. Nothing is written
+    ''' when that part of the competition has no heats.
+    ''' </summary>
+    Private Sub Print(ByVal printType As String)
+
+        Dim FirstS As Integer = 0
+        Dim LastS As Integer = -1
+        Select Case printType
+            Case "Sessions" : FirstS = spFirstSession : LastS = LastSession()
+            Case "Semi-Finals" : FirstS = FirstSemiFinal() : LastS = LastSemiFinal()
+            Case "Finals" : FirstS = FirstFinal() : LastS = LastFinal()
+        End Select
+        If LastS < FirstS Then Exit Sub
+
+        Dim WhichPage As String = If(FormType = "AP", "Arena Party", "Assistant Referees") & " - " & printType
+        Dim NumCols As Integer = LastS - FirstS + 1
+        Dim PdfDoc As New PdfSharp.Pdf.PdfDocument
+        Dim Pdf_Page As PdfSharp.Pdf.PdfPage
+        Dim Pdf_Gfx() As PdfSharp.Drawing.XGraphics = Nothing
+        Dim Pdf_Width, Pdf_Height, Pdf_TopY, Pdf_BottomY As Integer
+        Dim PageNum As Integer = 0
+        Dim NewPageRequired As Boolean = True
+        Dim CurPdfY As Integer
+        Dim ColWidth As Integer
+        Dim ColX(NumCols) As Integer
+
+        ' Two columns or fewer get the larger fonts; the sessions part has at most four columns.
+        Dim SizeFactor As Double = If(NumCols <= 2, 1.0, 0.8)
+        Dim SessionFont As New PdfSharp.Drawing.XFont(spPaperFontName, 18 * SizeFactor, PdfSharp.Drawing.XFontStyle.BoldItalic)
+        Dim HeatFont As New PdfSharp.Drawing.XFont(spPaperFontName, 14 * SizeFactor, PdfSharp.Drawing.XFontStyle.BoldItalic)
+        Dim TextFont As New PdfSharp.Drawing.XFont(spPaperFontName, 12 * SizeFactor, PdfSharp.Drawing.XFontStyle.Regular)
+        Dim SessionFontHeight, HeatFontHeight, TextFontHeight As Integer
+
+        For HeatNum As Integer = 1 To MaxNumHeats
+
+            ' The row is as tall as the heat with the most used lines among the columns.
+            Dim HeatInRow As Boolean = False
+            Dim RowLines As Integer = 0
+            For s As Integer = FirstS To LastS
+                If HeatNum <= wwNumHeats(s) Then
+                    HeatInRow = True
+                    If wwNumUsedTextBoxLines(s, HeatNum) > RowLines Then RowLines = wwNumUsedTextBoxLines(s, HeatNum)
+                End If
+            Next
+            If Not HeatInRow Then Continue For
+
+            ' A row that would run past the bottom starts a new page; the first row on a page is
+            ' drawn without this check.
+            If PageNum > 0 AndAlso CurPdfY + HeatFontHeight + 5 + RowLines * (TextFontHeight + 2) > Pdf_BottomY Then
+                NewPageRequired = True
+            End If
+
+            If NewPageRequired Then
+                NewPageRequired = False
+                PageNum = PageNum + 1
+                Pdf_Page = PdfDoc.AddPage()
+                Call DefinePaper2(Pdf_Page, "Portrait", Pdf_Width, Pdf_Height, Pdf_TopY, Pdf_BottomY)
+                ReDim Preserve Pdf_Gfx(PageNum)
+                Pdf_Gfx(PageNum) = PdfSharp.Drawing.XGraphics.FromPdfPage(Pdf_Page)
+
+                If PageNum = 1 Then
+                    SessionFontHeight = CInt(Pdf_Gfx(1).MeasureString("QWERTY", SessionFont).Height)
+                    HeatFontHeight = CInt(Pdf_Gfx(1).MeasureString("QWERTY", HeatFont).Height)
+                    TextFontHeight = CInt(Pdf_Gfx(1).MeasureString("QWERTY", TextFont).Height)
+                    ColWidth = CInt((Pdf_Width - 2 * spPaperMargin) / NumCols)
+                    For c As Integer = 1 To NumCols
+                        ColX(c) = spPaperMargin + (c - 1) * ColWidth
+                    Next
+                End If
+
+                ' Session headings are repeated at the top of every page.
+                CurPdfY = Pdf_TopY + 10
+                For s As Integer = FirstS To LastS
+                    Pdf_Gfx(PageNum).DrawString(ValPrtTxt(lbl_Session(s).Text), SessionFont, PdfSharp.Drawing.XBrushes.Black, ColX(s - FirstS + 1), CurPdfY, PdfSharp.Drawing.XStringFormats.TopLeft)
+                Next
+                CurPdfY = CurPdfY + SessionFontHeight + 20
+            End If
+
+            For s As Integer = FirstS To LastS
+                If HeatNum <= wwNumHeats(s) Then
+                    Dim x As Integer = ColX(s - FirstS + 1)
+                    Dim y As Integer = CurPdfY
+                    Pdf_Gfx(PageNum).DrawString(ValPrtTxt(lbl_Heat(s, HeatNum).Text), HeatFont, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                    y = y + HeatFontHeight + 5
+                    For Line As Integer = 1 To wwNumUsedTextBoxLines(s, HeatNum)
+                        Dim Name As String = If(FormType = "AP", AP(s, HeatNum, Line), AR(s, HeatNum, Line))
+                        Pdf_Gfx(PageNum).DrawString(CStr(Line) & ". " & ValPrtTxt(Name), TextFont, PdfSharp.Drawing.XBrushes.Black, x, y, PdfSharp.Drawing.XStringFormats.TopLeft)
+                        y = y + TextFontHeight + 2
+                    Next
+                End If
+            Next
+            CurPdfY = CurPdfY + HeatFontHeight + 5 + RowLines * (TextFontHeight + 2) + 20
+        Next
+
+        If PageNum = 0 Then Exit Sub
+
+        ' Headers and footers are written once all pages exist, so each footer knows the page count.
+        For p As Integer = 1 To PageNum
+            Call WritePaperHeader5(Pdf_Gfx(p), WhichPage, True, True)
+            Call WritePaperFooter2(Pdf_Gfx(p), p, PageNum, Pdf_Width, Pdf_Height)
+        Next
+
+        Call SavePdfDocument(PdfDoc, WhichPage, False)
+
+    End Sub
+
+    ''' <summary>
+    ''' Builds the hidden form-ID label text: the form number padded on the left to two digits
+    ''' with the character s, followed by the form type, e.g. (12, "0", "AP") gives "12AP" and
+    ''' (3, "0", "TPI") gives "03TPI", the pattern of the other forms' IDs.
+    ''' </summary>
+    Private Function LitFormAndDesc(ByVal formNum As Integer, ByVal s As String, ByVal formType As String) As String
+        Return CStr(formNum).PadLeft(2, CChar(s)) & formType
+    End Function
+
+    Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        ' Releases the MDI slot (12 or 13) recorded in FormNum at load.
+        Call M4x.SetThisFormToNothing(FormNum)
+    End Sub
+
+    Private Sub lbl_CompName_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lbl_CompName.Click
+        ' Test-mode aid that shows the sizes the text box grid was built with.
+        If tpAutoTest Then MsgBox("MaxNumHeats = " & MaxNumHeats & ", wwNumCreatedTextBoxLines = " & wwNumCreatedTextBoxLines)
+    End Sub
+
+    Private Sub lbl_CompPlaceDate_Click(ByVal sender As Object, ByVal e As EventArgs) Handles lbl_CompPlaceDate.Click
+        ' Test-mode aid that shows this form's entry in spFormPanelsResetCounter.
+        If tpAutoTest Then MsgBox(spFormPanelsResetCounter(FormNum))
+    End Sub
+
+    Private Sub pnl_FormData_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pnl_FormData.MouseWheel
+        ' Scrolling down while the data panel is low raises it (as a click on the data panel does);
+        ' scrolling up at the top of the list lowers it again (as a click on the header does).
+        ' Otherwise the wheel only scrolls the list.
+        If MovePanel.InProgress Then Exit Sub
+        If e.Delta < 0 AndAlso pnl_FormData.Location.Y >= pnl_FormCtrl.Location.Y Then
+            MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveUp")
+        ElseIf e.Delta > 0 AndAlso pnl_FormData.VerticalScroll.Value = 0 AndAlso pnl_FormData.Location.Y <= pnl_FormCtrl.Location.Y Then
+            MovePanel.RePositionDataPanel(tmr_MoveDataPanelUp, tmr_MoveDataPanelDown, pnl_FormCtrl, pnl_FormData, ControlTextHeight(lbl_CompName), "MoveDown")
+        End If
+    End Sub
+
 End Class

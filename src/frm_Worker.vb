@@ -40,6 +40,8 @@ Partial Public Class frm_Worker
 #Region "Set when creating the form"
     Private FormNum As Integer
     Private FormType As String
+    Private Const FormTypeArenaParty As String = "AP"   'FormType of form 12, Arena Party
+    Private Const FormTypeAssRef As String = "AR"       'FormType of form 13, Assistant Referees
 
     Private FirstTime As Boolean = False        'Flag when the form is launched.
     Private TypeMsg As Boolean = False

@@ -1,0 +1,3 @@
+Partial Class frm_MsgBox
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Partial Class frm_OSSswitches
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Partial Class frm_Pres
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Partial Class frm_TPI_RW
+    Inherits System.Windows.Forms.Form
+End Class

@@ -1,0 +1,3 @@
+Public Class frm_TPI_RW
+
+End Class

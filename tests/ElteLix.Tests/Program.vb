@@ -1,0 +1,80 @@
+Imports System.Threading
+Imports System.Windows.Forms
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs the program's main window on one UI thread for all tests, as the program itself does,
+''' and answers the modal dialogs that the tested jobs open.
+''' </summary>
+Public NotInheritable Class Program
+    Private Shared _thread As Thread
+    Private Shared _invoker As Control
+    Private Shared ReadOnly _answers As New Queue(Of Action(Of Form))
+    Private Shared ReadOnly _seen As New HashSet(Of Form)
+    Public Shared ReadOnly Messages As New List(Of String)
+    Public Shared MainForm As frm_Start
+
+    Public Shared ReadOnly AppData As String = "/usr/share/SyveVel/"
+
+    ''' <summary>Installs the shipped start-up data (leaving existing files alone) and starts the main window once.</summary>
+    Public Shared Sub Start()
+        If _thread IsNot Nothing Then Return
+        Dim shipped = Path.Combine(Path.GetDirectoryName(GetType(frm_Start).Assembly.Location), "AppData")
+        For Each f In Directory.GetFiles(shipped, "*", SearchOption.AllDirectories)
+            Dim target = AppData & f.Substring(shipped.Length + 1)
+            Directory.CreateDirectory(Path.GetDirectoryName(target))
+            If Not File.Exists(target) Then File.Copy(f, target)
+        Next
+        Dim ready As New ManualResetEvent(False)
+        _thread = New Thread(Sub()
+                                 _invoker = New Control()
+                                 _invoker.CreateControl()
+                                 Dim timer As New System.Windows.Forms.Timer With {.Interval = 100}
+                                 AddHandler timer.Tick, AddressOf AnswerDialogs
+                                 timer.Start()
+                                 MainForm = New frm_Start()
+                                 MainForm.Show()
+                                 ready.Set()
+                                 Application.Run()
+                             End Sub)
+        _thread.SetApartmentState(ApartmentState.STA)
+        _thread.IsBackground = True
+        _thread.Start()
+        ready.WaitOne()
+    End Sub
+
+    ''' <summary>Runs a step of a job on the UI thread and waits for it.</summary>
+    Public Shared Sub Run(work As Action)
+        Start()
+        Dim failure As Exception = Nothing
+        _invoker.Invoke(Sub()
+                            Try
+                                work()
+                            Catch ex As Exception
+                                failure = ex
+                            End Try
+                        End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>The next modal dialog that opens is given to this action; dialogs with no answer queued are closed.</summary>
+    Public Shared Sub Answer(action As Action(Of Form))
+        SyncLock _answers
+            _answers.Enqueue(action)
+        End SyncLock
+    End Sub
+
+    Private Shared Sub AnswerDialogs(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Modal OrElse _seen.Contains(f) Then Continue For
+            _seen.Add(f)
+            Messages.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+            Dim action As Action(Of Form) = Nothing
+            SyncLock _answers
+                If _answers.Count > 0 Then action = _answers.Dequeue()
+            End SyncLock
+            If action IsNot Nothing Then action(f) Else f.Close()
+        Next
+    End Sub
+End Class
