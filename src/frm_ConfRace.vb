@@ -28,6 +28,11 @@ Public Class frm_ConfRace
         ApplyButtonStyle(btn_Delete)
         ApplyButtonStyle(btn_SaveClose)
         ApplyButtonStyle(btn_CancelClose)
+        btn_SaveClose.Font = New Font("Microsoft Sans Serif", 14, FontStyle.Bold Or FontStyle.Italic)
+        btn_CancelClose.Font = btn_SaveClose.Font
+        btn_Add.Font = New Font("Microsoft Sans Serif", 12, FontStyle.Bold Or FontStyle.Italic)
+        btn_Rename.Font = btn_Add.Font
+        btn_Delete.Font = btn_Add.Font
         rtbox_Info.BackColor = Me.BackColor
         rtbox_Info.BorderStyle = BorderStyle.None
 

@@ -44,7 +44,7 @@ Partial Public Class frm_OSS
     Dim btn_CloseRace_ExecuteCode() As Boolean
     Dim tbox_PP_ExecuteCode() As Boolean
 
-    Dim tmr_MoveDataPanelUp, tmr_MoveDataPanelDown As Timer
+    Dim tmr_MoveDataPanelUp As New Timer, tmr_MoveDataPanelDown As New Timer
     '-------------Form Load Info-------------
     Private Sub frm_OSS_Load(sender As System.Object, e As System.EventArgs)
 

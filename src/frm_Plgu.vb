@@ -35,13 +35,13 @@ Public Class frm_Plgu
             lbl.AutoSize = True
             lbl.Font = New Font("Arial", 12, FontStyle.Bold Or FontStyle.Italic)
             lbl.Text = Captions(i)
-            lbl.Location = New Point(25, 213 + 45 * i)
+            lbl.Location = New Point(25, rtbox_Info.Bottom + 23 + 45 * i)
             Me.Controls.Add(lbl)
 
             tbox_Text(i) = New TextBox
             tbox_Text(i).Font = New Font("Arial", 12, FontStyle.Bold)
             tbox_Text(i).Width = 400
-            tbox_Text(i).Location = New Point(250, 210 + 45 * i)
+            tbox_Text(i).Location = New Point(250, rtbox_Info.Bottom + 20 + 45 * i)
             Me.Controls.Add(tbox_Text(i))
         Next
 

@@ -150,7 +150,7 @@ Public Class frm_PreDefCols
                 AddHandler Me.tbox_ShortCode(i).MouseMove, AddressOf Handler_SetMouse
             End If
 
-            ypos = ypos + 50
+            ypos = ypos + 40
 
         Next
 

@@ -89,18 +89,7 @@ Partial Public Class frm_Race
             Or frm_SaveConfirm_Time1_2Loaded _
             Or frm_SaveConfirm_Odds3ALoaded _
             Or frm_SaveConfirm6Loaded Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                      , frm_SaveConfirm2Loaded _
-                                                      , frm_SaveConfirm1bLoaded _
-                                                      , frm_SaveConfirm1cLoaded _
-                                                      , OLSSs_provisionalLoaded _
-                                                      , frm_SaveConfirm4Loaded _
-                                                      , frm_SaveConfirm5Loaded _
-                                                      , frm_SaveConfirm3aLoaded _
-                                                      , frm_SaveConfirm_Time1_2Loaded _
-                                                      , frm_SaveConfirm_Odds3ALoaded _
-                                                      , frm_SaveConfirm6Loaded _
-                                                      , InputErrorNotes)
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                 ' Any result other than Cancel counts as confirmation in every step below.
                 UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                 ' A form shown with ShowDialog is not disposed when it closes, so it is disposed
@@ -237,18 +226,7 @@ Partial Public Class frm_Race
             Or frm_SaveConfirm_Time1_2Loaded _
             Or frm_SaveConfirm_Odds3ALoaded _
             Or frm_SaveConfirm6Loaded Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                      , frm_SaveConfirm2Loaded _
-                                                      , frm_SaveConfirm1bLoaded _
-                                                      , frm_SaveConfirm1cLoaded _
-                                                      , OLSSs_provisionalLoaded _
-                                                      , frm_SaveConfirm4Loaded _
-                                                      , frm_SaveConfirm5Loaded _
-                                                      , frm_SaveConfirm3aLoaded _
-                                                      , frm_SaveConfirm_Time1_2Loaded _
-                                                      , frm_SaveConfirm_Odds3ALoaded _
-                                                      , frm_SaveConfirm6Loaded _
-                                                      , InputErrorNotes)
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                 UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -446,18 +424,7 @@ Partial Public Class frm_Race
             Or frm_SaveConfirm_Time1_2Loaded _
             Or frm_SaveConfirm_Odds3ALoaded _
             Or frm_SaveConfirm6Loaded Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                      , frm_SaveConfirm2Loaded _
-                                                      , frm_SaveConfirm1bLoaded _
-                                                      , frm_SaveConfirm1cLoaded _
-                                                      , OLSSs_provisionalLoaded _
-                                                      , frm_SaveConfirm4Loaded _
-                                                      , frm_SaveConfirm5Loaded _
-                                                      , frm_SaveConfirm3aLoaded _
-                                                      , frm_SaveConfirm_Time1_2Loaded _
-                                                      , frm_SaveConfirm_Odds3ALoaded _
-                                                      , frm_SaveConfirm6Loaded _
-                                                      , InputErrorNotes)
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                 UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
 
@@ -660,18 +627,7 @@ Partial Public Class frm_Race
                 Or frm_SaveConfirm_Time1_2Loaded _
                 Or frm_SaveConfirm_Odds3ALoaded _
                 Or frm_SaveConfirm6Loaded Then
-                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                          , frm_SaveConfirm2Loaded _
-                                                          , frm_SaveConfirm1bLoaded _
-                                                          , frm_SaveConfirm1cLoaded _
-                                                          , OLSSs_provisionalLoaded _
-                                                          , frm_SaveConfirm4Loaded _
-                                                          , frm_SaveConfirm5Loaded _
-                                                          , frm_SaveConfirm3aLoaded _
-                                                          , frm_SaveConfirm_Time1_2Loaded _
-                                                          , frm_SaveConfirm_Odds3ALoaded _
-                                                          , frm_SaveConfirm6Loaded _
-                                                          , InputErrorNotes)
+                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                     UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                     frm_SaveConfirm.Dispose()
 
@@ -873,18 +829,7 @@ Partial Public Class frm_Race
                 Or frm_SaveConfirm_Time1_2Loaded _
                 Or frm_SaveConfirm_Odds3ALoaded _
                 Or frm_SaveConfirm6Loaded Then
-                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                          , frm_SaveConfirm2Loaded _
-                                                          , frm_SaveConfirm1bLoaded _
-                                                          , frm_SaveConfirm1cLoaded _
-                                                          , OLSSs_provisionalLoaded _
-                                                          , frm_SaveConfirm4Loaded _
-                                                          , frm_SaveConfirm5Loaded _
-                                                          , frm_SaveConfirm3aLoaded _
-                                                          , frm_SaveConfirm_Time1_2Loaded _
-                                                          , frm_SaveConfirm_Odds3ALoaded _
-                                                          , frm_SaveConfirm6Loaded _
-                                                          , InputErrorNotes)
+                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                     UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                     frm_SaveConfirm.Dispose()
                 End If
@@ -1024,18 +969,7 @@ Partial Public Class frm_Race
                 Or frm_SaveConfirm_Time1_2Loaded _
                 Or frm_SaveConfirm_Odds3ALoaded _
                 Or frm_SaveConfirm6Loaded Then
-                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                          , frm_SaveConfirm2Loaded _
-                                                          , frm_SaveConfirm1bLoaded _
-                                                          , frm_SaveConfirm1cLoaded _
-                                                          , OLSSs_provisionalLoaded _
-                                                          , frm_SaveConfirm4Loaded _
-                                                          , frm_SaveConfirm5Loaded _
-                                                          , frm_SaveConfirm3aLoaded _
-                                                          , frm_SaveConfirm_Time1_2Loaded _
-                                                          , frm_SaveConfirm_Odds3ALoaded _
-                                                          , frm_SaveConfirm6Loaded _
-                                                          , InputErrorNotes)
+                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                     UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                     frm_SaveConfirm.Dispose()
                 End If
@@ -1232,18 +1166,7 @@ Partial Public Class frm_Race
                 Or frm_SaveConfirm_Time1_2Loaded _
                 Or frm_SaveConfirm_Odds3ALoaded _
                 Or frm_SaveConfirm6Loaded Then
-                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, frm_SaveConfirm1aLoaded _
-                                                          , frm_SaveConfirm2Loaded _
-                                                          , frm_SaveConfirm1bLoaded _
-                                                          , frm_SaveConfirm1cLoaded _
-                                                          , OLSSs_provisionalLoaded _
-                                                          , frm_SaveConfirm4Loaded _
-                                                          , frm_SaveConfirm5Loaded _
-                                                          , frm_SaveConfirm3aLoaded _
-                                                          , frm_SaveConfirm_Time1_2Loaded _
-                                                          , frm_SaveConfirm_Odds3ALoaded _
-                                                          , frm_SaveConfirm6Loaded _
-                                                          , InputErrorNotes)
+                    Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, False, False, False, False, frm_SaveConfirm3aLoaded, InputErrorNotes)
                     UserConfirmsChanges = frm_SaveConfirm.ShowDialog()
                     frm_SaveConfirm.Dispose()
                 End If

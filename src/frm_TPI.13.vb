@@ -434,11 +434,11 @@ Partial Public Class frm_TPI
         And SaveRequired Then
             ' ReleaseOpenForms1 runs for Yes or OK and ReleaseOpenForms2 only for OK, and both run
             ' only when SaveRequired is True.
-            ReleaseOpenForms1(Me.Name)
+            ReleaseOpenForms1(Me.Name, 1, False, False, False, False, True, False, False, False)
         End If
         If response = DialogResult.OK _
         And SaveRequired Then
-            ReleaseOpenForms2(Me.Name)
+            ReleaseOpenForms2(Me.Name, 1, False, False, False, False, True, False, False, False)
         End If
         If response = DialogResult.Yes Then
             'Process RunSave in Miniform leave as is to escape current process

@@ -131,7 +131,7 @@ Partial Public Class frm_TPI
                 Or lcUpdateRequired_Rep1 Or lcUpdateRequired_Rep1all Or lcUpdateRequired_Xcel0 Or lcUpdateRequired_Xcel1 _
                 Or lcUpdateRequired_Tmg Or lcUpdateRequired_OA Or lcUpdateRequired_IL Or lcUpdateRequired_ER Or lcUpdateRequired_Anet Or lcUpdateRequired_SI Then
 
-                Dim MyForm As New frm_SaveConfirm1a(Me.Name, lcUpdateRequired_Prev1, lcUpdateRequired_Prev2, lcUpdateRequired_Prev3, lcUpdateRequired_Res1, lcUpdateRequired_Res2, lcUpdateRequired_Res3, lcUpdateRequired_Res4, lcUpdateRequired_Rep1, lcUpdateRequired_Rep1all, lcUpdateRequired_Xcel0, lcUpdateRequired_Xcel1, lcUpdateRequired_Tmg, lcUpdateRequired_OA, lcUpdateRequired_IL, lcUpdateRequired_ER, lcUpdateRequired_SI, lcTmpPrevForm)
+                Dim MyForm As New frm_SaveConfirm1a(Me.Name, False, False, lcUpdateRequired_Res2, False, lcUpdateRequired_Rep1, lcTmpPrevForm)
 
                 ' A Cancel from this dialog also abandons the rename, because the name has not
                 ' been changed yet.
@@ -154,8 +154,8 @@ Partial Public Class frm_TPI
         ' Release Previous Open Forms - if needed
         ' -------------------------------
         If MyReturnCode <> DialogResult.Cancel Then
-            Call ResizeCode.ReleaseOpenForms1(Me.Name, 1, lcUpdateRequired_Prev1, lcUpdateRequired_Prev2, lcUpdateRequired_Prev3, lcUpdateRequired_Res1, lcUpdateRequired_Res2, lcUpdateRequired_Res3, lcUpdateRequired_Res4)
-            Call ResizeCode.ReleaseOpenForms2(Me.Name, 1, lcUpdateRequired_Rep1, lcUpdateRequired_Rep1all, lcUpdateRequired_Xcel0, lcUpdateRequired_Xcel1, lcUpdateRequired_Tmg, lcUpdateRequired_OA, lcUpdateRequired_IL, lcUpdateRequired_ER, lcUpdateRequired_Anet, lcUpdateRequired_SI)
+            Call ResizeCode.ReleaseOpenForms1(Me.Name, 1, False, False, lcUpdateRequired_Res2, False, lcUpdateRequired_Rep1, False, False, lcUpdateRequired_SI)
+            Call ResizeCode.ReleaseOpenForms2(Me.Name, 1, False, False, lcUpdateRequired_Res2, False, lcUpdateRequired_Rep1, False, False, lcUpdateRequired_SI)
         End If
 
         ' --------------------------------

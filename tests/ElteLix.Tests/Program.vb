@@ -17,15 +17,20 @@ Public NotInheritable Class Program
 
     Public Shared ReadOnly AppData As String = "/usr/share/SyveVel/"
 
-    ''' <summary>Installs the shipped start-up data (leaving existing files alone) and starts the main window once.</summary>
-    Public Shared Sub Start()
-        If _thread IsNot Nothing Then Return
-        Dim shipped = Path.Combine(Path.GetDirectoryName(GetType(frm_Start).Assembly.Location), "AppData")
+    ''' <summary>Installs the shipped start-up data where the program reads it, leaving existing files alone.</summary>
+    Public Shared Sub Install()
+        Dim shipped = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
         For Each f In Directory.GetFiles(shipped, "*", SearchOption.AllDirectories)
             Dim target = AppData & f.Substring(shipped.Length + 1)
             Directory.CreateDirectory(Path.GetDirectoryName(target))
             If Not File.Exists(target) Then File.Copy(f, target)
         Next
+    End Sub
+
+    ''' <summary>Starts the main window once, on the UI thread.</summary>
+    Public Shared Sub Start()
+        If _thread IsNot Nothing Then Return
+        Install()
         Dim ready As New ManualResetEvent(False)
         _thread = New Thread(Sub()
                                  _invoker = New Control()
@@ -42,6 +47,8 @@ Public NotInheritable Class Program
         _thread.IsBackground = True
         _thread.Start()
         ready.WaitOne()
+        ' The test host's folder holds no SyveVel.ini, so start-up has just said so; that box is not a job's.
+        Messages.Clear()
     End Sub
 
     ''' <summary>Runs a step of a job on the UI thread and waits for it.</summary>
@@ -69,7 +76,8 @@ Public NotInheritable Class Program
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse _seen.Contains(f) Then Continue For
             _seen.Add(f)
-            Messages.Add(f.Text & ": " & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+            Dim boxText = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            Messages.Add(f.Text & ": " & If(boxText IsNot Nothing, CStr(boxText.GetValue(f)) & " ", "") & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
             Dim action As Action(Of Form) = Nothing
             SyncLock _answers
                 If _answers.Count > 0 Then action = _answers.Dequeue()

@@ -1,0 +1,41 @@
+Imports System.Diagnostics
+
+Public Class StartTests
+    Private Shared Function Windows() As String
+        Dim psi As New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+
+    Private Shared Function Count(text As String, part As String) As Integer
+        Return (text.Length - text.Replace(part, "").Length) \ part.Length
+    End Function
+
+    <Fact>
+    Public Sub ProgramStartsWithItsMainWindowAndNoErrorBox()
+        Program.Install()
+        Const title = "Professional Software for Mounted Games"
+        Dim before = Windows()
+        Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ElteLix.exe")
+        Using p = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
+            Try
+                Dim shown = ""
+                For i = 1 To 60
+                    Threading.Thread.Sleep(500)
+                    shown = Windows()
+                    If Count(shown, title) > Count(before, title) Then Exit For
+                Next
+                Threading.Thread.Sleep(2000)
+                shown = Windows()
+                Assert.False(p.HasExited)
+                Assert.Equal(Count(before, title) + 1, Count(shown, title))
+                Assert.Equal(Count(before, """ElteLix"""), Count(shown, """ElteLix"""))
+            Finally
+                If Not p.HasExited Then p.Kill()
+            End Try
+        End Using
+    End Sub
+End Class
