@@ -170,7 +170,7 @@ Partial Public Class frm_Label
     ''' the panel clicks. SuppressKeyPress is set only when a slide actually starts. Otherwise, and
     ''' during a running slide, the key still reaches the focused control.
     ''' </summary>
-    Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub Me_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If (MovePanel.InProgress = True) Then
             Exit Sub
         End If
@@ -192,7 +192,7 @@ Partial Public Class frm_Label
     End Sub
 
 
-    Private Sub frm_Label_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frm_Label_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
 
     End Sub
 

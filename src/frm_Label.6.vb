@@ -213,7 +213,7 @@ Partial Public Class frm_Label
 
     End Sub
 
-    Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
+    Private Sub frm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Call SetThisFormToNothing(11)
     End Sub
 

@@ -26,7 +26,7 @@ Partial Public Class frm_Label
     ''' message with 0 stops the MDI client from repainting until Shown sends the matching message
     ''' at the end.
     ''' </summary>
-    Private Sub frm_Label_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frm_Label_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
         '----------------------------------------------------------------
         '--- Hide the (F7) List of Groups
         '----------------------------------------------------------------
@@ -68,7 +68,7 @@ Partial Public Class frm_Label
     ''' are prepared, then the saved choices are restored. Only after that is the window maximised
     ''' and redraw turned back on.
     ''' </summary>
-    Private Sub frm_Label_Shown(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frm_Label_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
 
         '----------------------------------------------------------------
         '--- 2) Configure the Control Buttons
@@ -329,7 +329,7 @@ Partial Public Class frm_Label
 
     End Sub
 
-    Private Sub frm_Label_Activated(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frm_Label_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         ' Whenever this form comes to the front, it records itself as form 11.
         sp_ActiveFormNum = 11
 
