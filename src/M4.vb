@@ -3463,6 +3463,20 @@ AA:
 
     End Sub
 
+    ''' <summary>
+    ''' Opens a document or a link (http, mailto) with the desktop's handler, as Process.Start does on
+    ''' Windows. Mono's Process.Start starts programs only (its xdg-open fallback returns early), so an
+    ''' existing file or a link it refuses goes to explorer.exe, which on Linux is the stand-in
+    ''' stubs/explorer.exe on the start command's PATH. A missing file still throws.
+    ''' </summary>
+    Public Sub ShellOpen(ByVal target As String)
+        Try
+            Process.Start(target)
+        Catch ex As System.ComponentModel.Win32Exception When File.Exists(target) OrElse Not Path.IsPathRooted(target)
+            Process.Start("explorer.exe", """" & target & """")
+        End Try
+    End Sub
+
     Public Function gpInputBox(ByVal gpMessage As String, ByVal gpCaption As String, ByVal gpConfirmativeResponce As String) As String
         If String.IsNullOrEmpty(gpMessage) Then
             If tpAutoTest = True Then

@@ -540,7 +540,7 @@ Public Class frm_CrashDialogue
 
     Private Sub LinkLabel1_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lbl_Info6.LinkClicked
         ' Opens the default mail client with a mailto link.
-        System.Diagnostics.Process.Start("mailto:support@helpdesk.example")
+        ShellOpen("mailto:support@helpdesk.example")
     End Sub
 
 End Class

@@ -44,7 +44,7 @@ Public Class frm_Dlg01
     Private Sub llbl_ViewNewVersionInfo_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles llbl_ViewNewVersionInfo.LinkClicked
         Me.llbl_ViewNewVersionInfo.LinkVisited = True
         ' Starting a URL opens it with the shell's default handler, normally the browser.
-        System.Diagnostics.Process.Start("http://www.updates.example/download")
+        ShellOpen("http://www.updates.example/download")
     End Sub
 
     ''' <summary>

@@ -217,9 +217,9 @@ Handles tsmi_EquLayoutIntInd.Click
                                            System.EventArgs) Handles tsmi_UserDocWord.Click
         Try
             ' spDocFolder is joined to the file name with no separator, so it must end in a
-            ' backslash. Process.Start opens the file with its associated program. A missing file
+            ' backslash. ShellOpen opens the file with its associated program. A missing file
             ' or a missing association both land in the Catch and show the same message.
-            Process.Start(spDocFolder & "Documentation.doc")
+            ShellOpen(spDocFolder & "Documentation.doc")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -227,7 +227,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub InstallationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As _
                                             System.EventArgs) Handles InstallationToolStripMenuItem.Click
         Try
-            Process.Start(spDocFolder & "Installation.doc")
+            ShellOpen(spDocFolder & "Installation.doc")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -244,7 +244,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub NETFrameworkToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As _
                                             System.EventArgs) Handles NETFrameworkToolStripMenuItem.Click
         Try
-            Process.Start(spDocFolder & "Installing dotNet Framework.doc")
+            ShellOpen(spDocFolder & "Installing dotNet Framework.doc")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -261,7 +261,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub tsmi_UserDocPDF_Click(ByVal sender As System.Object, ByVal e As _
                                             System.EventArgs) Handles tsmi_UserDocPDF.Click
         Try
-            Process.Start(spDocFolder & "Documentation.pdf")
+            ShellOpen(spDocFolder & "Documentation.pdf")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -269,7 +269,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub tsmi_InstalPDF_Click(ByVal sender As System.Object, ByVal e As _
                                            System.EventArgs) Handles tsmi_InstalPDF.Click
         Try
-            Process.Start(spDocFolder & "Installation.pdf")
+            ShellOpen(spDocFolder & "Installation.pdf")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -285,7 +285,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub tsmi_FrameworkPDF_Click(ByVal sender As System.Object, ByVal e As _
                                             System.EventArgs) Handles tsmi_FrameworkPDF.Click
         Try
-            Process.Start(spDocFolder & "Installing dotNet Framework.pdf")
+            ShellOpen(spDocFolder & "Installing dotNet Framework.pdf")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -301,7 +301,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub ViewPresentationPDFToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As _
                                            System.EventArgs) Handles ViewPresentationPDFToolStripMenuItem.Click
         Try
-            Process.Start(spDocFolder & "Presentation.pdf")
+            ShellOpen(spDocFolder & "Presentation.pdf")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
@@ -309,7 +309,7 @@ Handles tsmi_EquLayoutIntInd.Click
     Private Sub tsmi_README_Click(ByVal sender As System.Object, ByVal e As _
                                          System.EventArgs) Handles tsmi_README.Click
         Try
-            Process.Start(spDocFolder & "READ ME.rtf")
+            ShellOpen(spDocFolder & "READ ME.rtf")
         Catch ex As Exception
             MessageBox.Show("The document you intended to read was not found.", "Document not found", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try

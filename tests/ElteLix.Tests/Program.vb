@@ -17,13 +17,13 @@ Public NotInheritable Class Program
 
     Public Shared ReadOnly AppData As String = "/usr/share/SyveVel/"
 
-    ''' <summary>Installs the shipped start-up data where the program reads it, leaving existing files alone.</summary>
+    ''' <summary>Installs the shipped start-up data where the program reads it, so that every run starts from it.</summary>
     Public Shared Sub Install()
         Dim shipped = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "AppData")
         For Each f In Directory.GetFiles(shipped, "*", SearchOption.AllDirectories)
             Dim target = AppData & f.Substring(shipped.Length + 1)
             Directory.CreateDirectory(Path.GetDirectoryName(target))
-            If Not File.Exists(target) Then File.Copy(f, target)
+            File.Copy(f, target, True)
         Next
     End Sub
 
