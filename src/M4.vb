@@ -1720,6 +1720,8 @@ AA:
         Dim CutAtPos As Integer     'Pos of Start of First Ext Character (i.e first color if exe. file is 12 characters
         Dim ContentStartPos, ContentEndPos As Integer
 
+        ' Under Mono, GetFiles joins the folder and the name with "/".
+        PathFile = PathFile.Replace("/", "\")
         If PathFile.IndexOf("\") < 0 Then
             CutAtPos = Len(PathFile)
         Else

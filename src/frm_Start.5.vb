@@ -478,8 +478,6 @@ Partial Public Class frm_Start
         '
         PrepareCompPostActions()
         '
-        Comp.ClearComp460x()
-        '
         OpenCompForm(False)
     End Sub
 
