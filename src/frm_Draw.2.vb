@@ -24,9 +24,9 @@ Partial Public Class frm_Draw
     Dim LetteHeat() As Boolean
 
     'Key = SessionNo, Value = SessionLabel
-    Dim lbl2_Session As Dictionary(Of String, Label)
+    Dim lbl2_Session As New Dictionary(Of String, Label)
     'Key = SessionNo.HeatNo, Value = HeatLabel
-    Dim lbl2_Heat As Dictionary(Of String, Label)
+    Dim lbl2_Heat As New Dictionary(Of String, Label)
 
     '
     ' One DrawNumber control (for each of seeding, draw1, draw2, etc) for each HeatNo in 1 to Max and LineNo in 1 to Max-per-heat within draw. 
@@ -43,7 +43,7 @@ Partial Public Class frm_Draw
     '   Choose: Another tpi button is selected
     '   Done:   Swap the numbers in the Draw Number control for tpi and tpj
     '
-    Dim btn2_MoveTPI As Dictionary(Of String, Button)
+    Dim btn2_MoveTPI As New Dictionary(Of String, Button)
 
     ' One move Heat button for each set of draw-numbers in a heat
     '
@@ -53,7 +53,7 @@ Partial Public Class frm_Draw
     '   Done:   Move all draw Numbers in the old heat to the new heat
     '   Cancel: Return everything to original state
     '
-    Dim btn2_MoveHeat As Dictionary(Of String, Button)
+    Dim btn2_MoveHeat As New Dictionary(Of String, Button)
     Dim NumCreatedHeats As Integer ' Number of heats for which line controls have been created
     Dim NumCreatedLines() As Integer ' Number of lines for which line controls have been created
 

@@ -39,8 +39,8 @@ Partial Public Class frm_Draw
 
     Private PartisipantName() As String
 
-    Private tbox2_DrawNumber As Dictionary(Of String, TextBox)
-    Private tbox2_DrawName As Dictionary(Of String, TextBox)
+    Private tbox2_DrawNumber As New Dictionary(Of String, TextBox)
+    Private tbox2_DrawName As New Dictionary(Of String, TextBox)
 
     Private btn_AHK1 As Button
     Private btn_AHK2 As Button
@@ -54,8 +54,8 @@ Partial Public Class frm_Draw
 
     Private lcIMGADrawPartsDone As Integer
 
-    Private tmr_MoveDataPanelUp As Timer
-    Private tmr_MoveDataPanelDown As Timer
+    Private tmr_MoveDataPanelUp As New Timer
+    Private tmr_MoveDataPanelDown As New Timer
 
 
     Private Sub frm_Draw_Load(ByVal sender As Object, ByVal e As System.EventArgs)

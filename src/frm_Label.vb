@@ -16,8 +16,8 @@ Partial Public Class frm_Label
     Private SupressStdHeadingRbtn As Boolean
     Private SupressCanceledHeadingRbtnPressed As Boolean
 #Region " Form Object Declarations "
-    Private tmr_MoveDataPanelUp As System.Windows.Forms.Timer
-    Private tmr_MoveDataPanelDown As System.Windows.Forms.Timer
+    Private tmr_MoveDataPanelUp As New System.Windows.Forms.Timer
+    Private tmr_MoveDataPanelDown As New System.Windows.Forms.Timer
 
 #End Region 'Form Object Declarations
 

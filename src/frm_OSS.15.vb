@@ -20,13 +20,13 @@ Partial Public Class frm_OSS
 
     '----------------------------------------------------------------------------------
 
-    Dim X1 As Integer
-    Dim Y1 As Integer
-    Dim X2, X3, X5, X6 As Integer
-    Dim Y2, Y3, Y4, Y5 As Integer
-    Dim YCL As Integer
-    Dim Z1 As Integer
-    Dim Z3 As Integer
+    Dim X1 As Integer = 10
+    Dim Y1 As Integer = 10
+    Dim X2 As Integer = 10, X3 As Integer = 100, X5 As Integer = 22, X6 As Integer = 6
+    Dim Y2 As Integer = 30, Y3 As Integer = 40, Y4 As Integer = 40, Y5 As Integer = 25
+    Dim YCL As Integer = 120
+    Dim Z1 As Integer = 14
+    Dim Z3 As Integer = 10
 
     '----------------------------------------------------------------------------------
 

@@ -7,7 +7,7 @@ Partial Public Class frm_OSS
     Dim xVScrollPos As Integer
 
     Dim cbox_TBeF_ExecuteCode As Boolean
-    Dim X7, X8 As Integer
+    Dim X7 As Integer = 50, X8 As Integer = 5
 
 #Region "Global Sub Routines in GP470"
     ''' <summary>

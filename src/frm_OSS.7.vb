@@ -11,11 +11,11 @@ Partial Public Class frm_OSS
     '-------------- Allgemein wichtige Variablen
     Private CurrentlyDisplayedTB As Integer 'Die als Nbzt aktuell angezeigte TB für WB
 
-    Private ColorPanelOpen As Color
-    Private ColorPanelClosed As Color
-    Private ColorPanelStart As Color
-    Private ColorButtonPanelViewed As Color
-    Private ColorButtonPanelNotViewed As Color
+    Private ColorPanelOpen As Color = Color.PaleGreen
+    Private ColorPanelClosed As Color = Color.LightSteelBlue
+    Private ColorPanelStart As Color = Color.LightGray
+    Private ColorButtonPanelViewed As Color = Color.Yellow
+    Private ColorButtonPanelNotViewed As Color = Color.Gainsboro
 
 
     '---------------- TieBreak Variablen

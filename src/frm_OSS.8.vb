@@ -17,21 +17,21 @@ Imports ElteLix.Comp
 Partial Public Class frm_OSS
     Inherits System.Windows.Forms.Form
 
-    Private ColorInputBoxOpen As Color
-    Private ColorInputBoxClosed As Color
-    Private ColorInputBoxStart As Color
-    Private ColorSumBoxStart As Color
-    Private ColorSumBoxOpen As Color
-    Private ColorSumBoxClosed As Color
+    Private ColorInputBoxOpen As Color = Color.White
+    Private ColorInputBoxClosed As Color = Color.Gainsboro
+    Private ColorInputBoxStart As Color = Color.WhiteSmoke
+    Private ColorSumBoxStart As Color = Color.LightGray
+    Private ColorSumBoxOpen As Color = Color.LightYellow
+    Private ColorSumBoxClosed As Color = Color.Silver
     Private RacePointsEntered As Boolean
     Private pnl_PaintS As Int32
     Private pnl_PaintH As Int32
     Private pnl_PaintInc As Int32
-    Private X4 As Int32
+    Private X4 As Int32 = 10
     Private RaceNamesX As Integer
-    Private RaceNamesIndentX As Int32
+    Private RaceNamesIndentX As Int32 = 5
     Private RaceNamesY As Integer
-    Private RaceNamesIndentY As Int32
+    Private RaceNamesIndentY As Int32 = 20
 
 
     Private Sub pnl_OSS_Paint(ByVal sender As System.Object, ByVal e As PaintEventArgs) Handles pnl_FormDataInfo.Paint

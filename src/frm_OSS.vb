@@ -24,8 +24,8 @@ Partial Public Class frm_OSS
     Dim SesPreResPoints(,) As Double
 
     'TB1 && TB2
-    Dim TB_Exists() As Boolean 'Both TB
-    Dim TB_Status() As M14.TBStatus
+    Dim TB_Exists(2) As Boolean 'Both TB
+    Dim TB_Status(2) As M14.TBStatus
 
     Dim TB_NumGroups() As Integer  'With number of groups after processed
     Dim TB_NumTPIinGroups(,) As Integer
@@ -147,6 +147,8 @@ Partial Public Class frm_OSS
                 End If
             Next
         Next
+        PreparedOSSRaces = MaxUsedRaces
+        PreparedOSSLines = MaxUsedLines
 
         ' MaxUsedHeats covers semi-finals and finals too, so CFtoFinals is set only when no
         ' session of any kind has more than one heat.
