@@ -594,13 +594,13 @@ Partial Public Class frm_TPI
                         ' matching file keeps whatever flag it already had, even after a Yes.
                         For Each F As String In FlagDirectory
                             ' Matching ignores case and the file extension, and the team name has
-                            ' its spaces turned into hyphens first. For example, team "New
-                            ' Zealand" matches "new-zealand.png" or "New-Zealand.gif". The first
+                            ' its spaces turned into underscores first, as the flag files are named.
+                            ' For example, team "New Zealand" matches "New_Zealand.png". The first
                             ' match in GetFiles order wins.
-                            If Path.GetFileNameWithoutExtension(F).ToLower = Replace(TeamName, " ", "-").ToLower Then
-                                ' Stores the file name as it appears in the folder, hyphens and
-                                ' case included, such as "New-Zealand", and not the team name.
-                                Comp.Nationality(u2, 1) = Path.GetFileNameWithoutExtension(F)
+                            If Path.GetFileNameWithoutExtension(F).ToLower = Replace(TeamName, " ", "_").ToLower Then
+                                ' Stores the file name as it appears in the folder, case included,
+                                ' with underscores turned into spaces, as the manual route does.
+                                Comp.Nationality(u2, 1) = Replace(Path.GetFileNameWithoutExtension(F), "_", " ")
                                 Exit For
                             End If
                         Next
@@ -833,8 +833,8 @@ Partial Public Class frm_TPI
                     Case "Ind"
 
                         ' Underscores in the chosen flag name become spaces before storing, so
-                        ' "United_Kingdom" is saved as "United Kingdom". This differs from the
-                        ' automatic route, which stores the hyphenated file name.
+                        ' "United_Kingdom" is saved as "United Kingdom", as the automatic route
+                        ' does.
                         Comp.Nationality(IntUnitId, 1) = Replace(Flag, "_", " ")
                         PopulateIndPairTeam(IntUnitId)
 

@@ -73,6 +73,8 @@ Public NotInheritable Class Program
     End Sub
 
     Private Shared Sub AnswerDialogs(sender As Object, e As EventArgs)
+        ' Mono reuses some dialog forms (file dialogs), so a hidden one may be answered again.
+        _seen.RemoveWhere(Function(x) Not x.Visible)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not f.Modal OrElse _seen.Contains(f) Then Continue For
             _seen.Add(f)
