@@ -12,6 +12,7 @@ Public NotInheritable Class Program
     Private Shared _invoker As Control
     Private Shared ReadOnly _answers As New Queue(Of Action(Of Form))
     Private Shared ReadOnly _seen As New HashSet(Of Form)
+    Private Shared _loaded As Boolean
     Public Shared ReadOnly Messages As New List(Of String)
     Public Shared MainForm As frm_Start
 
@@ -40,6 +41,7 @@ Public NotInheritable Class Program
                                  timer.Start()
                                  MainForm = New frm_Start()
                                  MainForm.Show()
+                                 _loaded = True
                                  ready.Set()
                                  Application.Run()
                              End Sub)
@@ -65,7 +67,11 @@ Public NotInheritable Class Program
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    ''' <summary>The next modal dialog that opens is given to this action; dialogs with no answer queued are closed.</summary>
+    ''' <summary>
+    ''' The next modal dialog that opens is given to this action; dialogs with no answer queued are closed.
+    ''' The action runs inside a timer tick, which Mono does not fire again until it returns: an action that
+    ''' opens another modal dialog must do so through f.BeginInvoke.
+    ''' </summary>
     Public Shared Sub Answer(action As Action(Of Form))
         SyncLock _answers
             _answers.Enqueue(action)
@@ -81,8 +87,9 @@ Public NotInheritable Class Program
             Dim boxText = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Messages.Add(f.Text & ": " & If(boxText IsNot Nothing, CStr(boxText.GetValue(f)) & " ", "") & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
             Dim action As Action(Of Form) = Nothing
+            ' Start-up's own boxes don't take the answers queued for a job.
             SyncLock _answers
-                If _answers.Count > 0 Then action = _answers.Dequeue()
+                If _loaded AndAlso _answers.Count > 0 Then action = _answers.Dequeue()
             End SyncLock
             If action IsNot Nothing Then action(f) Else f.Close()
         Next

@@ -2,7 +2,11 @@ Imports System.Diagnostics
 
 Public Class StartTests
     Private Shared Function Windows() As String
-        Dim psi As New ProcessStartInfo("xwininfo", "-root -tree") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Return Run("xwininfo", "-root -tree")
+    End Function
+
+    Private Shared Function Run(command As String, arguments As String) As String
+        Dim psi As New ProcessStartInfo(command, arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using p = Process.Start(psi)
             Dim text = p.StandardOutput.ReadToEnd()
             p.WaitForExit()
@@ -15,10 +19,13 @@ Public Class StartTests
     End Function
 
     <Fact>
-    Public Sub ProgramStartsWithItsMainWindowAndNoErrorBox()
+    Public Sub ProgramStartsWithItsMainWindowAndNoErrorBoxAndExitsFromTheFileMenu()
         Program.Install()
         Const title = "Professional Software for Mounted Games"
         Dim before = Windows()
+        Dim mainWindowsBefore = Run("xdotool", "search --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries)
+        Dim lucs = Program.AppData & "System/LUCs.dat"
+        File.Delete(lucs)
         Dim exe = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ElteLix.exe")
         Using p = Process.Start(New ProcessStartInfo("mono", """" & exe & """") With {.UseShellExecute = False})
             Try
@@ -33,6 +40,15 @@ Public Class StartTests
                 Assert.False(p.HasExited)
                 Assert.Equal(Count(before, title) + 1, Count(shown, title))
                 Assert.Equal(Count(before, """ElteLix"""), Count(shown, """ElteLix"""))
+
+                ' File (top left of the window), then the last item of its menu, Exit.
+                Dim window = Run("xdotool", "search --name """ & title & """").Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Except(mainWindowsBefore).Single()
+                Run("xdotool", "mousemove --window " & window & " 30 10 click 1")
+                Threading.Thread.Sleep(1000)
+                Run("xdotool", "key Up Return")
+                Assert.True(p.WaitForExit(20000))
+                Assert.Equal(0, p.ExitCode)
+                Assert.Equal("47", File.ReadAllLines(lucs)(0))
             Finally
                 If Not p.HasExited Then p.Kill()
             End Try
