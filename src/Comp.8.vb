@@ -244,7 +244,7 @@ Partial Public NotInheritable Class Comp
 
         If NumFinals = 0 Then
             ' With no finals, this returns True only when vOpenSession() returns 0.
-            If frm_OSS.vOpenSession() = 0 Then
+            If CType(Frm(1, 6), frm_OSS).vOpenSession() = 0 Then
                 Return True
             Else
                 Return False

@@ -74,7 +74,7 @@ Public Class frm_LogoAdmin1
         ' writes that corner as empty.
         If Not String.IsNullOrEmpty(LeftLogoPath) AndAlso IO.File.Exists(LeftLogoPath) Then
             UpperLeftLogoInUse = True
-            Dim OurBitMap As Bitmap = New Bitmap(LeftLogoPath)
+            Dim OurBitMap As Bitmap = New Bitmap(IO.Path.GetFullPath(LeftLogoPath))
             Ratio = OurBitMap.Height / H
             NewWidth = OurBitMap.Width / Ratio
             pbox_LogoLeft.Size = New Size(NewWidth, H)
@@ -86,7 +86,7 @@ Public Class frm_LogoAdmin1
             End If
             btn_RemoveLeftLogo.Visible = True
             UpperLeftLogoFullFileName = LeftLogoPath
-            pbox_LogoLeft.Image = Image.FromFile(LeftLogoPath)
+            pbox_LogoLeft.Image = Image.FromFile(IO.Path.GetFullPath(LeftLogoPath))
             lbl_DocTypeLeft.Visible = False
         Else
             UpperLeftLogoInUse = False
@@ -105,7 +105,7 @@ Public Class frm_LogoAdmin1
 
         If Not String.IsNullOrEmpty(RightLogoPath) AndAlso IO.File.Exists(RightLogoPath) Then
             UpperRightLogoInUse = True
-            Dim OurBitMap As Bitmap = New Bitmap(RightLogoPath)
+            Dim OurBitMap As Bitmap = New Bitmap(IO.Path.GetFullPath(RightLogoPath))
             Ratio = OurBitMap.Height / H
             NewWidth = OurBitMap.Width / Ratio
             pbox_LogoRight.Size = New Size(NewWidth, H)
@@ -118,7 +118,7 @@ Public Class frm_LogoAdmin1
             ' px margin from the right edge of the paper.
             pbox_LogoRight.Location = New Point(pnl_PaperTop.Width - 20 - pbox_LogoRight.Width, 20)
             UpperRightLogoFullFileName = RightLogoPath
-            pbox_LogoRight.Image = Image.FromFile(RightLogoPath)
+            pbox_LogoRight.Image = Image.FromFile(IO.Path.GetFullPath(RightLogoPath))
             lbl_DocTypeRight.Visible = False
         Else
             UpperRightLogoInUse = False
@@ -365,7 +365,7 @@ Public Class frm_LogoAdmin1
     ''' </summary>
     Private Sub AssignLogo(pbox As PictureBox, logoToAssign As String)
         If Not String.IsNullOrEmpty(logoToAssign) Then
-            Dim OurBitMap As Bitmap = New Bitmap(logoToAssign)
+            Dim OurBitMap As Bitmap = New Bitmap(IO.Path.GetFullPath(logoToAssign))
             Dim H As Integer = PdfHeaderOrgPictureBoxSize.Height
             Dim Ratio As Double = OurBitMap.Height / H
             Dim NewWidth As Integer = OurBitMap.Width / Ratio
@@ -400,7 +400,7 @@ Public Class frm_LogoAdmin1
                 UpperRightLogoFullFileName = logoToAssign
             End If
 
-            pbox.Image = Image.FromFile(logoToAssign)
+            pbox.Image = Image.FromFile(IO.Path.GetFullPath(logoToAssign))
         Else
             If pbox.Name = "pbox_LogoLeft" Then
                 UpperLeftLogoInUse = False
@@ -583,7 +583,7 @@ Public Class frm_LogoAdmin1
         ' The last piece of the split is the innermost folder. Example:
         ' "C:\Data\ImgaOfficialLogos\x.png" is saved as "ImgaOfficialLogos\x.png". A logo from any
         ' other folder keeps its full path.
-        Dim DirelySplitDirName() As String = DirectoryName.Split("\")
+        Dim DirelySplitDirName() As String = DirectoryName.Split("\"c, "/"c)
         Dim DirectoryOneStep As String = DirelySplitDirName(DirelySplitDirName.GetUpperBound(0))
 
         If DirectoryOneStep = "ImgaOfficialLogos" Or DirectoryOneStep = "SecondaryOfficialLogos" Then

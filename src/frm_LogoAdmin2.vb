@@ -318,8 +318,8 @@ Public Class frm_LogoAdmin2
                     If ImageExists Then
                         ' A Bitmap loaded from a file keeps that file open while the Bitmap is
                         ' alive.
-                        pbox_Logo(j).Size = NewPictureBoxSize2(New Bitmap(FileName), New Size(gboxLogoWidth, gboxLogoHeight))
-                        pbox_Logo(j).Image = New Bitmap(FileName)
+                        pbox_Logo(j).Size = NewPictureBoxSize2(New Bitmap(IO.Path.GetFullPath(FileName)), New Size(gboxLogoWidth, gboxLogoHeight))
+                        pbox_Logo(j).Image = New Bitmap(IO.Path.GetFullPath(FileName))
                     Else
                         pbox_Logo(j).Size = NewPictureBoxSize2(My.Resources.Logo_Not_Found, New Size(gboxLogoWidth, gboxLogoHeight))
                         pbox_Logo(j).Image = My.Resources.Logo_Not_Found
