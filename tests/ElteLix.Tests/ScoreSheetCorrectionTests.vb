@@ -1,0 +1,355 @@
+Imports System.Windows.Forms
+
+''' <summary>
+''' Score sheets (frm_OSS) after results are in: corrections (frm_ChOss*), the switches and announcer
+''' dialogs, and the paper score sheet, heat info and individual end result PDFs. Team competition
+''' with eight teams and two sessions of two heats of four lines, set up as in ScoreSheetTests.
+''' </summary>
+Public Class ScoreSheetCorrectionTests
+    Private Shared Function Ctl(Of T)(owner As Object, name As String) As T
+        Return ScoreSheetTests.Ctl(Of T)(owner, name)
+    End Function
+
+    Private Shared Function Find(parent As Control, text As String) As Button
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button AndAlso c.Text = text AndAlso c.Visible Then Return CType(c, Button)
+            Dim inner = Find(c, text)
+            If inner IsNot Nothing Then Return inner
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>The next dialog is answered by its button with this text (closed if it has none, so a wrong box fails the test instead of hanging it).</summary>
+    Private Shared Sub Press(text As String)
+        Program.Answer(Sub(f As Form)
+                           Dim b = Find(f, text)
+                           If b IsNot Nothing Then b.PerformClick() Else f.Close()
+                       End Sub)
+    End Sub
+
+    ''' <summary>Creates the competition, its races, teams and draw, and opens the score sheets.</summary>
+    Private Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing) As frm_OSS
+        Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
+        Program.Run(Sub()
+                        Dim f = CType(M11.Frm(1, 1), frm_Comp)
+                        f.tbox_CompName.Text = "Oss Test"
+                        f.tbox_CompPlace.Text = "Here"
+                        f.rbtn_Team.Checked = True
+                        f.rbtn_2sessions.Checked = True
+                        f.rbtn_0finals.Checked = True
+                        f.btn_Save.PerformClick()
+                        Program.MainForm.tsmi2.PerformClick()
+                        For s = 1 To Comp.NumSessions
+                            For r = 1 To Comp.NumRaces(s)
+                                Comp.RaceName(s, r) = "Race " & r
+                            Next
+                        Next
+                        Comp.FormIsSaved(2) = True
+                        Comp.FormHasMandentoryData(1, 2) = True
+                        Program.MainForm.tsmi3.PerformClick()
+                    End Sub)
+        For i = 1 To 8
+            Dim name = "Team " & i
+            Program.Answer(Sub(f As Form)
+                               CType(f, frm_TPIa).tbox_TPI.Text = name
+                               CType(f, frm_TPIa).btn_OK.PerformClick()
+                           End Sub)
+            Program.Run(Sub() CType(M11.Frm(1, 3), frm_TPI).btn_AddNewUnit.PerformClick())
+        Next
+        Dim oss As frm_OSS = Nothing
+        Program.Run(Sub()
+                        Dim ids = Comp.AllUnitIDs.ToList()
+                        For s = 1 To 2
+                            Comp.NumHeats(s) = 2
+                            For h = 1 To 2
+                                Comp.NumLines(s, h) = 4
+                                For l = 1 To 4
+                                    Comp.Draw(s, h, l) = ids(((h - 1) * 4 + l - 1 + (s - 1) * 4) Mod 8)
+                                Next
+                            Next
+                        Next
+                        For i = 1 To 3   ' as the Draw screen sets them on its first opening
+                            Comp.AssistantRefereesType(i) = "-1"
+                            Comp.ArenaPartyType(i) = "-1"
+                        Next
+                        Comp.FormIsSaved(4) = True
+                        Comp.FormHasMandentoryData(1, 4) = True
+                        Program.MainForm.UpdateMainMenuItems9()
+                    End Sub)
+        Program.Answer(If(switches, Sub(f As Form) f.Close()))   ' the score-sheet switches offered on first opening
+        Program.Run(Sub()
+                        Program.MainForm.tsmi6.PerformClick()
+                        oss = CType(M11.Frm(1, 6), frm_OSS)
+                    End Sub)
+        Program.Messages.Clear()
+        Return oss
+    End Function
+
+    Private Shared Sub EnterRace(oss As frm_OSS, race As Integer, Optional skipLine As Integer = 0)
+        Program.Run(Sub()
+                        Dim rre = Ctl(Of TextBox(,))(oss, "tbox_RRE")
+                        For l = 1 To 4
+                            If l = skipLine Then Continue For
+                            rre(race, l).Focus()
+                            rre(race, l).Text = CStr(ScoreSheetTests.Points(race, l))
+                        Next
+                    End Sub)
+    End Sub
+
+    ''' <summary>Opens the heat (unless it is the first), enters and closes all its races, then closes it.</summary>
+    Private Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer)
+        If s > 1 Or h > 1 Then
+            Program.Run(Sub()
+                            Ctl(Of Button(,))(oss, "btn_Heat")(s, h).PerformClick()
+                            Ctl(Of Button)(oss, "btn_OpenHeat").PerformClick()
+                        End Sub)
+        End If
+        For r = 1 To Comp.OsxNumRaces(s, h)
+            EnterRace(oss, r)
+            Dim race = r
+            Press("OK")   ' referee approval
+            Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(race).PerformClick())
+        Next
+        Program.Answer(Sub(f As Form)
+                           Ctl(Of TextBox)(f, "tbox_UserResponce").Text = "close"
+                           Find(f, "OK").PerformClick()
+                       End Sub)
+        Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
+    End Sub
+
+    ''' <summary>The next dialog, if it is a T, is answered by the action; any other dialog is closed.</summary>
+    Private Shared Sub Expect(Of T As Form)(action As Action(Of T))
+        Program.Answer(Sub(f As Form)
+                           If TypeOf f Is T Then action(CType(f, T)) Else f.Close()
+                       End Sub)
+    End Sub
+
+    Private Shared Function PrintFolder() As String
+        Return ("/var/tmp/SyveVel/PrintFolder/" & FindFileName(sp_CompFileName, True) & "/")
+    End Function
+
+    Private Shared Sub Click(c As Control)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub CloseComp()
+        ' The File menu decides which of its items are enabled when it drops down.
+        Program.Run(Sub()
+                        Program.MainForm.M0.ShowDropDown()
+                        Program.MainForm.M0.HideDropDown()
+                        Program.MainForm.tsmi_FileCloseComp.PerformClick()
+                    End Sub)
+    End Sub
+
+    ''' <summary>Score Sheet Corrections -> Points: race box (r, l) of session 1, heat 1 gets the new point.</summary>
+    Private Shared Sub CorrectPoint(oss As frm_OSS, r As Integer, l As Integer, point As String)
+        Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangePoints.PerformClick()))
+        Expect(Of frm_ChOss3)(Sub(f) f.BeginInvoke(Sub()
+                                                      Click(Ctl(Of TextBox(,))(f, "tbox_RRE")(r, l))
+                                                      f.btn_Close.PerformClick()
+                                                  End Sub))
+        Expect(Of frm_ChOss3Upd)(Sub(f)
+                                     Ctl(Of TextBox)(f, "stbox_NewPoint").Text = point
+                                     f.btn_OK.PerformClick()
+                                 End Sub)
+        Press("Yes - OK")   ' the confirmation of the point update
+        Press("Yes")        ' save the changes before closing
+        Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+    End Sub
+
+    ' Job 37: after the heat is closed, a race point is changed through Score Sheet Corrections ->
+    ' Points; once saved, the score sheets hold the new point and the heat's totals and positions
+    ' are worked out again.
+    <Fact>
+    Public Sub ClosedRacePointIsCorrectedAndTotalsAndPositionsRecalculated()
+        Dim oss = OpenScoreSheets()
+        Try
+            RunHeat(oss, 1, 1)
+            CorrectPoint(oss, 1, 4, "30")
+            Program.Run(Sub()
+                            Assert.Equal("30", Comp.OssRRE(1, 1, 1, 4))
+                            Assert.Equal({"29", "23", "17", "37"}, Enumerable.Range(1, 4).Select(Function(l) Comp.OssTotal(1, 1, l)).ToArray())
+                            Assert.Equal({"2", "3", "4", "1"}, Enumerable.Range(1, 4).Select(Function(l) Comp.OssPos(1, 1, l)).ToArray())
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Job 37 rule: a race that is still open cannot be corrected: the box tells why, and closing
+    ' the corrections without changes leaves the score sheets as they were.
+    <Fact>
+    Public Sub OpenRaceCannotBeCorrected()
+        Dim oss = OpenScoreSheets()
+        Try
+            EnterRace(oss, 1)
+            Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangePoints.PerformClick()))
+            Expect(Of frm_ChOss3)(Sub(f) f.BeginInvoke(Sub()
+                                                          Click(Ctl(Of TextBox(,))(f, "tbox_RRE")(1, 4))
+                                                          f.btn_Close.PerformClick()
+                                                      End Sub))
+            Expect(Of frm_ChOssMsg)(Sub(f) f.Close())   ' the reason the race cannot be changed
+            Press("Yes")   ' close without changes
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+            Assert.Contains(Program.Messages, Function(m) m.StartsWith("This Function is Disabled:") AndAlso m.Contains("unless that race has been closed"))
+            Assert.DoesNotContain(Program.Messages, Function(m) m.StartsWith("Enter new Points"))
+            Program.Run(Sub()
+                            Assert.Equal("4", Comp.OssRRE(1, 1, 1, 4))
+                            Assert.Equal(M14.RaceStatus.Open, Comp.OssRS(1, 1, 1))
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Issue 12 / job 36: the switches offered on first opening are changed in frm_OSSswitches, take
+    ' effect on the score sheets and are kept in the competition file.
+    <Fact>
+    Public Sub SwitchesAreChangedAndKeptInTheCompetitionFile()
+        Dim oss = OpenScoreSheets(Sub(f As Form)
+                                      Dim d = CType(f, frm_OSSswitches)
+                                      d.chbox_PosMode.Checked = True
+                                      d.chbox_CountBack.Checked = True
+                                      d.btn_OK.PerformClick()
+                                  End Sub)
+        Try
+            Program.Run(Sub()
+                            Assert.True(Comp.PosMode)
+                            Assert.True(Comp.OSSCountBack)
+                            Assert.False(Comp.TotalsOnly)
+                            Assert.False(Comp.OSSTestMode)
+                            Assert.True(Ctl(Of CheckBox)(oss, "chbox_PosMode").Checked)
+                        End Sub)
+            CloseComp()
+            Program.Run(Sub()
+                            Assert.False(Comp.PosMode)
+                            CompetitionTests.OpenFileMenu()
+                            Program.MainForm.M0.DropDownItems("1").PerformClick()
+                            Assert.True(Comp.PosMode)
+                            Assert.True(Comp.OSSCountBack)
+                            Assert.False(Comp.AssistLiveStream)
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Issue 12 / job 36: after race 1 is closed, the announcer view (frm_Pres) shows that race's
+    ' scores and the totals of every line.
+    <Fact>
+    Public Sub AnnouncerViewShowsTheClosedRace()
+        Dim oss = OpenScoreSheets()
+        Try
+            EnterRace(oss, 1)
+            Press("OK")   ' referee approval
+            Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(1).PerformClick())
+            Dim heading As String = Nothing
+            Dim rows As New List(Of String)
+            Program.Answer(Sub(f As Form)
+                               Dim p = CType(f, frm_Pres)
+                               heading = p.lbl_Heading.Text
+                               For Each item As ListViewItem In p.lview_Results.Items
+                                   rows.Add(String.Join("|", item.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(x) x.Text)))
+                               Next
+                               p.btn_Close.PerformClick()
+                           End Sub)
+            Program.Run(Sub() Ctl(Of Button())(oss, "xbtn_ViewResults")(1).PerformClick())
+            Assert.Equal("Session 1, Heat 1, Race 1", heading)
+            Assert.Equal({"1|Team 1|1|1", "2|Team 2|2|2", "3|Team 3|3|3", "4|Team 4|4|4"}, rows.ToArray())
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Job 39: after the last session, the paper score sheets of all sessions are still empty forms,
+    ' while "All results to PDF" fills the same sheets with the entered points.
+    <Fact>
+    Public Sub PaperScoreSheetsAreEmptyAndRaceResultsHoldThePoints()
+        Dim oss = OpenScoreSheets()
+        Try
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            For Each b In {"btn_PrintPSSAll", "btn_PrintAllResultsPDF"}
+                Dim name = b
+                Program.Answer(Sub(f As Form) CType(f, frm_PrtSS).btn_OK.PerformClick())
+                Program.Run(Sub() Ctl(Of Button)(oss, name).PerformClick())
+            Next
+            Dim sheet = ScoreSheetTests.PdfText(PrintFolder() & "Score Sheet.pdf")
+            Dim results = ScoreSheetTests.PdfText(PrintFolder() & "Race Results.pdf")
+            For Each t In {sheet, results}
+                Assert.Contains("Session 1, Heat 1", t)
+                Assert.Contains("Session 2, Heat 2", t)
+                Assert.Contains("Team 8", t)
+            Next
+            Assert.DoesNotContain("29", sheet)
+            Assert.Contains("29", results)
+            Assert.Contains("23", results)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Job 40: the additional heat info lists every heat of the sessions with its teams.
+    <Fact>
+    Public Sub HeatInfoListsEveryHeatWithItsTeams()
+        Dim oss = OpenScoreSheets()
+        Try
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintAddInfoSessions").PerformClick())
+            Dim text = ScoreSheetTests.PdfText(PrintFolder() & "Heat Info Sessions.pdf")
+            Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
+            Assert.True(at("Session 1, Heat 1") < at("Team 4") AndAlso at("Team 4") < at("Session 1, Heat 2"), text)
+            Assert.True(at("Session 2, Heat 2") < text.LastIndexOf("Team 1", StringComparison.Ordinal), text)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Job 42: after the last session, the individual end results rank the teams by their points.
+    <Fact>
+    Public Sub IndividualEndResultsRankByPoints()
+        Dim oss = OpenScoreSheets()
+        Try
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintIndividualEndResults").PerformClick())
+            Dim text = ScoreSheetTests.PdfText(PrintFolder() & "Individual End Results.pdf")
+            Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
+            Assert.True(at("58 points") > 0 AndAlso at("58 points") < at("46 points") AndAlso at("46 points") < at("34 points") AndAlso at("34 points") < at("22 points"), text)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Job 37 (races): a race is deleted from session 2, which has no points yet, through Score Sheet
+    ' Corrections -> Races; session 1, which has points, keeps its races.
+    <Fact>
+    Public Sub RaceIsDeletedFromASessionWithoutPoints()
+        Dim oss = OpenScoreSheets()
+        Try
+            RunHeat(oss, 1, 1)
+            Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeRaces.PerformClick()))
+            Expect(Of frm_ChOss2)(Sub(f) f.BeginInvoke(Sub()
+                                                          Ctl(Of Button())(f, "btn_Session")(2).PerformClick()
+                                                          Ctl(Of Button())(f, "btn_DelRaceS")(8).PerformClick()
+                                                          f.btn_Close.PerformClick()
+                                                      End Sub))
+            Press("Yes - OK")   ' the confirmation of the deletion
+            Press("Yes")        ' save the changes before closing
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+            Program.Run(Sub()
+                            Assert.Equal(7, Comp.OsxNumRaces(2, 1))
+                            Assert.Equal(7, Comp.OsxNumRaces(2, 2))
+                            Assert.Equal(8, Comp.OsxNumRaces(1, 2))
+                            Assert.Equal("29", Comp.OssTotal(1, 1, 1))
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+End Class
