@@ -25,7 +25,7 @@ Public Class CompFileTests
                             Assert.Contains("29/1", before)
                         End Sub)
         Finally
-            Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+            Program.CloseCompetition()
         End Try
     End Sub
 End Class

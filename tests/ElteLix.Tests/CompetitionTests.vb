@@ -34,7 +34,7 @@ Public Class CompetitionTests
     End Sub
 
     Friend Shared Sub CloseCompetition()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
     End Sub
 
     Private Shared Function CompFile(id As String) As String

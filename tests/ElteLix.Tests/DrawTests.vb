@@ -66,7 +66,7 @@ Public Class DrawTests
     End Sub
 
     Private Shared Sub CloseComp()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
         Program.Messages.Clear()
     End Sub
 

@@ -57,7 +57,7 @@ Public Class InfoCentreTests
     Private Shared Sub StopServer(server As Process)
         If Not server.HasExited Then server.Kill()
         server.WaitForExit()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
         Program.Messages.Clear()
     End Sub
 

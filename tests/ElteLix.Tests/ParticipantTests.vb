@@ -45,7 +45,7 @@ Public Class ParticipantTests
     End Sub
 
     Private Shared Sub CloseCompetition()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
     End Sub
 
     Private Shared Function Names() As List(Of String)

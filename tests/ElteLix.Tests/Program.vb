@@ -53,18 +53,51 @@ Public NotInheritable Class Program
         Messages.Clear()
     End Sub
 
-    ''' <summary>Runs a step of a job on the UI thread and waits for it.</summary>
+    ''' <summary>
+    ''' Runs a step of a job on the UI thread and waits for it. Finalizers run first, while the UI thread
+    ''' waits, as libgdiplus frees fonts unsafely when they run beside its work. A step that fails or
+    ''' hangs drops the answers still queued and has its dialogs closed, so the next test starts clean.
+    ''' </summary>
     Public Shared Sub Run(work As Action)
         Start()
+        If Not _invoker.InvokeRequired Then
+            work()
+            Return
+        End If
         Dim failure As Exception = Nothing
-        _invoker.Invoke(Sub()
-                            Try
-                                work()
-                            Catch ex As Exception
-                                failure = ex
-                            End Try
-                        End Sub)
-        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+        Dim done = _invoker.BeginInvoke(Sub()
+                                            Try
+                                                GC.Collect()
+                                                GC.WaitForPendingFinalizers()
+                                                work()
+                                            Catch ex As Exception
+                                                failure = ex
+                                            End Try
+                                        End Sub)
+        Dim finished = done.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(2))
+        If finished AndAlso failure Is Nothing Then Return
+        SyncLock _answers
+            _answers.Clear()
+        End SyncLock
+        For i = 1 To 20
+            If done.AsyncWaitHandle.WaitOne(500) Then Exit For
+            _invoker.BeginInvoke(Sub()
+                                     For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
+                                         f.Close()
+                                     Next
+                                 End Sub)
+        Next
+        If Not finished Then Throw New TimeoutException("The step did not finish within two minutes. Dialogs seen: " & String.Join(" | ", Messages))
+        Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Closes the open competition from the File menu, which enables its items as it drops down.</summary>
+    Public Shared Sub CloseCompetition()
+        Run(Sub()
+                MainForm.M0.ShowDropDown()
+                MainForm.M0.HideDropDown()
+                MainForm.tsmi_FileCloseComp.PerformClick()
+            End Sub)
     End Sub
 
     ''' <summary>

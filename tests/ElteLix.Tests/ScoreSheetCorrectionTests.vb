@@ -133,12 +133,7 @@ Public Class ScoreSheetCorrectionTests
     End Sub
 
     Private Shared Sub CloseComp()
-        ' The File menu decides which of its items are enabled when it drops down.
-        Program.Run(Sub()
-                        Program.MainForm.M0.ShowDropDown()
-                        Program.MainForm.M0.HideDropDown()
-                        Program.MainForm.tsmi_FileCloseComp.PerformClick()
-                    End Sub)
+        Program.CloseCompetition()
     End Sub
 
     ''' <summary>Score Sheet Corrections -> Points: race box (r, l) of session 1, heat 1 gets the new point.</summary>

@@ -131,7 +131,7 @@ Public Class ScoreSheetTests
     End Function
 
     Private Shared Sub CloseComp()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
     End Sub
 
     ' Job 36 and 38: a whole session entered on the score sheets, its heats closed, and its summary

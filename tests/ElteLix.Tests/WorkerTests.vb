@@ -33,7 +33,7 @@ Public Class WorkerTests
     End Sub
 
     Private Shared Sub CloseComp()
-        Program.Run(Sub() Program.MainForm.tsmi_FileCloseComp.PerformClick())
+        Program.CloseCompetition()
     End Sub
 
     Private Shared Function PdfFile(name As String) As String
