@@ -11,7 +11,7 @@ Public Class InfoCentreTests
     Private Const Country As String = "Norway"
     Private Shared ReadOnly Port As Integer = FreePort()
 
-    Private Shared Function RepoDir() As String
+    Friend Shared Function RepoDir() As String
         Dim d = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         While Not File.Exists(Path.Combine(d.FullName, "stubs", "infocentre_ftp.py"))
             d = d.Parent
