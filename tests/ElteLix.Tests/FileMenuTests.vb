@@ -248,6 +248,19 @@ Public Class FileMenuTests
         End Try
     End Sub
 
+    ''' <summary>Ticks the entry of id once Shown has made the entries, then presses OK.</summary>
+    Private Shared Sub MarkAndConfirm(f As frm_RST2, id As String)
+        Later(f, Sub()
+                     Dim box = f.pnl_RestoreEntries.Controls.OfType(Of CheckBox).FirstOrDefault(Function(c) c.Text.StartsWith(id))
+                     If box Is Nothing Then
+                         MarkAndConfirm(f, id)
+                         Return
+                     End If
+                     box.Checked = True
+                     f.btn_OK.PerformClick()
+                 End Sub)
+    End Sub
+
     <Fact>
     Public Sub ABackupBringsBackADeletedCompetitionOnRestore()
         Dim comp = NewCompFile("Backed Up")
@@ -269,10 +282,7 @@ Public Class FileMenuTests
                                             f.Close()
                                         End Sub)
                            End Sub)
-            Program.Answer(Sub(f As Form) Later(f, Sub()
-                                                       CType(f, frm_RST2).pnl_RestoreEntries.Controls.OfType(Of CheckBox).First(Function(c) c.Text.StartsWith(id)).Checked = True
-                                                       CType(f, frm_RST2).btn_OK.PerformClick()
-                                                   End Sub))
+            Program.Answer(Sub(f As Form) MarkAndConfirm(CType(f, frm_RST2), id))
             Program.Answer(AddressOf Yes)
             FileMenu(Program.MainForm.mnu_File_Restore)
             Assert.True(File.Exists(comp))

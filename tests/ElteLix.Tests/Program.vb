@@ -76,6 +76,7 @@ Public NotInheritable Class Program
                                         End Sub)
         Dim finished = done.AsyncWaitHandle.WaitOne(TimeSpan.FromMinutes(2))
         If finished AndAlso failure Is Nothing Then Return
+        Dim open = String.Join(", ", Application.OpenForms.Cast(Of Form).Select(Function(x) x.GetType().Name & If(x.Modal, " modal", "") & If(x.Visible, " shown", "")))
         SyncLock _answers
             _answers.Clear()
         End SyncLock
@@ -83,11 +84,11 @@ Public NotInheritable Class Program
             If done.AsyncWaitHandle.WaitOne(500) Then Exit For
             _invoker.BeginInvoke(Sub()
                                      For Each f In Application.OpenForms.Cast(Of Form).Where(Function(x) x.Modal).ToList()
-                                         f.Close()
+                                         CloseDialog(f)
                                      Next
                                  End Sub)
         Next
-        If Not finished Then Throw New TimeoutException("The step did not finish within two minutes. Dialogs seen: " & String.Join(" | ", Messages))
+        If Not finished Then Throw New TimeoutException("The step did not finish within two minutes. Open: " & open & " Dialogs seen: " & String.Join(" | ", Messages))
         Throw New Exception(failure.Message, failure)
     End Sub
 
@@ -124,7 +125,12 @@ Public NotInheritable Class Program
             SyncLock _answers
                 If _loaded AndAlso _answers.Count > 0 Then action = _answers.Dequeue()
             End SyncLock
-            If action IsNot Nothing Then action(f) Else f.Close()
+            If action IsNot Nothing Then action(f) Else CloseDialog(f)
         Next
+    End Sub
+
+    ''' <summary>A box that a worker thread shows is closed on its own thread, without waiting for it.</summary>
+    Private Shared Sub CloseDialog(f As Form)
+        If f.InvokeRequired Then f.BeginInvoke(New MethodInvoker(AddressOf f.Close)) Else f.Close()
     End Sub
 End Class

@@ -27,75 +27,6 @@ Public Class ScoreSheetCorrectionTests
                        End Sub)
     End Sub
 
-    ''' <summary>Creates the competition, its races, teams and draw, and opens the score sheets.</summary>
-    Private Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing) As frm_OSS
-        Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
-        Program.Run(Sub()
-                        Dim f = CType(M11.Frm(1, 1), frm_Comp)
-                        f.tbox_CompName.Text = "Oss Test"
-                        f.tbox_CompPlace.Text = "Here"
-                        f.rbtn_Team.Checked = True
-                        f.rbtn_2sessions.Checked = True
-                        f.rbtn_0finals.Checked = True
-                        f.btn_Save.PerformClick()
-                        Program.MainForm.tsmi2.PerformClick()
-                        For s = 1 To Comp.NumSessions
-                            For r = 1 To Comp.NumRaces(s)
-                                Comp.RaceName(s, r) = "Race " & r
-                            Next
-                        Next
-                        Comp.FormIsSaved(2) = True
-                        Comp.FormHasMandentoryData(1, 2) = True
-                        Program.MainForm.tsmi3.PerformClick()
-                    End Sub)
-        For i = 1 To 8
-            Dim name = "Team " & i
-            Program.Answer(Sub(f As Form)
-                               CType(f, frm_TPIa).tbox_TPI.Text = name
-                               CType(f, frm_TPIa).btn_OK.PerformClick()
-                           End Sub)
-            Program.Run(Sub() CType(M11.Frm(1, 3), frm_TPI).btn_AddNewUnit.PerformClick())
-        Next
-        Dim oss As frm_OSS = Nothing
-        Program.Run(Sub()
-                        Dim ids = Comp.AllUnitIDs.ToList()
-                        For s = 1 To 2
-                            Comp.NumHeats(s) = 2
-                            For h = 1 To 2
-                                Comp.NumLines(s, h) = 4
-                                For l = 1 To 4
-                                    Comp.Draw(s, h, l) = ids(((h - 1) * 4 + l - 1 + (s - 1) * 4) Mod 8)
-                                Next
-                            Next
-                        Next
-                        For i = 1 To 3   ' as the Draw screen sets them on its first opening
-                            Comp.AssistantRefereesType(i) = "-1"
-                            Comp.ArenaPartyType(i) = "-1"
-                        Next
-                        Comp.FormIsSaved(4) = True
-                        Comp.FormHasMandentoryData(1, 4) = True
-                        Program.MainForm.UpdateMainMenuItems9()
-                    End Sub)
-        Program.Answer(If(switches, Sub(f As Form) f.Close()))   ' the score-sheet switches offered on first opening
-        Program.Run(Sub()
-                        Program.MainForm.tsmi6.PerformClick()
-                        oss = CType(M11.Frm(1, 6), frm_OSS)
-                    End Sub)
-        Program.Messages.Clear()
-        Return oss
-    End Function
-
-    Private Shared Sub EnterRace(oss As frm_OSS, race As Integer, Optional skipLine As Integer = 0)
-        Program.Run(Sub()
-                        Dim rre = Ctl(Of TextBox(,))(oss, "tbox_RRE")
-                        For l = 1 To 4
-                            If l = skipLine Then Continue For
-                            rre(race, l).Focus()
-                            rre(race, l).Text = CStr(ScoreSheetTests.Points(race, l))
-                        Next
-                    End Sub)
-    End Sub
-
     ''' <summary>Opens the heat (unless it is the first), enters and closes all its races, then closes it.</summary>
     Private Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer)
         If s > 1 Or h > 1 Then
@@ -105,7 +36,7 @@ Public Class ScoreSheetCorrectionTests
                         End Sub)
         End If
         For r = 1 To Comp.OsxNumRaces(s, h)
-            EnterRace(oss, r)
+            ScoreSheetTests.EnterRace(oss, r)
             Dim race = r
             Press("OK")   ' referee approval
             Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(race).PerformClick())
@@ -157,7 +88,7 @@ Public Class ScoreSheetCorrectionTests
     ' are worked out again.
     <Fact>
     Public Sub ClosedRacePointIsCorrectedAndTotalsAndPositionsRecalculated()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             RunHeat(oss, 1, 1)
             CorrectPoint(oss, 1, 4, "30")
@@ -175,9 +106,9 @@ Public Class ScoreSheetCorrectionTests
     ' the corrections without changes leaves the score sheets as they were.
     <Fact>
     Public Sub OpenRaceCannotBeCorrected()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
-            EnterRace(oss, 1)
+            ScoreSheetTests.EnterRace(oss, 1)
             Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangePoints.PerformClick()))
             Expect(Of frm_ChOss3)(Sub(f) f.BeginInvoke(Sub()
                                                           Click(Ctl(Of TextBox(,))(f, "tbox_RRE")(1, 4))
@@ -201,7 +132,7 @@ Public Class ScoreSheetCorrectionTests
     ' effect on the score sheets and are kept in the competition file.
     <Fact>
     Public Sub SwitchesAreChangedAndKeptInTheCompetitionFile()
-        Dim oss = OpenScoreSheets(Sub(f As Form)
+        Dim oss = ScoreSheetTests.OpenScoreSheets(Sub(f As Form)
                                       Dim d = CType(f, frm_OSSswitches)
                                       d.chbox_PosMode.Checked = True
                                       d.chbox_CountBack.Checked = True
@@ -233,9 +164,9 @@ Public Class ScoreSheetCorrectionTests
     ' scores and the totals of every line.
     <Fact>
     Public Sub AnnouncerViewShowsTheClosedRace()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
-            EnterRace(oss, 1)
+            ScoreSheetTests.EnterRace(oss, 1)
             Press("OK")   ' referee approval
             Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(1).PerformClick())
             Dim heading As String = Nothing
@@ -260,7 +191,7 @@ Public Class ScoreSheetCorrectionTests
     ' while "All results to PDF" fills the same sheets with the entered points.
     <Fact>
     Public Sub PaperScoreSheetsAreEmptyAndRaceResultsHoldThePoints()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             For s = 1 To 2
                 For h = 1 To 2
@@ -290,7 +221,7 @@ Public Class ScoreSheetCorrectionTests
     ' Job 40: the additional heat info lists every heat of the sessions with its teams.
     <Fact>
     Public Sub HeatInfoListsEveryHeatWithItsTeams()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintAddInfoSessions").PerformClick())
             Dim text = ScoreSheetTests.PdfText(PrintFolder() & "Heat Info Sessions.pdf")
@@ -305,7 +236,7 @@ Public Class ScoreSheetCorrectionTests
     ' Job 42: after the last session, the individual end results rank the teams by their points.
     <Fact>
     Public Sub IndividualEndResultsRankByPoints()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             For s = 1 To 2
                 For h = 1 To 2
@@ -325,7 +256,7 @@ Public Class ScoreSheetCorrectionTests
     ' Corrections -> Races; session 1, which has points, keeps its races.
     <Fact>
     Public Sub RaceIsDeletedFromASessionWithoutPoints()
-        Dim oss = OpenScoreSheets()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             RunHeat(oss, 1, 1)
             Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeRaces.PerformClick()))

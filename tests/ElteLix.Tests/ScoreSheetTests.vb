@@ -32,7 +32,7 @@ Public Class ScoreSheetTests
     End Function
 
     ''' <summary>Creates the competition, its races, teams and draw, and opens the score sheets.</summary>
-    Friend Shared Function OpenScoreSheets() As frm_OSS
+    Friend Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing) As frm_OSS
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
@@ -72,11 +72,15 @@ Public Class ScoreSheetTests
                                 Next
                             Next
                         Next
+                        For i = 1 To 3   ' as the Draw screen sets them on its first opening
+                            Comp.AssistantRefereesType(i) = "-1"
+                            Comp.ArenaPartyType(i) = "-1"
+                        Next
                         Comp.FormIsSaved(4) = True
                         Comp.FormHasMandentoryData(1, 4) = True
                         Program.MainForm.UpdateMainMenuItems9()
                     End Sub)
-        Program.Answer(Sub(f As Form) f.Close())   ' the score-sheet switches offered on first opening
+        Program.Answer(If(switches, Sub(f As Form) f.Close()))   ' the score-sheet switches offered on first opening
         Program.Run(Sub()
                         Program.MainForm.tsmi6.PerformClick()
                         oss = CType(M11.Frm(1, 6), frm_OSS)
@@ -85,7 +89,7 @@ Public Class ScoreSheetTests
         Return oss
     End Function
 
-    Private Shared Sub EnterRace(oss As frm_OSS, race As Integer, Optional skipLine As Integer = 0)
+    Friend Shared Sub EnterRace(oss As frm_OSS, race As Integer, Optional skipLine As Integer = 0)
         Program.Run(Sub()
                         Dim rre = Ctl(Of TextBox(,))(oss, "tbox_RRE")
                         For l = 1 To 4

@@ -176,59 +176,12 @@ Public Class UploadTests
     ''' score sheets open; the switches offered on first opening get auto upload and live stream as given.
     ''' </summary>
     Private Shared Function OpenScoreSheets(autoUpload As Boolean) As frm_OSS
-        Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
-        Program.Run(Sub()
-                        Dim f = CType(M11.Frm(1, 1), frm_Comp)
-                        f.tbox_CompName.Text = "Oss Upload Test"
-                        f.tbox_CompPlace.Text = "Here"
-                        f.rbtn_Team.Checked = True
-                        f.rbtn_2sessions.Checked = True
-                        f.rbtn_0finals.Checked = True
-                        f.btn_Save.PerformClick()
-                        Program.MainForm.tsmi2.PerformClick()
-                        For s = 1 To Comp.NumSessions
-                            For r = 1 To Comp.NumRaces(s)
-                                Comp.RaceName(s, r) = "Race " & r
-                            Next
-                        Next
-                        Comp.FormIsSaved(2) = True
-                        Comp.FormHasMandentoryData(1, 2) = True
-                        Program.MainForm.tsmi3.PerformClick()
-                    End Sub)
-        For i = 1 To 8
-            Dim name = "Team " & i
-            Program.Answer(Sub(f As Form)
-                               CType(f, frm_TPIa).tbox_TPI.Text = name
-                               CType(f, frm_TPIa).btn_OK.PerformClick()
-                           End Sub)
-            Program.Run(Sub() CType(M11.Frm(1, 3), frm_TPI).btn_AddNewUnit.PerformClick())
-        Next
-        Program.Run(Sub()
-                        Dim ids = Comp.AllUnitIDs.ToList()
-                        For s = 1 To 2
-                            Comp.NumHeats(s) = 2
-                            For h = 1 To 2
-                                Comp.NumLines(s, h) = 4
-                                For l = 1 To 4
-                                    Comp.Draw(s, h, l) = ids(((h - 1) * 4 + l - 1 + (s - 1) * 4) Mod 8)
-                                Next
-                            Next
-                        Next
-                        Comp.FormIsSaved(4) = True
-                        Comp.FormHasMandentoryData(1, 4) = True
-                        Program.MainForm.UpdateMainMenuItems9()
-                    End Sub)
-        Program.Answer(Sub(f As Form)
-                           Dim sw = CType(f, frm_OSSswitches)
-                           sw.chbox_AutoUploadCurHeat.Checked = autoUpload
-                           sw.chbox_AssistLiveStream.Checked = autoUpload
-                           sw.btn_OK.PerformClick()
-                       End Sub)
-        Dim oss As frm_OSS = Nothing
-        Program.Run(Sub()
-                        Program.MainForm.tsmi6.PerformClick()
-                        oss = CType(M11.Frm(1, 6), frm_OSS)
-                    End Sub)
+        Dim oss = ScoreSheetTests.OpenScoreSheets(Sub(f As Form)
+                                                      Dim sw = CType(f, frm_OSSswitches)
+                                                      sw.chbox_AutoUploadCurHeat.Checked = autoUpload
+                                                      sw.chbox_AssistLiveStream.Checked = autoUpload
+                                                      sw.btn_OK.PerformClick()
+                                                  End Sub)
         WaitForUploads(oss)
         Program.Messages.Clear()
         Return oss
