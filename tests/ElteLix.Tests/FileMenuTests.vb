@@ -248,15 +248,15 @@ Public Class FileMenuTests
         End Try
     End Sub
 
-    ''' <summary>Ticks the entry of id once Shown has made the entries, then presses OK.</summary>
-    Private Shared Sub MarkAndConfirm(f As frm_RST2, id As String)
+    ''' <summary>Ticks the entry of id once Shown has made the entries (or gives up), then presses OK.</summary>
+    Private Shared Sub MarkAndConfirm(f As frm_RST2, id As String, Optional tries As Integer = 100)
         Later(f, Sub()
                      Dim box = f.pnl_RestoreEntries.Controls.OfType(Of CheckBox).FirstOrDefault(Function(c) c.Text.StartsWith(id))
-                     If box Is Nothing Then
-                         MarkAndConfirm(f, id)
+                     If box Is Nothing AndAlso tries > 0 Then
+                         MarkAndConfirm(f, id, tries - 1)
                          Return
                      End If
-                     box.Checked = True
+                     If box IsNot Nothing Then box.Checked = True
                      f.btn_OK.PerformClick()
                  End Sub)
     End Sub
