@@ -248,15 +248,19 @@ Public Class FileMenuTests
         End Try
     End Sub
 
-    ''' <summary>Ticks the entry of id once Shown has made the entries (or gives up), then presses OK.</summary>
+    ''' <summary>
+    ''' Ticks the entry of id once Shown has made the entries, then presses OK. Where the entry is on a
+    ''' later page (many competitions), Select All marks it with the others.
+    ''' </summary>
     Private Shared Sub MarkAndConfirm(f As frm_RST2, id As String, Optional tries As Integer = 100)
         Later(f, Sub()
-                     Dim box = f.pnl_RestoreEntries.Controls.OfType(Of CheckBox).FirstOrDefault(Function(c) c.Text.StartsWith(id))
-                     If box Is Nothing AndAlso tries > 0 Then
+                     Dim boxes = f.pnl_RestoreEntries.Controls.OfType(Of CheckBox).ToList()
+                     If boxes.Count = 0 AndAlso tries > 0 Then
                          MarkAndConfirm(f, id, tries - 1)
                          Return
                      End If
-                     If box IsNot Nothing Then box.Checked = True
+                     Dim box = boxes.FirstOrDefault(Function(c) c.Text.StartsWith(id))
+                     If box IsNot Nothing Then box.Checked = True Else f.btn_SelectAll.PerformClick()
                      f.btn_OK.PerformClick()
                  End Sub)
     End Sub

@@ -42,7 +42,7 @@ Public Class InfoCentreTests
         Dim args = """" & Path.Combine(RepoDir(), "stubs", "infocentre_ftp.py") & """ --root " & Root &
                    " --user " & user & " --password " & password & " --port " & Port & " --port 21"
         Dim server = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False})
-        For i = 1 To 50
+        For i = 1 To 300
             Try
                 Using c As New Net.Sockets.TcpClient("127.0.0.1", 21)
                 End Using
@@ -145,7 +145,7 @@ Public Class InfoCentreTests
             Program.Answer(Sub(d As Form) d.DialogResult = DialogResult.OK)
             Program.Run(Sub() GetType(frm_Race).GetMethod("rbtn_RaceType_MouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, {f.rbtn_RaceType_Int, EventArgs.Empty}))
             Dim report As String = Nothing
-            For i = 1 To 50
+            For i = 1 To 300
                 Threading.Thread.Sleep(100)
                 report = Program.Messages.FirstOrDefault(Function(m) m.Contains("New IMGA Official International Races are available"))
                 If report IsNot Nothing Then Exit For

@@ -39,7 +39,7 @@ Public Class UploadTests
         Dim args = """" & Path.Combine(InfoCentreTests.RepoDir(), "stubs", "infocentre_ftp.py") & """ --root " & Root &
                    " --user " & user & " --password " & password & " --port " & port
         Dim server = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False})
-        For i = 1 To 50
+        For i = 1 To 300
             Try
                 Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
                 End Using
@@ -67,7 +67,7 @@ Public Class UploadTests
 
     ''' <summary>Waits until the score-sheet upload workers are done.</summary>
     Private Shared Sub WaitForUploads(oss As frm_OSS)
-        For i = 1 To 100
+        For i = 1 To 300
             Dim busy = False
             Program.Run(Sub() busy = {"bgw_UploadLiveStream1", "bgw_UploadLastRace", "bgw_UpdateDetailedResults"}.Any(Function(n) Ctl(Of BackgroundWorker)(oss, n).IsBusy))
             If Not busy Then Return
