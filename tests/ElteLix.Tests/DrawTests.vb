@@ -97,7 +97,7 @@ Public Class DrawTests
                             Next
                         End Sub)
             Assert.Contains(Program.Messages, Function(m) m.Contains("Draw of Teams.pdf"))
-            Dim text = PdfText(pdf)
+            Dim text = Program.PdfText(pdf)
             Assert.Contains("Session 2", text)
             For i = 1 To 8
                 Assert.Contains("Team " & i, text)
@@ -133,7 +133,7 @@ Public Class DrawTests
                             DrawForm().btn_AnalyseDraw.PerformClick()
                             pdf = spFullPrintFolderName & "Draw Analysis.pdf"
                         End Sub)
-            Dim text = PdfText(pdf)
+            Dim text = Program.PdfText(pdf)
             Assert.Contains("ride against each other twice. (" & expected.Count & ")", text)
             Dim listed = System.Text.RegularExpressions.Regex.Matches(text, "Team (\d) -- Team (\d)").Cast(Of System.Text.RegularExpressions.Match)().
                 Select(Function(m) Math.Min(CInt(m.Groups(1).Value), CInt(m.Groups(2).Value)) & "-" & Math.Max(CInt(m.Groups(1).Value), CInt(m.Groups(2).Value))).OrderBy(Function(x) x).ToList()
@@ -298,12 +298,4 @@ Public Class DrawTests
         End Try
     End Sub
 
-    Private Shared Function PdfText(file As String) As String
-        Dim psi As New Diagnostics.ProcessStartInfo("pdftotext", """" & file.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Diagnostics.Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
 End Class

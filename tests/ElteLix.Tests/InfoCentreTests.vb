@@ -6,9 +6,9 @@ Imports System.Windows.Forms
 ''' 21) need the /etc/hosts line "127.0.0.1 files.example scoring-info.example".
 ''' </summary>
 Public Class InfoCentreTests
-    Private Const Root As String = "/tmp/InfoCentreFtp"
+    Friend Const Root As String = "/tmp/InfoCentreFtp"
     Private Const Opened As String = "/tmp/InfoCentreOpened"
-    Private Const Country As String = "Norway"
+    Friend Const Country As String = "Norway"
     Private Shared ReadOnly Port As Integer = FreePort()
 
     Friend Shared Function RepoDir() As String
@@ -27,7 +27,7 @@ Public Class InfoCentreTests
     End Function
 
     ''' <summary>Starts the stand-in on the free port and on port 21, for the program's user and the password it sends.</summary>
-    Private Shared Function StartServer(Optional password As String = Nothing) As Process
+    Friend Shared Function StartServer(Optional password As String = Nothing) As Process
         If Directory.Exists(Root) Then Directory.Delete(Root, True)
         For Each d In {"public_html/doc", "public_html/download/IMGA", "public_html/CrashReports"}
             Directory.CreateDirectory(Path.Combine(Root, d))
@@ -54,14 +54,14 @@ Public Class InfoCentreTests
         Return server
     End Function
 
-    Private Shared Sub StopServer(server As Process)
+    Friend Shared Sub StopServer(server As Process)
         If Not server.HasExited Then server.Kill()
         server.WaitForExit()
         Program.CloseCompetition()
         Program.Messages.Clear()
     End Sub
 
-    Private Shared Function Uploaded(name As String) As String
+    Friend Shared Function Uploaded(name As String) As String
         Dim id = ""
         Program.Run(Sub() id = Comp.ID)
         Return Path.Combine(Root, "public_html/doc", Country, id, name)

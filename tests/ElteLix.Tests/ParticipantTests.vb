@@ -150,12 +150,7 @@ Public Class ParticipantTests
     Private Shared Function PdfText(title As String) As String
         Dim folder As String = Nothing
         Program.Run(Sub() folder = M12.spFullPrintFolderName.TrimEnd("\"c))
-        Dim psi As New ProcessStartInfo("pdftotext", """" & Path.Combine(folder, title & ".pdf") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
+        Return Program.PdfText(Path.Combine(folder, title & ".pdf"))
     End Function
 
     ' ---- Job 27: manage participants ----

@@ -92,6 +92,16 @@ Public NotInheritable Class Program
         Throw New Exception(failure.Message, failure)
     End Sub
 
+    ''' <summary>The text of a PDF the program wrote, through pdftotext (with options such as -layout).</summary>
+    Public Shared Function PdfText(file As String, Optional options As String = "") As String
+        Dim psi As New ProcessStartInfo("pdftotext", options & """" & file.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Using p = Process.Start(psi)
+            Dim text = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            Return text
+        End Using
+    End Function
+
     ''' <summary>Closes the open competition from the File menu, which enables its items as it drops down.</summary>
     Public Shared Sub CloseCompetition()
         Run(Sub()

@@ -156,15 +156,6 @@ Public Class RaceListTests
         End Try
     End Sub
 
-    Private Shared Function PdfText(file As String) As String
-        Dim psi As New ProcessStartInfo("pdftotext", """" & file.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
-
     <Fact>
     Public Sub RaceListAndEquipmentLayoutArePrintedToPdf()
         Try
@@ -181,8 +172,8 @@ Public Class RaceListTests
                         End Sub)
             Dim folder = M12.spFullPrintFolderName
             Assert.StartsWith("/var/tmp/SyveVel/PrintFolder/" & M12.sp_CompID & "_Print Cup_Bergen_20250614", folder.Replace("\", "/"))
-            Dim races = PdfText(folder & "Race List.pdf")
-            Dim layout = PdfText(folder & "Equipment Layout.pdf")
+            Dim races = Program.PdfText(folder & "Race List.pdf")
+            Dim layout = Program.PdfText(folder & "Equipment Layout.pdf")
             Program.Run(Sub()
                             Assert.Contains("Race List", races)
                             Assert.Contains("Print Cup", races)

@@ -10,42 +10,12 @@ Public Class ScoreSheetCorrectionTests
         Return ScoreSheetTests.Ctl(Of T)(owner, name)
     End Function
 
-    Private Shared Function Find(parent As Control, text As String) As Button
-        For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Text = text AndAlso c.Visible Then Return CType(c, Button)
-            Dim inner = Find(c, text)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
-
     ''' <summary>The next dialog is answered by its button with this text (closed if it has none, so a wrong box fails the test instead of hanging it).</summary>
     Private Shared Sub Press(text As String)
         Program.Answer(Sub(f As Form)
-                           Dim b = Find(f, text)
+                           Dim b = ScoreSheetTests.Find(f, text)
                            If b IsNot Nothing Then b.PerformClick() Else f.Close()
                        End Sub)
-    End Sub
-
-    ''' <summary>Opens the heat (unless it is the first), enters and closes all its races, then closes it.</summary>
-    Private Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer)
-        If s > 1 Or h > 1 Then
-            Program.Run(Sub()
-                            Ctl(Of Button(,))(oss, "btn_Heat")(s, h).PerformClick()
-                            Ctl(Of Button)(oss, "btn_OpenHeat").PerformClick()
-                        End Sub)
-        End If
-        For r = 1 To Comp.OsxNumRaces(s, h)
-            ScoreSheetTests.EnterRace(oss, r)
-            Dim race = r
-            Press("OK")   ' referee approval
-            Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(race).PerformClick())
-        Next
-        Program.Answer(Sub(f As Form)
-                           Ctl(Of TextBox)(f, "tbox_UserResponce").Text = "close"
-                           Find(f, "OK").PerformClick()
-                       End Sub)
-        Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
     End Sub
 
     ''' <summary>The next dialog, if it is a T, is answered by the action; any other dialog is closed.</summary>
@@ -90,7 +60,7 @@ Public Class ScoreSheetCorrectionTests
     Public Sub ClosedRacePointIsCorrectedAndTotalsAndPositionsRecalculated()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
-            RunHeat(oss, 1, 1)
+            ScoreSheetTests.RunHeat(oss, 1, 1)
             CorrectPoint(oss, 1, 4, "30")
             Program.Run(Sub()
                             Assert.Equal("30", Comp.OssRRE(1, 1, 1, 4))
@@ -195,7 +165,7 @@ Public Class ScoreSheetCorrectionTests
         Try
             For s = 1 To 2
                 For h = 1 To 2
-                    RunHeat(oss, s, h)
+                    ScoreSheetTests.RunHeat(oss, s, h)
                 Next
             Next
             For Each b In {"btn_PrintPSSAll", "btn_PrintAllResultsPDF"}
@@ -203,8 +173,8 @@ Public Class ScoreSheetCorrectionTests
                 Program.Answer(Sub(f As Form) CType(f, frm_PrtSS).btn_OK.PerformClick())
                 Program.Run(Sub() Ctl(Of Button)(oss, name).PerformClick())
             Next
-            Dim sheet = ScoreSheetTests.PdfText(PrintFolder() & "Score Sheet.pdf")
-            Dim results = ScoreSheetTests.PdfText(PrintFolder() & "Race Results.pdf")
+            Dim sheet = Program.PdfText(PrintFolder() & "Score Sheet.pdf")
+            Dim results = Program.PdfText(PrintFolder() & "Race Results.pdf")
             For Each t In {sheet, results}
                 Assert.Contains("Session 1, Heat 1", t)
                 Assert.Contains("Session 2, Heat 2", t)
@@ -224,7 +194,7 @@ Public Class ScoreSheetCorrectionTests
         Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
             Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintAddInfoSessions").PerformClick())
-            Dim text = ScoreSheetTests.PdfText(PrintFolder() & "Heat Info Sessions.pdf")
+            Dim text = Program.PdfText(PrintFolder() & "Heat Info Sessions.pdf")
             Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
             Assert.True(at("Session 1, Heat 1") < at("Team 4") AndAlso at("Team 4") < at("Session 1, Heat 2"), text)
             Assert.True(at("Session 2, Heat 2") < text.LastIndexOf("Team 1", StringComparison.Ordinal), text)
@@ -240,11 +210,11 @@ Public Class ScoreSheetCorrectionTests
         Try
             For s = 1 To 2
                 For h = 1 To 2
-                    RunHeat(oss, s, h)
+                    ScoreSheetTests.RunHeat(oss, s, h)
                 Next
             Next
             Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintIndividualEndResults").PerformClick())
-            Dim text = ScoreSheetTests.PdfText(PrintFolder() & "Individual End Results.pdf")
+            Dim text = Program.PdfText(PrintFolder() & "Individual End Results.pdf")
             Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
             Assert.True(at("58 points") > 0 AndAlso at("58 points") < at("46 points") AndAlso at("46 points") < at("34 points") AndAlso at("34 points") < at("22 points"), text)
         Finally
@@ -258,7 +228,7 @@ Public Class ScoreSheetCorrectionTests
     Public Sub RaceIsDeletedFromASessionWithoutPoints()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
         Try
-            RunHeat(oss, 1, 1)
+            ScoreSheetTests.RunHeat(oss, 1, 1)
             Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeRaces.PerformClick()))
             Expect(Of frm_ChOss2)(Sub(f) f.BeginInvoke(Sub()
                                                           Ctl(Of Button())(f, "btn_Session")(2).PerformClick()

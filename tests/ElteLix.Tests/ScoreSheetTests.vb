@@ -12,7 +12,7 @@ Public Class ScoreSheetTests
         Return CType(owner.GetType().GetField(name, flags).GetValue(owner), T)
     End Function
 
-    Private Shared Function Find(parent As Control, text As String) As Button
+    Friend Shared Function Find(parent As Control, text As String) As Button
         For Each c As Control In parent.Controls
             If TypeOf c Is Button AndAlso c.Text = text AndAlso c.Visible Then Return CType(c, Button)
             Dim inner = Find(c, text)
@@ -100,8 +100,11 @@ Public Class ScoreSheetTests
                     End Sub)
     End Sub
 
-    ''' <summary>Opens the heat (unless it is the first), enters and closes all its races, then closes it.</summary>
-    Friend Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer)
+    ''' <summary>
+    ''' Opens the heat (unless it is the first), enters and closes all its races, then closes it;
+    ''' afterClose, if given, runs after each race and the heat are closed.
+    ''' </summary>
+    Friend Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer, Optional afterClose As Action = Nothing)
         If s > 1 Or h > 1 Then
             Program.Run(Sub()
                             Ctl(Of Button(,))(oss, "btn_Heat")(s, h).PerformClick()
@@ -113,22 +116,15 @@ Public Class ScoreSheetTests
             Dim race = r
             Press("OK")   ' referee approval
             Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(race).PerformClick())
+            afterClose?.Invoke()
         Next
         Program.Answer(Sub(f As Form)
                            Ctl(Of TextBox)(f, "tbox_UserResponce").Text = "close"
                            Find(f, "OK").PerformClick()
                        End Sub)
         Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
+        afterClose?.Invoke()
     End Sub
-
-    Friend Shared Function PdfText(file As String) As String
-        Dim psi As New Diagnostics.ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Diagnostics.Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
 
     Private Shared Function PrintFolder() As String
         Return ("/var/tmp/SyveVel/PrintFolder/" & FindFileName(sp_CompFileName, True) & "/")
@@ -156,7 +152,7 @@ Public Class ScoreSheetTests
             Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintSession1").PerformClick())
             Dim pdf = PrintFolder() & "Results Session 1.pdf"
             Assert.True(File.Exists(pdf), pdf)
-            Dim text = PdfText(pdf)
+            Dim text = Program.PdfText(pdf)
             Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
             Assert.True(at("29") > 0 AndAlso at("29") < at("23") AndAlso at("23") < at("17") AndAlso at("17") < at("11"), text)
             Assert.Contains("Team 1", text)

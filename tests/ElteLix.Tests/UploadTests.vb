@@ -7,62 +7,12 @@ Imports System.Windows.Forms
 ''' GlobVar.FtpPublicPath on a free port.
 ''' </summary>
 Public Class UploadTests
-    Private Const Root As String = "/tmp/UploadTestsFtp"
-    Private Const Country As String = "Norway"
-
     Private Shared Function Ctl(Of T)(owner As Object, name As String) As T
-        Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance
-        Dim p = owner.GetType().GetProperty(name, flags)
-        If p IsNot Nothing Then Return CType(p.GetValue(owner), T)
-        Return CType(owner.GetType().GetField(name, flags).GetValue(owner), T)
+        Return ScoreSheetTests.Ctl(Of T)(owner, name)
     End Function
 
     Private Shared Function Invoke(Of T)(owner As Object, name As String, ParamArray args As Object()) As T
         Return CType(owner.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(owner, args), T)
-    End Function
-
-    ''' <summary>Starts the stand-in for the program's user and the password it sends, and points the program at it.</summary>
-    Private Shared Function StartServer() As Process
-        If Directory.Exists(Root) Then Directory.Delete(Root, True)
-        Directory.CreateDirectory(Path.Combine(Root, "public_html/doc"))
-        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-        l.Start()
-        Dim port = CType(l.LocalEndpoint, Net.IPEndPoint).Port
-        l.Stop()
-        Dim user = "", password = ""
-        Program.Run(Sub()
-                        GlobVar.FtpPublicPath = "ftp://127.0.0.1:" & port & "/public_html/doc/"
-                        GlobVar.Country = Country
-                        user = GlobVar.FtpSite
-                        password = EncryptFtpPassword(GlobVar.FtpPwdVisible)
-                    End Sub)
-        Dim args = """" & Path.Combine(InfoCentreTests.RepoDir(), "stubs", "infocentre_ftp.py") & """ --root " & Root &
-                   " --user " & user & " --password " & password & " --port " & port
-        Dim server = Process.Start(New ProcessStartInfo("/usr/bin/python3", args) With {.UseShellExecute = False})
-        For i = 1 To 300
-            Try
-                Using c As New Net.Sockets.TcpClient("127.0.0.1", port)
-                End Using
-                Exit For
-            Catch ex As Net.Sockets.SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
-        Return server
-    End Function
-
-    Private Shared Sub StopServer(server As Process)
-        If Not server.HasExited Then server.Kill()
-        server.WaitForExit()
-        Program.CloseCompetition()
-        Program.Messages.Clear()
-    End Sub
-
-    ''' <summary>The file as the server holds it in Country/CompID, or Nothing.</summary>
-    Private Shared Function Uploaded(name As String) As String
-        Dim id = ""
-        Program.Run(Sub() id = Comp.ID)
-        Return Path.Combine(Root, "public_html/doc", Country, id, name)
     End Function
 
     ''' <summary>Waits until the score-sheet upload workers are done.</summary>
@@ -75,15 +25,6 @@ Public Class UploadTests
         Next
         Throw New TimeoutException("uploads still running")
     End Sub
-
-    Private Shared Function PdfText(file As String) As String
-        Dim psi As New ProcessStartInfo("pdftotext", """" & file.Replace("\", "/") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
-    End Function
 
     ''' <summary>A saved two-session team competition of eight teams with its Draw screen open and both sessions drawn.</summary>
     Private Shared Function DrawnCompetition() As frm_Draw
@@ -120,7 +61,7 @@ Public Class UploadTests
     ' Job 34: the draw is printed and its PDF, the draw text and the competition info go to Country/CompID.
     <Fact>
     Public Sub DrawUploadPutsCompInfoDrawTextAndPdfIntoTheCompetitionFolder()
-        Dim server = StartServer()
+        Dim server = InfoCentreTests.StartServer()
         Try
             Dim draw = DrawnCompetition()
             Dim compInfo = "", pdf = "", first = ""
@@ -131,23 +72,23 @@ Public Class UploadTests
                             first = Comp.DrawName(1, 1, 1)
                         End Sub)
             Assert.DoesNotContain(Program.Messages, Function(m) m.Contains("FTP"))
-            Assert.Equal(compInfo, File.ReadAllText(Uploaded("CompInfo.txt")))
-            Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(Uploaded("TheDraw.pdf")))
-            Assert.Contains("Team 8", PdfText(pdf))
-            Dim text = File.ReadAllLines(Uploaded("TheDraw.txt"))
+            Assert.Equal(compInfo, File.ReadAllText(InfoCentreTests.Uploaded("CompInfo.txt")))
+            Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(InfoCentreTests.Uploaded("TheDraw.pdf")))
+            Assert.Contains("Team 8", Program.PdfText(pdf))
+            Dim text = File.ReadAllLines(InfoCentreTests.Uploaded("TheDraw.txt"))
             ' version, dummy line, blank, 2 sessions to read, 2 sessions, 2+2 heats, 4x4 lines, 2 labels, 2x8 units, 16 names
             Assert.Equal({"2", "2", "2", "2", "4", "4", "4", "4", "Session 1", "Session 2", "8", "8", first}, text.Skip(3).Take(13).ToArray())
             Assert.Equal(15 + 16, text.Length)
             Assert.Equal(8, text.Skip(15).Take(8).Distinct().Count())
         Finally
-            StopServer(server)
+            InfoCentreTests.StopServer(server)
         End Try
     End Sub
 
     ' Job 34 rule: a draw whose heats differ by more than one line is refused before anything is sent.
     <Fact>
     Public Sub UnevenDrawIsNotUploaded()
-        Dim server = StartServer()
+        Dim server = InfoCentreTests.StartServer()
         Try
             Dim draw = DrawnCompetition()
             Program.Run(Sub()
@@ -156,20 +97,11 @@ Public Class UploadTests
                             draw.btn_UploadDraw.PerformClick()
                         End Sub)
             Assert.Contains(Program.Messages, Function(m) m.Contains("This Draw can not be Uploaded."))
-            Assert.False(Directory.Exists(Path.Combine(Root, "public_html/doc", Country)))
+            Assert.False(Directory.Exists(Path.Combine(InfoCentreTests.Root, "public_html/doc", InfoCentreTests.Country)))
         Finally
-            StopServer(server)
+            InfoCentreTests.StopServer(server)
         End Try
     End Sub
-
-    Private Shared Function Find(parent As Control, text As String) As Button
-        For Each c As Control In parent.Controls
-            If TypeOf c Is Button AndAlso c.Text = text AndAlso c.Visible Then Return CType(c, Button)
-            Dim inner = Find(c, text)
-            If inner IsNot Nothing Then Return inner
-        Next
-        Return Nothing
-    End Function
 
     ''' <summary>
     ''' A two-session team competition of eight teams with races and draw set through Comp, and its
@@ -187,49 +119,18 @@ Public Class UploadTests
         Return oss
     End Function
 
-    ''' <summary>Enters points race by race (line l scores 5 - l, in race 1 l), closing each race, then closes the heat.</summary>
-    Private Shared Sub RunHeat(oss As frm_OSS, s As Integer, h As Integer)
-        If s > 1 Or h > 1 Then
-            Program.Run(Sub()
-                            Ctl(Of Button(,))(oss, "btn_Heat")(s, h).PerformClick()
-                            Ctl(Of Button)(oss, "btn_OpenHeat").PerformClick()
-                        End Sub)
-        End If
-        Dim races = 0
-        Program.Run(Sub() races = Comp.OsxNumRaces(s, h))
-        For r = 1 To races
-            Dim race = r
-            Program.Run(Sub()
-                            Dim rre = Ctl(Of TextBox(,))(oss, "tbox_RRE")
-                            For l = 1 To 4
-                                rre(race, l).Focus()
-                                rre(race, l).Text = CStr(If(race = 1, l, 5 - l))
-                            Next
-                        End Sub)
-            Program.Answer(Sub(f As Form) Find(f, "OK").PerformClick())   ' referee approval
-            Program.Run(Sub() Ctl(Of Button())(oss, "btn_CloseRace")(race).PerformClick())
-            WaitForUploads(oss)
-        Next
-        Program.Answer(Sub(f As Form)
-                           Ctl(Of TextBox)(f, "tbox_UserResponce").Text = "close"
-                           Find(f, "OK").PerformClick()
-                       End Sub)
-        Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
-        WaitForUploads(oss)
-    End Sub
-
     ' Job 43: with session 1 closed, the summary results are printed and go to Country/CompID with
     ' the competition info; the live updates stay off while the auto-upload switch is off.
     <Fact>
     Public Sub SummaryResultsUploadPutsSumResTextAndPdfIntoTheCompetitionFolder()
-        Dim server = StartServer()
+        Dim server = InfoCentreTests.StartServer()
         Try
             Dim oss = OpenScoreSheets(False)
-            RunHeat(oss, 1, 1)
-            RunHeat(oss, 1, 2)
-            Assert.False(Directory.Exists(Path.Combine(Root, "public_html/doc", Country)))
+            ScoreSheetTests.RunHeat(oss, 1, 1, Sub() WaitForUploads(oss))
+            ScoreSheetTests.RunHeat(oss, 1, 2, Sub() WaitForUploads(oss))
+            Assert.False(Directory.Exists(Path.Combine(InfoCentreTests.Root, "public_html/doc", InfoCentreTests.Country)))
             ' Another competition's folder is there already, so only this competition's folder is made.
-            Directory.CreateDirectory(Path.Combine(Root, "public_html/doc", Country, "Comp1"))
+            Directory.CreateDirectory(Path.Combine(InfoCentreTests.Root, "public_html/doc", InfoCentreTests.Country, "Comp1"))
             Dim compInfo = "", sumRes = "", pdf = ""
             Program.Answer(Sub(f As Form) CType(f, frm_PrtSesSum).btn_OK.PerformClick())
             Program.Run(Sub()
@@ -239,14 +140,14 @@ Public Class UploadTests
                             pdf = spFullPrintFolderName & "Summary Results.pdf"
                         End Sub)
             Assert.DoesNotContain(Program.Messages, Function(m) m.Contains("FTP"))
-            Assert.Equal(compInfo, File.ReadAllText(Uploaded("CompInfo.txt")))
-            Assert.Equal(sumRes, File.ReadAllText(Uploaded("SumRes.txt")))
+            Assert.Equal(compInfo, File.ReadAllText(InfoCentreTests.Uploaded("CompInfo.txt")))
+            Assert.Equal(sumRes, File.ReadAllText(InfoCentreTests.Uploaded("SumRes.txt")))
             Assert.Contains("Team 1" & vbCrLf & "29" & vbCrLf, sumRes)
-            Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(Uploaded("SumRes.pdf")))
-            Assert.Contains("Team 1", PdfText(pdf))
-            Assert.Equal({"CompInfo.txt", "SumRes.pdf", "SumRes.txt"}, Directory.GetFiles(Path.GetDirectoryName(Uploaded("x"))).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+            Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(InfoCentreTests.Uploaded("SumRes.pdf")))
+            Assert.Contains("Team 1", Program.PdfText(pdf))
+            Assert.Equal({"CompInfo.txt", "SumRes.pdf", "SumRes.txt"}, Directory.GetFiles(Path.GetDirectoryName(InfoCentreTests.Uploaded("x"))).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
         Finally
-            StopServer(server)
+            InfoCentreTests.StopServer(server)
         End Try
     End Sub
 
@@ -255,7 +156,7 @@ Public Class UploadTests
     ' btn_TestUpload the detailed results of the heat shown.
     <Fact>
     Public Sub LiveUpdatesFollowTheScoreSheetsWhenAutoUploadIsOn()
-        Dim server = StartServer()
+        Dim server = InfoCentreTests.StartServer()
         Try
             Dim oss = OpenScoreSheets(True)
             Dim expected = ""
@@ -263,19 +164,19 @@ Public Class UploadTests
                             Assert.True(Comp.OSSAutoUploadMode)
                             expected = Invoke(Of String)(oss, "CreateWebLiveStream1")
                         End Sub)
-            Assert.Equal(expected, File.ReadAllText(Uploaded("LiveStream1.txt")))
-            Assert.True(File.Exists(Uploaded("CompInfo.txt")))
-            RunHeat(oss, 1, 1)
+            Assert.Equal(expected, File.ReadAllText(InfoCentreTests.Uploaded("LiveStream1.txt")))
+            Assert.True(File.Exists(InfoCentreTests.Uploaded("CompInfo.txt")))
+            ScoreSheetTests.RunHeat(oss, 1, 1, Sub() WaitForUploads(oss))
             Dim lastHeat = "", liveStream2 = "", detailed = ""
             Program.Run(Sub()
                             lastHeat = Invoke(Of String)(oss, "CreateWebLastHeat", 1, 1)
                             liveStream2 = Invoke(Of String)(oss, "CreateWebLiveStream2", 1, 1)
                             detailed = Invoke(Of String)(oss, "CreateDetailedResults", 1, 1)
                         End Sub)
-            Assert.Equal(lastHeat, File.ReadAllText(Uploaded("LastHeat.txt")))
+            Assert.Equal(lastHeat, File.ReadAllText(InfoCentreTests.Uploaded("LastHeat.txt")))
             Assert.Contains("Team 1" & vbNewLine & "Team 2" & vbNewLine, lastHeat)
-            Assert.Equal(liveStream2, File.ReadAllText(Uploaded("LiveStream2.txt")))
-            Assert.Equal(detailed, File.ReadAllText(Uploaded("DetailedResults.txt")))
+            Assert.Equal(liveStream2, File.ReadAllText(InfoCentreTests.Uploaded("LiveStream2.txt")))
+            Assert.Equal(detailed, File.ReadAllText(InfoCentreTests.Uploaded("DetailedResults.txt")))
             Assert.Contains("Pos." & vbCrLf & "Team 1" & vbCrLf, detailed)
             Assert.DoesNotContain(Program.Messages, Function(m) m.Contains("FTP") OrElse m.Contains("not set"))
             ' The test button sends the detailed results of the heat on screen, heat 2.
@@ -285,19 +186,19 @@ Public Class UploadTests
                         End Sub)
             WaitForUploads(oss)
             Program.Run(Sub() detailed = Invoke(Of String)(oss, "CreateDetailedResults", 1, 2))
-            Assert.Equal(detailed, File.ReadAllText(Uploaded("DetailedResults.txt")))
+            Assert.Equal(detailed, File.ReadAllText(InfoCentreTests.Uploaded("DetailedResults.txt")))
             Assert.StartsWith(sp_thisGP_VersionReleaseFix & vbCrLf & "Part 1 **********" & vbCrLf & "12" & vbCrLf, detailed)
             ' Without a country the test button only says so.
-            File.Delete(Uploaded("DetailedResults.txt"))
+            File.Delete(InfoCentreTests.Uploaded("DetailedResults.txt"))
             Program.Run(Sub()
                             GlobVar.Country = ""
                             Ctl(Of Button)(oss, "btn_TestUpload").PerformClick()
                         End Sub)
             WaitForUploads(oss)
             Assert.Contains(Program.Messages, Function(m) m.Contains("Area/Country is not set"))
-            Assert.False(File.Exists(Uploaded("DetailedResults.txt")))
+            Assert.False(File.Exists(InfoCentreTests.Uploaded("DetailedResults.txt")))
         Finally
-            StopServer(server)
+            InfoCentreTests.StopServer(server)
         End Try
     End Sub
 End Class

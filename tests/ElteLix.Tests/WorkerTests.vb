@@ -46,12 +46,7 @@ Public Class WorkerTests
     Private Shared Function PdfText(name As String) As String
         Dim file = PdfFile(name)
         Assert.True(IO.File.Exists(file), "missing " & file)
-        Dim psi As New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-        Using p = Diagnostics.Process.Start(psi)
-            Dim text = p.StandardOutput.ReadToEnd()
-            p.WaitForExit()
-            Return text
-        End Using
+        Return Program.PdfText(file, "-layout ")
     End Function
 
     Private Shared Function Pages(text As String) As Integer
