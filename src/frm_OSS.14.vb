@@ -440,11 +440,11 @@ Partial Public Class frm_OSS
 
             If tpAutoTest = False Then
                 Dim Msg(4) As String
-                Msg(0) = "Semi-Finals must be opened manually."
-                Msg(1) = "From this version of SyveVel, Semi-Finals can be run simultaneously." & vbCr & vbCr
-                Msg(2) = "That is more than one Semi-Final can be open at any time." & vbCr & vbCr
-                Msg(3) = "As a consequence of this the Semi-Finals must be opened manually in the sequence and number you intend to run them." & vbCr & vbCr
-                Msg(4) = "Use the button labelled 'Open this Semi-Final' to open a Semi-Final."
+                Msg(0) = "Finals must be opened manually."
+                Msg(1) = "From this version of SyveVel, finals can be run in any sequence." & vbCr & vbCr
+                Msg(2) = "As a consequence of this the finals must be opened manually in the sequence you intend to run them." & vbCr & vbCr
+                Msg(3) = "Use the button labelled 'Open this Final' to open a final." & vbCr & vbCr
+                Msg(4) = "Only one final can be opened at any time."
                 gpMsgBox(Msg(1) & Msg(2) & Msg(3) & Msg(4), Msg(0), gpMsgBoxButtons.OK, gpMsgBoxIcon.Information, 1)
             End If
         End If

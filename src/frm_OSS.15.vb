@@ -14,9 +14,9 @@ Partial Public Class frm_OSS
     Dim lbl_TBG_Title(,) As System.Windows.Forms.Label          ' Holds the TBG Title (PanelTieBreak)
     Dim lbl_TB_Name(,,) As System.Windows.Forms.Label           ' Holds the Unit Name (PanelTieBreak)
     Dim lbl_TB_Points(,,) As System.Windows.Forms.Label         ' Holds the Scored Points (PanelTieBreak)
-    Dim btn_TieBreakPrint() As System.Windows.Forms.Button
-    Dim lbl_TieBreak1() As System.Windows.Forms.Label           ' Holds the Title (PanelTieBreak)
-    Dim lbl_TieBreak2() As System.Windows.Forms.Label           ' Holds the Title (PanelTieBreak)
+    Dim btn_TieBreakPrint(2) As System.Windows.Forms.Button
+    Dim lbl_TieBreak1(2) As System.Windows.Forms.Label           ' Holds the Title (PanelTieBreak)
+    Dim lbl_TieBreak2(2) As System.Windows.Forms.Label           ' Holds the Title (PanelTieBreak)
 
     '----------------------------------------------------------------------------------
 

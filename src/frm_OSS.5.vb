@@ -42,7 +42,7 @@ Partial Public Class frm_OSS
             ElseIf OssHS(cS, cH) = HeatStatus.Closed Or OssHS(cS, cH) = HeatStatus.ClosedSorted Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Heat"
-            ElseIf OssHS(cS, cH) = HeatStatus.NotLoaded Then
+            ElseIf OssHS(cS, cH) = HeatStatus.NotOpenedYet Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Heat"
             Else
@@ -60,7 +60,7 @@ Partial Public Class frm_OSS
             ElseIf OssHS(cS, cH) = HeatStatus.Closed Or OssHS(cS, cH) = HeatStatus.ClosedSorted Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Semi-Final"
-            ElseIf OssHS(cS, cH) = HeatStatus.NotLoaded Then
+            ElseIf OssHS(cS, cH) = HeatStatus.NotOpenedYet Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Semi-Final"
             Else
@@ -78,7 +78,7 @@ Partial Public Class frm_OSS
             ElseIf OssHS(cS, cH) = HeatStatus.Closed Or OssHS(cS, cH) = HeatStatus.ClosedSorted Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Final"
-            ElseIf OssHS(cS, cH) = HeatStatus.NotLoaded Then
+            ElseIf OssHS(cS, cH) = HeatStatus.NotOpenedYet Then
                 btn_OpenHeat.Visible = True
                 btn_OpenHeat.Text = "Open this Final"
             Else

@@ -20,9 +20,9 @@ Partial Public Class frm_OSS
 
     '---------------- TieBreak Variablen
     '--- Steuerelemente in gemeinsamer Verwendung mehrerer TBs
-    Private pnl_TB() As Panel
+    Private pnl_TB(2) As Panel
     Private cbox_TB_Pos(,,) As ComboBox   'Index: TB, Nbr, Pos
-    Private lbl_TB_Status() As Label
+    Private lbl_TB_Status(2) As Label
     '--- Steuerelemente für HS-INFOS oben bei Zeitfahren
     Private lbl_HeatHeading1 As Label
     Private lbl_HeatHeading2 As Label

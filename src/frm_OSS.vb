@@ -27,14 +27,14 @@ Partial Public Class frm_OSS
     Dim TB_Exists(2) As Boolean 'Both TB
     Dim TB_Status(2) As M14.TBStatus
 
-    Dim TB_NumGroups() As Integer  'With number of groups after processed
-    Dim TB_NumTPIinGroups(,) As Integer
-    Dim TB_GroupDescription(,) As String
-    Dim TB_StartLowestFinal(,) As String
-    Dim TB_Processed(,) As Boolean
-    Dim TB_Pos(,,) As String
+    Dim TB_NumGroups(2) As Integer  'With number of groups after processed
+    Dim TB_NumTPIinGroups(2, 0) As Integer
+    Dim TB_GroupDescription(2, 0) As String
+    Dim TB_StartLowestFinal(2, 0) As String
+    Dim TB_Processed(2, 0) As Boolean
+    Dim TB_Pos(2, 0, 0) As String
 
-    Dim TB_UnitID(,,) As String
+    Dim TB_UnitID(2, 0, 0) As String
 
     Dim btn_AHK1 As Button
     Dim btn_AHK2 As Button

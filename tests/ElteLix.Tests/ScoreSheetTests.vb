@@ -31,8 +31,8 @@ Public Class ScoreSheetTests
         Return If(race = 1, line, 5 - line)
     End Function
 
-    ''' <summary>Creates the competition, its races, teams and draw, and opens the score sheets.</summary>
-    Friend Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing) As frm_OSS
+    ''' <summary>Creates the competition, its races, teams, draw and (with final) its A and B finals, and opens the score sheets.</summary>
+    Friend Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing, Optional final As Boolean = False, Optional semi As Boolean = False) As frm_OSS
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
@@ -40,10 +40,11 @@ Public Class ScoreSheetTests
                         f.tbox_CompPlace.Text = "Here"
                         f.rbtn_Team.Checked = True
                         f.rbtn_2sessions.Checked = True
-                        f.rbtn_0finals.Checked = True
+                        If final Then f.rbtn_1finals.Checked = True Else f.rbtn_0finals.Checked = True
                         f.btn_Save.PerformClick()
+                        If semi Then Comp.NumSemiFinals = 1
                         Program.MainForm.tsmi2.PerformClick()
-                        For s = 1 To Comp.NumSessions
+                        For s = 1 To Comp.LastFinal
                             For r = 1 To Comp.NumRaces(s)
                                 Comp.RaceName(s, r) = "Race " & r
                             Next
@@ -79,6 +80,7 @@ Public Class ScoreSheetTests
                         Comp.FormIsSaved(4) = True
                         Comp.FormHasMandentoryData(1, 4) = True
                         Program.MainForm.UpdateMainMenuItems9()
+                        If final Then Program.MainForm.tsmi5.PerformClick()
                     End Sub)
         Program.Answer(If(switches, Sub(f As Form) f.Close()))   ' the score-sheet switches offered on first opening
         Program.Run(Sub()
@@ -156,6 +158,128 @@ Public Class ScoreSheetTests
             Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
             Assert.True(at("29") > 0 AndAlso at("29") < at("23") AndAlso at("23") < at("17") AndAlso at("17") < at("11"), text)
             Assert.Contains("Team 1", text)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ''' <summary>Units in lines 1 to 4 of heat h of session s, sorted.</summary>
+    Private Shared Function Units(s As Integer, h As Integer) As String()
+        Return Enumerable.Range(1, 4).Select(Function(l) Comp.Draw(s, h, l)).OrderBy(Function(u) u).ToArray()
+    End Function
+
+    ' Issue 17, items 1 and 2: a heat closed empty opens again; closing the last session heat ranks
+    ' the teams into the A and B finals, which are opened from the screen, scored, closed and printed.
+    <Fact>
+    Public Sub SessionsRankTheTeamsIntoFinalsThatAreOpenedScoredAndPrinted()
+        Dim oss = OpenScoreSheets(final:=True)
+        Try
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
+            Program.Run(Sub()
+                            Assert.Equal(M14.HeatStatus.NotOpenedYet, Comp.OssHS(1, 1))
+                            Ctl(Of Button)(oss, "btn_OpenHeat").PerformClick()
+                            Assert.Equal(M14.HeatStatus.Active, Comp.OssHS(1, 1))
+                        End Sub)
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            Dim f = 0
+            Program.Run(Sub()
+                            f = Comp.FirstFinal
+                            ' Teams 1 and 5 have 58 points, 2 and 6 46, 3 and 7 34, 4 and 8 22.
+                            Assert.Equal({"u1", "u2", "u5", "u6"}, Units(f, 1))
+                            Assert.Equal({"u3", "u4", "u7", "u8"}, Units(f, 2))
+                        End Sub)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("'Open this Final'"))
+            RunHeat(oss, f, 1)
+            RunHeat(oss, f, 2)
+            Dim rows As New List(Of String)
+            Program.Run(Sub()
+                            For h = 1 To 2
+                                Assert.Equal(M14.HeatStatus.Closed, Comp.OssHS(f, h))
+                                rows.Add("1\)\s+" & Comp.UnitName(Comp.Draw(f, h, 1)) & "\s+" & Comp.OssTotal(f, h, 1) & "\s")
+                            Next
+                        End Sub)
+            Program.Answer(Sub(x As Form) CType(x, frm_PrtSesSum).btn_OK.PerformClick())
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_PrintFinals1").PerformClick())
+            Dim text = Program.PdfText(PrintFolder() & "Results Finals.pdf", "-layout ")
+            Assert.All(rows, Sub(r) Assert.Matches(r, text))
+            Assert.DoesNotContain(Program.Messages, Function(m) m.Contains("Internal Error"))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Issue 17, item 1 with one semi-final (the competition file's NumSemiFinals, which the
+    ' competition screen does not offer): the sessions fill the semi-final, and its results the final.
+    <Fact>
+    Public Sub SemiFinalRanksTheTeamsIntoTheFinal()
+        Dim oss = OpenScoreSheets(final:=True, semi:=True)
+        Try
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            Dim sf = 0, f = 0
+            Program.Run(Sub()
+                            sf = Comp.FirstSemiFinal
+                            f = Comp.FirstFinal
+                            Assert.Equal(Enumerable.Range(1, 8).Select(Function(i) "u" & i), Units(sf, 1).Concat(Units(sf, 2)).OrderBy(Function(u) u))
+                        End Sub)
+            Program.Messages.Clear()
+            RunHeat(oss, sf, 1)
+            RunHeat(oss, sf, 2)
+            Program.Run(Sub() Assert.Equal({Comp.Draw(sf, 1, 1), Comp.Draw(sf, 1, 2), Comp.Draw(sf, 2, 1), Comp.Draw(sf, 2, 2)}.OrderBy(Function(u) u), Units(f, 1)))
+            Assert.Contains(Program.Messages, Function(m) m.Contains("'Open this Final'"))
+            RunHeat(oss, f, 1)
+            Program.Run(Sub() Assert.Equal(M14.HeatStatus.Closed, Comp.OssHS(f, 1)))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' Issue 17, item 1: a tie across the A and B finals leaves its places open on the tie-break
+    ' panel, and the places set there fill the finals.
+    <Fact>
+    Public Sub TieAcrossTheFinalsIsSettledOnTheTieBreakPanel()
+        Dim oss = OpenScoreSheets(final:=True)
+        Try
+            ' Teams 2 and 4 change lines in heat 2.2: Teams 2, 3, 4 and 7 all end on 34 points.
+            Program.Run(Sub()
+                            Dim t = Comp.Draw(2, 2, 2)
+                            Comp.Draw(2, 2, 2) = Comp.Draw(2, 2, 4)
+                            Comp.Draw(2, 2, 4) = t
+                        End Sub)
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            Dim f = 0
+            Program.Run(Sub()
+                            f = Comp.FirstFinal
+                            Assert.Equal({"u1", "u5", "u6", "uTB"}, Units(f, 1))
+                            Assert.Equal({"u8", "uTB", "uTB", "uTB"}, Units(f, 2))
+                            Ctl(Of Button)(oss, "btn_TBsBeforeFinals").PerformClick()
+                            Dim order = {"Team 7", "Team 4", "Team 3", "Team 2"}
+                            For l = 1 To 4
+                                Dim box = Ctl(Of ComboBox(,,))(oss, "cbox_TB_Pos")(2, 1, l)
+                                box.Focus()
+                                box.SelectedIndex = Array.IndexOf(order, Ctl(Of Label(,,))(oss, "lbl_TB_Name")(2, 1, l).Text) + 1
+                            Next
+                        End Sub)
+            Program.Answer(Sub(x As Form)
+                               Ctl(Of TextBox)(x, "tbox_UserResponce").Text = "close"
+                               Find(x, "OK").PerformClick()
+                           End Sub)
+            Program.Run(Sub() Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick())
+            Program.Run(Sub()
+                            Assert.Equal({"u1", "u5", "u6", "u7"}, Units(f, 1))
+                            Assert.Equal({"u2", "u3", "u4", "u8"}, Units(f, 2))
+                        End Sub)
         Finally
             CloseComp()
         End Try
