@@ -442,6 +442,7 @@ Partial Public Class frm_OSS
 				tbox_TeamHCo2(i).BackColor = Comp.OSSTPIHatColor(i)
 			Next
 			RegistrateUserInput()
+			WriteCompFile(sp_CompFileName)
 		End If
 	End Sub
 

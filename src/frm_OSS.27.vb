@@ -538,6 +538,13 @@ Partial Public Class frm_OSS
     '*****************************************************************************************************
     '*****************************************************************************************************
     Private Sub AutoUpdateWideScreen(ByVal HeatInProgress As Boolean)
+        Dim MyArgs As WSArguments
+        If Not AssistLiveStream Then Exit Sub
+        If bgw_UpdateWideScreen.IsBusy Then Exit Sub
+
+        MyArgs = New WSArguments
+        MyArgs.HeatInProgress = HeatInProgress
+        bgw_UpdateWideScreen.RunWorkerAsync(MyArgs)
     End Sub
 
     ''' <summary>

@@ -130,6 +130,27 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
+    ' Issue 18 item 8: hat colours saved in frm_ConfHatCols are in the competition file at once.
+    <Fact>
+    Public Sub HatColoursAreWrittenToTheCompetitionFileWhenSaved()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            Expect(Of frm_ConfHatCols)(Sub(f)
+                                          Ctl(Of TextBox())(f, "tbox_Name")(1).Text = "Pink"
+                                          f.btn_Save.PerformClick()
+                                          f.btn_Close.PerformClick()
+                                      End Sub)
+            Dim compFile = ""
+            Program.Run(Sub()
+                            Ctl(Of Button)(oss, "btn_ConfHatColor").PerformClick()
+                            compFile = spCompFolder & sp_CompFileName
+                        End Sub)
+            Assert.Contains("OssTPIHatColName, Key=1, Value=Pink", File.ReadAllText(compFile))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
     ' Issue 12 / job 36: after race 1 is closed, the announcer view (frm_Pres) shows that race's
     ' scores and the totals of every line.
     <Fact>

@@ -15,11 +15,12 @@ Public Class UploadTests
         Return CType(owner.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(owner, args), T)
     End Function
 
-    ''' <summary>Waits until the score-sheet upload workers are done.</summary>
+    ''' <summary>Waits until the score-sheet upload workers are done and the wide screen's status box is closed.</summary>
     Private Shared Sub WaitForUploads(oss As frm_OSS)
         For i = 1 To 300
             Dim busy = False
-            Program.Run(Sub() busy = {"bgw_UploadLiveStream1", "bgw_UploadLastRace", "bgw_UpdateDetailedResults"}.Any(Function(n) Ctl(Of BackgroundWorker)(oss, n).IsBusy))
+            Program.Run(Sub() busy = {"bgw_UploadLiveStream1", "bgw_UploadLastRace", "bgw_UpdateDetailedResults", "bgw_UpdateWideScreen"}.Any(Function(n) Ctl(Of BackgroundWorker)(oss, n).IsBusy) OrElse
+                                     Application.OpenForms.Cast(Of Form).Any(Function(f) f.Modal))
             If Not busy Then Return
             Threading.Thread.Sleep(100)
         Next
@@ -146,6 +147,25 @@ Public Class UploadTests
             Assert.Equal(File.ReadAllBytes(pdf), File.ReadAllBytes(InfoCentreTests.Uploaded("SumRes.pdf")))
             Assert.Contains("Team 1", Program.PdfText(pdf))
             Assert.Equal({"CompInfo.txt", "SumRes.pdf", "SumRes.txt"}, Directory.GetFiles(Path.GetDirectoryName(InfoCentreTests.Uploaded("x"))).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f).ToArray())
+        Finally
+            InfoCentreTests.StopServer(server)
+        End Try
+    End Sub
+
+    ' Issue 17 item 5: with live stream on, the wide screen hears that a heat is in progress when
+    ' its first race closes, and that none is when the heat closes.
+    <Fact>
+    Public Sub WideScreenStatusFollowsTheHeatWhenLiveStreamIsOn()
+        Dim server = InfoCentreTests.StartServer()
+        Try
+            Dim oss = OpenScoreSheets(True)
+            Dim seen As New List(Of String)
+            ScoreSheetTests.RunHeat(oss, 1, 1, Sub()
+                                                   WaitForUploads(oss)
+                                                   seen.Add(File.ReadAllText(InfoCentreTests.Uploaded("WideScreen.txt")))
+                                               End Sub)
+            Assert.Equal("1", seen.First())
+            Assert.Equal("0", seen.Last())
         Finally
             InfoCentreTests.StopServer(server)
         End Try
