@@ -77,6 +77,14 @@ Partial Public NotInheritable Class Comp
 
     Public Shared Function HeatHasNoPoints(cS As Integer, cH As Integer) As Boolean
 
+        ' In totals-only mode the points are the totals entered per line.
+        If TotalsOnly Then
+            For tL = 1 To NumLines(cS, cH)
+                If OssTRRE(cS, cH, tL) <> "" Then Return False
+            Next tL
+            Return True
+        End If
+
         For tR = 1 To OsxNumRaces(cS, cH)
             For tL = 1 To NumLines(cS, cH)
                 If OssRRE(cS, cH, tR, tL, False) <> "" Then
@@ -100,6 +108,13 @@ Partial Public NotInheritable Class Comp
         Dim someBlanks As Boolean = False
         Dim someDots As Boolean = False
 
+        If TotalsOnly Then
+            For columnNum As Integer = 1 To NumLines(cS, cH)
+                If OssTRRE(cS, cH, columnNum) = "" Then someBlanks = True Else someDots = True
+            Next columnNum
+            Return someBlanks And someDots
+        End If
+
         For rowNum As Integer = 1 To OsxNumRaces(cS, cH)
             For columnNum As Integer = 1 To NumLines(cS, cH)
                 If OssRRE(cS, cH, rowNum, columnNum, False) = "" Then
@@ -121,6 +136,13 @@ Partial Public NotInheritable Class Comp
 
 
     Public Shared Function HeatHasAllPoints(cS As Integer, cH As Integer) As Boolean
+
+        If TotalsOnly Then
+            For tL = 1 To NumLines(cS, cH)
+                If OssTRRE(cS, cH, tL) = "" Then Return False
+            Next tL
+            Return True
+        End If
 
         For tR = 1 To OsxNumRaces(cS, cH)
             For tL = 1 To NumLines(cS, cH)

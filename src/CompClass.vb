@@ -481,7 +481,7 @@ Partial Public NotInheritable Class Comp
     End Function
 
     ''' <summary>
-    ''' This checks per-race results only, like SessionStatus when TotalsOnly is False. A session
+    ''' Like SessionStatus, this checks the entered totals as well when TotalsOnly is True. A session
     ''' with no heats or races returns False.
     ''' </summary>
     Public Shared Function SessionStarted(ByVal cS As Integer) As Boolean
@@ -491,6 +491,9 @@ Partial Public NotInheritable Class Comp
         Dim ll As Integer
 
         For ch = 1 To NumHeats(cS)
+            For ll = 1 To NumLines(cS, ch)
+                If TotalsOnly AndAlso OssTRRE(cS, ch, ll) <> "" Then Return True
+            Next
             For lr = 1 To OsxNumRaces(cS, ch)
                 For ll = 1 To NumLines(cS, ch)
                     If OssRRE(cS, ch, lr, ll, False) <> "" Then

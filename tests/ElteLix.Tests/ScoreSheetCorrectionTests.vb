@@ -130,6 +130,46 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
+    ' Issue 17 item 3: in Totals Only mode a heat whose totals are entered and closed with Close All
+    ' Races closes with its totals and positions, and Totals Only can then no longer be switched off.
+    <Fact>
+    Public Sub TotalsOnlyHeatClosesWithItsTotals()
+        Dim oss = ScoreSheetTests.OpenScoreSheets(Sub(f As Form)
+                                                      CType(f, frm_OSSswitches).chbox_TotalsOnly.Checked = True
+                                                      CType(f, frm_OSSswitches).btn_OK.PerformClick()
+                                                  End Sub)
+        Try
+            Program.Run(Sub()
+                            Dim trre = Ctl(Of TextBox())(oss, "tbox_TRRE")
+                            For l = 1 To 4
+                                trre(l).Focus()
+                                trre(l).Text = CStr(10 * l)
+                            Next
+                        End Sub)
+            Press("OK")   ' referee approval of all races
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseTotals").PerformClick())
+            Program.Answer(Sub(f As Form)
+                               Ctl(Of TextBox)(f, "tbox_UserResponce").Text = "close"
+                               ScoreSheetTests.Find(f, "OK").PerformClick()
+                           End Sub)
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_CloseHeat").PerformClick())
+            Dim canSwitch = True
+            Expect(Of frm_OSSswitches)(Sub(f)
+                                           canSwitch = f.chbox_TotalsOnly.Enabled
+                                           f.Close()
+                                       End Sub)
+            Program.Run(Sub() Click(oss.pnl_OssSwitches))
+            Program.Run(Sub()
+                            Assert.Equal(M14.HeatStatus.Closed, Comp.OssHS(1, 1))
+                            Assert.Equal({"10", "20", "30", "40"}, Enumerable.Range(1, 4).Select(Function(l) Comp.OssTotal(1, 1, l)).ToArray())
+                            Assert.Equal({"4", "3", "2", "1"}, Enumerable.Range(1, 4).Select(Function(l) Comp.OssPos(1, 1, l)).ToArray())
+                        End Sub)
+            Assert.False(canSwitch)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
     ' Issue 18 item 8: hat colours saved in frm_ConfHatCols are in the competition file at once.
     <Fact>
     Public Sub HatColoursAreWrittenToTheCompetitionFileWhenSaved()
