@@ -564,7 +564,7 @@ Partial Public Class frm_GlobalParameters
         chbox_FtpOptions_UsePassive.Checked = GlobVar.FtpUsePassiveFD
         chbox_FtpOptions_UseBinary.Checked = GlobVar.FtpUseBinaryFD
         chbox_FtpOptions_KeepAlive.Checked = GlobVar.FtpKeepAliveFD
-        cbox_FtpOptions_TimeOut.Text = CStr(GlobVar.FtpTimeoutFD)
+        cbox_FtpOptions_TimeOut.Text = CStr(GlobVar.FtpTimeoutFD / 1000)
     End Sub
 
     Private Sub btn_Close_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_Close.Click

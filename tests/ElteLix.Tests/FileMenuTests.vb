@@ -114,6 +114,27 @@ Public Class FileMenuTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ResetAllShowsTheFactoryFtpTimeOutInSecondsAndSaveAllKeepsIt()
+        Dim saved = File.ReadAllText(Sys & "GP.dat")
+        Try
+            Dim shown = ""
+            Program.Answer(Sub(f As Form)
+                               Dim gp = CType(f, frm_GlobalParameters)
+                               gp.btn_ResetAll.PerformClick()
+                               shown = gp.cbox_FtpOptions_TimeOut.Text
+                               gp.btn_SaveAll.PerformClick()
+                               gp.btn_Close.PerformClick()
+                           End Sub)
+            FileMenu(Program.MainForm.M0_GlobalParameters)
+            Assert.Equal("100", shown)
+            Assert.Contains("FtpTimeout, Key=N/A, Value=100000", File.ReadAllLines(Sys & "GP.dat"))
+        Finally
+            File.WriteAllText(Sys & "GP.dat", saved)
+            Program.Run(Sub() GlobVar.ReadAllGlobalValues())
+        End Try
+    End Sub
+
     ''' <summary>Ticks the row holding id in File - Delete Competitions, answers the typed confirmation and returns the rows left with id.</summary>
     Private Shared Function DeleteComp(id As String, typed As String) As Integer
         Dim remaining = 0
