@@ -378,7 +378,7 @@ Public Class frm_SelectDraw
 
         ' Halving turns per-team counts into pairs: teams 3 and 5 meeting twice gives numTwice =
         ' 2, reported as 1.
-        infoLine = numFourTimes / 2 & " / " & numThreeTimes / 2 & " / " & numTwice / 2
+        infoLine = numTwice / 2 & " / " & numThreeTimes / 2 & " / " & numFourTimes / 2
         Return GetInfoLine1(infoLine)
 
     End Function
@@ -493,7 +493,7 @@ Public Class frm_SelectDraw
             If CInt(numTwice) = 0 Then tmpInfoLine1 = "No " & spCompTypeTextM & " ride against each other twice"
             If CInt(numTwice) > 0 Then tmpInfoLine1 = numTwice & " " & spCompTypeTextM & " ride against each other twice"
 
-            If numSessions >= 3 Then
+            If Comp.NumSessions >= 3 Then
                 workline = workline.Substring(idxSlash + 2)
                 idxSlash = workline.IndexOf("/")
                 numThreeTimes = workline.Substring(0, idxSlash - 1)
@@ -501,13 +501,12 @@ Public Class frm_SelectDraw
                 If CInt(numThreeTimes) = 0 Then tmpInfoLine1 = tmpInfoLine1 & "No " & spCompTypeTextM & " ride against each other 3 times"
                 If CInt(numThreeTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & numThreeTimes & " " & spCompTypeText & " ride against each other 3 times"
 
-                If numSessions = 4 Then
+                If Comp.NumSessions = 4 Then
                     workline = workline.Substring(idxSlash + 2)
-                    idxSlash = workline.IndexOf(")")
-                    numFourTimes = workline.Substring(0, idxSlash)
+                    numFourTimes = workline
                     If CInt(numTwice) > 0 Or CInt(numThreeTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & ". "
                     If CInt(numFourTimes) = 0 Then tmpInfoLine1 = tmpInfoLine1 & "No " & spCompTypeTextM & " ride against each other 4 times"
-                    If CInt(numFourTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & numThreeTimes & " " & spCompTypeText & " ride against each other 4 times"
+                    If CInt(numFourTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & numFourTimes & " " & spCompTypeText & " ride against each other 4 times"
                 End If
             End If
 
@@ -601,7 +600,7 @@ Public Class frm_SelectDraw
 
         Next
 
-        infoLine = numFourTimes & " / " & numThreeTimes & " / " & numTwice
+        infoLine = numTwice & " / " & numThreeTimes & " / " & numFourTimes
         Return GetInfoLine2(infoLine)
 
     End Function
@@ -624,7 +623,7 @@ Public Class frm_SelectDraw
             If CInt(numTwice) = 0 Then tmpInfoLine1 = "No " & spCompTypeTextM & " ride in a easy heat twice"
             If CInt(numTwice) > 0 Then tmpInfoLine1 = numTwice & " " & spCompTypeText & " ride in a easy heat twice"
 
-            If numSessions >= 3 Then
+            If Comp.NumSessions >= 3 Then
                 workline = workline.Substring(idxSlash + 2)
                 idxSlash = workline.IndexOf("/")
                 numThreeTimes = workline.Substring(0, idxSlash - 1)
@@ -632,10 +631,9 @@ Public Class frm_SelectDraw
                 If CInt(numThreeTimes) = 0 Then tmpInfoLine1 = tmpInfoLine1 & "No " & spCompTypeTextM & " ride in an easy heat 3 times"
                 If CInt(numThreeTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & numThreeTimes & " " & spCompTypeText & " ride in an easy heat 3 times"
 
-                If numSessions = 4 Then
+                If Comp.NumSessions = 4 Then
                     workline = workline.Substring(idxSlash + 2)
-                    idxSlash = workline.IndexOf(")")
-                    numFourTimes = workline.Substring(0, idxSlash)
+                    numFourTimes = workline
                     If CInt(numTwice) > 0 Or CInt(numThreeTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & ". "
                     If CInt(numFourTimes) = 0 Then tmpInfoLine1 = tmpInfoLine1 & "No " & spCompTypeTextM & " ride in an easy heat 4 times"
                     If CInt(numFourTimes) > 0 Then tmpInfoLine1 = tmpInfoLine1 & numFourTimes & " " & spCompTypeText & " ride in an easy heat 4 times"

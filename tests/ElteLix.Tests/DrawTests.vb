@@ -27,15 +27,15 @@ Public Class DrawTests
         Return lines
     End Function
 
-    ''' <summary>A saved team competition with two sessions, one final and eight teams, and its Draw screen open.</summary>
-    Private Shared Sub OpenDrawOfEightTeams()
+    ''' <summary>A saved team competition with two (or more) sessions, one final and eight teams, and its Draw screen open.</summary>
+    Private Shared Sub OpenDrawOfEightTeams(Optional sessions As Integer = 2)
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
                         f.tbox_CompName.Text = "Draw Test"
                         f.tbox_CompPlace.Text = "Here"
                         f.rbtn_Team.Checked = True
-                        f.rbtn_2sessions.Checked = True
+                        CType(f.Controls.Find("rbtn_" & sessions & "sessions", True)(0), RadioButton).Checked = True
                         f.rbtn_1finals.Checked = True
                         f.btn_Save.PerformClick()
                     End Sub)
@@ -138,6 +138,46 @@ Public Class DrawTests
             Dim listed = System.Text.RegularExpressions.Regex.Matches(text, "Team (\d) -- Team (\d)").Cast(Of System.Text.RegularExpressions.Match)().
                 Select(Function(m) Math.Min(CInt(m.Groups(1).Value), CInt(m.Groups(2).Value)) & "-" & Math.Max(CInt(m.Groups(1).Value), CInt(m.Groups(2).Value))).OrderBy(Function(x) x).ToList()
             Assert.Equal(expected.OrderBy(Function(x) x).ToList(), listed)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Theory>
+    <InlineData(2)>
+    <InlineData(3)>
+    <InlineData(4)>
+    Public Sub TheSelectDrawPanelCountsThePairsThatMeetTwiceThreeAndFourTimes(sessions As Integer)
+        OpenDrawOfEightTeams(sessions)
+        Try
+            Dim info = ""
+            Program.Answer(Sub(f As Form)
+                               info = Ctl(Of Label())(f, "lbl_DrawInfo1")(0).Text
+                               Ctl(Of Button())(f, "btn_SelectThisDraw")(0).PerformClick()
+                           End Sub)
+            Program.Run(Sub() DrawForm().btn_DrawAllSessions.PerformClick())
+            ' How many pairs share a heat in exactly 2, 3 and 4 sessions of the draw taken.
+            Dim meets As New Dictionary(Of Integer, Integer) From {{2, 0}, {3, 0}, {4, 0}}
+            Program.Run(Sub()
+                            For a = 1 To 8
+                                For b = a + 1 To 8
+                                    Dim n = Enumerable.Range(1, sessions).Count(Function(s) Enumerable.Range(1, Comp.NumHeats(s)).Any(Function(h)
+                                                                                                                                    Dim heat = Enumerable.Range(1, Comp.NumLines(s, h)).Select(Function(l) Comp.Draw(s, h, l))
+                                                                                                                                    Return heat.Contains("u" & a) AndAlso heat.Contains("u" & b)
+                                                                                                                                End Function))
+                                    If n > 1 Then meets(n) += 1
+                                Next
+                            Next
+                        End Sub)
+            If meets.Values.Sum() = 0 Then
+                Assert.Equal("No Teams ride against each other more than once.", info)
+            Else
+                For k = 2 To sessions
+                    Dim said = System.Text.RegularExpressions.Regex.Match(info, "(\d+|No) Team\S* ride against each other " & If(k = 2, "twice", k & " times"))
+                    Assert.True(said.Success, info)
+                    Assert.Equal(If(meets(k) = 0, "No", CStr(meets(k))), said.Groups(1).Value)
+                Next
+            End If
         Finally
             CloseComp()
         End Try
