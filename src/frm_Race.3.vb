@@ -728,8 +728,8 @@ ExitThisSub:
             'Load the Race list stored from file
             ReadRacesFromFile(RaceListStoreCurFilename)
             '-----------------       
-            'The <Number of Tie-Break Races> should be display as 2 or 3 depending on corresponding entries
-            rbtn_NumTBRaces1.Checked = True
+            'The <Number of Tie-Break Races> is shown as the stored list holds it (0 or 1)
+            If Comp.NumTBRaces = 1 Then rbtn_NumTBRaces1.Checked = True Else rbtn_NumTBRaces0.Checked = True
             'Write new values in current Comp
             For iSession = Comp.FirstSession() To Comp.LastFinal()
                 ' The loops copy the combo box texts into Comp, so ReadRacesFromFile must fill the

@@ -490,6 +490,7 @@ Partial Public Class frm_Race
     ''' tie-break box. FileName is a full path from RaceListStoreAllFilenames; xReadRaceListStore
     ''' looks in spRaceListFolder, so only the name is passed on. A stored list may hold another
     ''' race count per class than the competition; only races present in both are shown.
+    ''' Comp.NumTBRaces is set to the list's count of tie-break races (one or none).
     ''' </summary>
     Public Sub ReadRacesFromFile(ByVal FileName As String)
         'ReadRacesFromFile
@@ -509,9 +510,11 @@ Partial Public Class frm_Race
                 If RN <= Comp.NumRaces(RC) Then cbox_Race(RC, RN).Text = xFS.Races(RaceIndex)
             Next
         Next
-        ' The slot after the last race holds the tie-break race.
+        ' The slot after the last race holds the tie-break race, empty when the list has none.
         RaceIndex = RaceIndex + 1
         cbox_TieBreakRace(1).Text = xFS.Races(RaceIndex)
+        Comp.NumTBRaces = If(xFS.Races(RaceIndex) = "", 0, 1)
+        Sett_RaceBokser_Visible()
     End Sub
 
     Public Sub SaveRacesToFile(ByVal FileNameSuffix As String)

@@ -157,6 +157,43 @@ Public Class RaceListTests
     End Sub
 
     <Fact>
+    Public Sub StoredRaceListBringsItsTieBreakRaceIntoTheCompetition()
+        Dim stored As String() = {}
+        Try
+            Dim r = OpenRaces("Tie Cup")
+            GenerateRandomList(r)
+            Dim tb As ComboBox() = Nothing, tie As String = Nothing
+            Program.Run(Sub()
+                            Press(r.rbtn_NumTBRaces1)
+                            tb = Boxes(Of ComboBox())(r, "cbox_TieBreakRace")
+                            tie = tb(1).Items(2).ToString()
+                            Choose(tb(1), tie)
+                        End Sub)
+            Program.Answer(Sub(d As Form)
+                               d.Controls.OfType(Of TextBox).Single().Text = "Tie List"
+                               d.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick()
+                           End Sub)
+            Program.Run(Sub() r.btn_SaveRaceList.PerformClick())
+            stored = Directory.GetFiles("/usr/share/SyveVel/RaceLists", "*___Tie List.dat")
+            Program.Run(Sub()
+                            Press(r.rbtn_NumTBRaces0)
+                            Assert.Contains("NumTBRaces, Key=N/A, Value=0", CompLines())
+                            Choose(r.cbox_ChooseRaceList, "Tie List")
+                            Assert.True(r.rbtn_NumTBRaces1.Checked)
+                            Assert.True(tb(1).Visible)
+                            Assert.Equal(tie, tb(1).Text)
+                            Assert.Contains("NumTBRaces, Key=N/A, Value=1", CompLines())
+                            Assert.Contains("TB_Race, Key=1, Value=" & tie, CompLines())
+                        End Sub)
+        Finally
+            CompetitionTests.CloseCompetition()
+            For Each f In stored
+                File.Delete(f)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub RaceListAndEquipmentLayoutArePrintedToPdf()
         Try
             Dim r = OpenRaces("Print Cup")
