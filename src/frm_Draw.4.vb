@@ -271,6 +271,9 @@ Partial Public Class frm_Draw
         Dim txt As String
         Dim txtbool As Boolean
         Dim tsDrawCatg As String
+        ' In Seeding the competition's draw holds session 1 only; the screen's other sessions may
+        ' still show an earlier draw.
+        Dim LastSess As Integer = If(Comp.DrawMode = "Seeding", 1, Comp.LastSession)
 
         ' Get Heading for output page.
         Select Case Comp.Type
@@ -284,7 +287,7 @@ Partial Public Class frm_Draw
 
         ' Get Number of Lines required for each Heat.
         Dim LCount(Comp.NumHeats(1)) As Integer
-        For iSess = Comp.FirstSession To Comp.LastSession
+        For iSess = Comp.FirstSession To LastSess
             For iHeat = 1 To Comp.NumHeats(1)
                 If LCount(iHeat) < Comp.NumLines(iSess, iHeat) Then LCount(iHeat) = Comp.NumLines(iSess, iHeat)
             Next
@@ -345,7 +348,7 @@ Partial Public Class frm_Draw
                 End Select
 
                 YPos = PgMarginTop + drawHt
-                For iSess = Comp.FirstSession To Comp.LastSession
+                For iSess = Comp.FirstSession To LastSess
                     Gr(PageNum).DrawString(ValPrtTxt(ssDESC(iSess)), RHeatFont, XBrushes.Blue, ssIX(iSess), YPos, XStringFormats.TopLeft)
                 Next iSess
                 YPos = YPos + hdrHt + SpDrHd
@@ -367,7 +370,7 @@ Partial Public Class frm_Draw
             ' Write current Heading.
             Gr(PageNum).Dispose()
             Gr(PageNum) = XGraphics.FromPdfPage(Page)
-            For iSess = Comp.FirstSession To Comp.LastSession
+            For iSess = Comp.FirstSession To LastSess
                 YPos = LastYPos
                 Gr(PageNum).DrawString("Heat " & iHeat, SessFont, XBrushes.Blue, ssIX(iSess), YPos, XStringFormats.TopLeft)
                 YPos = YPos + ssnHt + SpHtDr

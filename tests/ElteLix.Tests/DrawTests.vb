@@ -108,6 +108,33 @@ Public Class DrawTests
     End Sub
 
     <Fact>
+    Public Sub SeedingAfterANormalDrawPrintsSessionOneOnly()
+        OpenDrawOfEightTeams()
+        Try
+            DrawAllSessions()
+            Program.Answer(Sub(f As Form) f.DialogResult = DialogResult.OK)
+            Program.Run(Sub()
+                            Dim r = DrawForm().rbtn_DrawModeSeeding
+                            r.PerformClick()
+                            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(r, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                            Assert.Equal("Seeding", Comp.DrawMode)
+                        End Sub)
+            Dim pdf = ""
+            Program.Run(Sub()
+                            DrawForm().btn_DrawAllSessions.PerformClick()
+                            DrawForm().btn_PrintDraw.PerformClick()
+                            pdf = spFullPrintFolderName & "Draw of Teams.pdf"
+                        End Sub)
+            Dim text = Program.PdfText(pdf)
+            Assert.Contains("Session 1", text)
+            Assert.DoesNotContain("Session 2", text)
+            Assert.Equal(8, System.Text.RegularExpressions.Regex.Matches(text, "Team \d").Count)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnalysisListsExactlyThePairsThatMeetInBothSessions()
         OpenDrawOfEightTeams()
         Try
