@@ -3,7 +3,9 @@
 # The program reaches it through GP.dat (FtpPublicPath, FtpSite = the FTP user name, FtpPwdVisible)
 # and through the fixed GlobConst addresses ftp://files.example/public_html/... (port 21), which
 # an /etc/hosts line "127.0.0.1 files.example scoring-info.example" points at this machine.
-# It serves ROOT read-write to one user. The password the program sends is its own encoding of
+# It serves ROOT read-write to one user. Like the real server, ROOT holds from the start the folders
+# the program works under: public_html/doc/ (FtpPublicPath), public_html/CrashReports/ and
+# public_html/download/IMGA/ (GlobConst). The password the program sends is its own encoding of
 # FtpPwdVisible; give it with --password, or leave --password out to accept any password.
 # Run with Debian's pyftpdlib (python3-pyftpdlib), e.g.:
 #   /usr/bin/python3 stubs/infocentre_ftp.py --root /tmp/infocentre --port 21 --port 2121 --user syvevel
@@ -33,7 +35,8 @@ def main():
     parser.add_argument('--password', help='password the program sends; any password when left out')
     args = parser.parse_args()
 
-    os.makedirs(args.root, exist_ok=True)
+    for folder in ('public_html/doc', 'public_html/CrashReports', 'public_html/download/IMGA'):
+        os.makedirs(os.path.join(args.root, folder), exist_ok=True)
     authorizer = DummyAuthorizer() if args.password is not None else AnyPasswordAuthorizer()
     authorizer.add_user(args.user, args.password or '', args.root, perm='elradfmwMT')
     handler = FTPHandler

@@ -29,9 +29,6 @@ Public Class InfoCentreTests
     ''' <summary>Starts the stand-in on the free port and on port 21, for the program's user and the password it sends.</summary>
     Friend Shared Function StartServer(Optional password As String = Nothing) As Process
         If Directory.Exists(Root) Then Directory.Delete(Root, True)
-        For Each d In {"public_html/doc", "public_html/download/IMGA", "public_html/CrashReports"}
-            Directory.CreateDirectory(Path.Combine(Root, d))
-        Next
         Dim user = ""
         Program.Run(Sub()
                         GlobVar.FtpPublicPath = "ftp://127.0.0.1:" & Port & "/public_html/doc/"
