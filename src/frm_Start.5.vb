@@ -831,7 +831,7 @@ Partial Public Class frm_Start
                     End If
                     ' When the form is only brought to the front, its panels are not rebuilt.
                     spSuppressRebuildOfPanels = True
-                    Frm(1, frmID).BringToFront()
+                    Frm(1, frmID).Activate()
                     Frm(1, frmID).WindowState = FormWindowState.Maximized
                 End If
             End If

@@ -39,10 +39,10 @@ Partial Public Class frm_Start
 
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
-                    ' Set before BringToFront and the maximize, since both can raise the child's
+                    ' Set before Activate and the maximize, since both can raise the child's
                     ' activation and resize events.
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -79,7 +79,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -117,7 +117,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -155,7 +155,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -193,7 +193,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -248,7 +248,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -288,7 +288,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -326,7 +326,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -364,7 +364,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If

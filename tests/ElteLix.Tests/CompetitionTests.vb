@@ -161,6 +161,24 @@ Public Class CompetitionTests
     End Sub
 
     <Fact>
+    Public Sub CompetitionMenuBringsTheOpenScreenBackMaximisedInFront()
+        CreateCompetition("Return Cup", "Sola")
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi2.PerformClick())
+            Program.Run(Sub() Program.MainForm.tsmi1.PerformClick())
+            Program.Run(Sub()
+                            Dim f = M11.Frm(1, 1)
+                            Assert.Same(f, Program.MainForm.ActiveMdiChild)
+                            Assert.Equal(FormWindowState.Maximized, f.WindowState)
+                            Assert.True(f.Width > 1000, f.Bounds.ToString())
+                            Assert.Equal(M12.spActiveTSMIBackColor, Program.MainForm.tsmi1.BackColor)
+                        End Sub)
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub CompetitionWithoutPlaceIsNotSavedAndRenamedOneRenamesItsFile()
         Dim id = CreateCompetition("Winter Cup", "Hamar")
         Try
