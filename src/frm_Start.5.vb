@@ -811,7 +811,7 @@ Partial Public Class frm_Start
             tsmiEnabeledMenu(frmID) = True
         End If
         If tsmiEnabeledMenu(frmID) = True Then
-            If frmID <> sp_ActiveFormNum Then
+            If frmID <> sp_ActiveFormNum Or Frm(1, frmID) Is Nothing Then
                 sp_CompIsClosing = False
                 sp_ActiveFormNum = frmID
                 If Frm(1, frmID) Is Nothing Then

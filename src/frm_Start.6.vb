@@ -19,7 +19,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 ' Set before the form is created, so code run during its Load already sees the new
                 ' active number.
@@ -64,7 +64,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -102,7 +102,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -140,7 +140,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -178,7 +178,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -230,7 +230,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -271,7 +271,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -311,7 +311,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -349,7 +349,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 

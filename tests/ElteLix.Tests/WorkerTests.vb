@@ -192,6 +192,19 @@ Public Class WorkerTests
     End Sub
 
     <Fact>
+    Public Sub ClosedArenaPartyScreenOpensAgainFromItsMenuItem()
+        CreateDrawnTeamComp(2)
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi_M12.PerformClick())
+            Program.Run(Sub() M11.Frm(1, 12).Close())
+            Program.Run(Sub() Program.MainForm.tsmi_M12.PerformClick())
+            Program.Run(Sub() Assert.IsType(Of frm_Worker)(M11.Frm(1, 12)))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ArenaPartyDoubleLinesAndFinalsPrinted()
         CreateDrawnTeamComp(8, True)
         Try
