@@ -1966,6 +1966,8 @@ AA:
 
         If InText Is Nothing Then HideCRLFs = "" : Exit Function
         If InText = "" Then HideCRLFs = "" : Exit Function
+        'A TextBox under Mono joins its lines with a lone LF: it counts as the line break CRLF
+        InText = Replace(Replace(InText, vbCrLf, vbLf), vbLf, vbCrLf)
         Dim tmpChars As Char()
         Dim Cntr, Cntr2, tmpMax As Integer
         tmpChars = InText.ToCharArray

@@ -135,6 +135,32 @@ Public Class WorkerTests
     End Sub
 
     <Fact>
+    Public Sub SignTextTypedOnTwoLinesComesBackAndPrintsOnTwoLines()
+        CreateDrawnTeamComp(2)
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi_M11.PerformClick())
+            Program.Run(Sub()
+                            Dim f = CType(M11.Frm(1, 11), frm_Label)
+                            f.rbtn_T2.Checked = True
+                            Tick(f.chbox_T2_AddText1)
+                            ' A TextBox here joins the lines it is given with LF alone.
+                            f.tbox_AddText1.Text = "Water at gate 3" & vbLf & "Hay at gate 4"
+                            Raise(f.tbox_AddText1, "OnLeave", EventArgs.Empty)
+                            f.Close()
+                        End Sub)
+            Program.Run(Sub() Program.MainForm.tsmi_M11.PerformClick())
+            Program.Run(Sub()
+                            Dim f = CType(M11.Frm(1, 11), frm_Label)
+                            Assert.Equal({"Water at gate 3", "Hay at gate 4"}, f.tbox_AddText1.Lines)
+                            f.btn_T2_PrintExample.PerformClick()
+                        End Sub)
+            Assert.Matches("Water at gate 3 *\n *Hay at gate 4", PdfText("Paddock Stable Signs"))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ArenaPartyAndAssistantRefereeListsFilledFromTheDrawPrintedAndDeleted()
         CreateDrawnTeamComp(8)
         Try
