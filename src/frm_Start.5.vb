@@ -68,7 +68,7 @@ Partial Public Class frm_Start
     Private Sub ForAllCompetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForAllCompetToolStripMenuItem.Click
         Dim DirPath As String = PrintFolder
         If System.IO.Directory.Exists(DirPath) Then
-            System.Diagnostics.Process.Start("explorer.exe", DirPath)
+            System.Diagnostics.Process.Start("explorer.exe", """" & DirPath.TrimEnd("\"c) & """")
             Exit Sub
         Else
             MsgBox("No prints found.")
@@ -78,7 +78,7 @@ Partial Public Class frm_Start
 
     Private Sub ThisCompetitionOnlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThisCompetitionOnlyToolStripMenuItem.Click
         If System.IO.Directory.Exists(spFullPrintFolderName) Then
-            System.Diagnostics.Process.Start("explorer.exe", spFullPrintFolderName)
+            System.Diagnostics.Process.Start("explorer.exe", """" & spFullPrintFolderName.TrimEnd("\"c) & """")
             Exit Sub
         Else
             ' The root print folder is offered as a fallback, and it is opened only if it exists.
@@ -87,7 +87,7 @@ Partial Public Class frm_Start
             '       Open the root print folder instead
             '
             If System.IO.Directory.Exists(PrintFolder) Then
-                System.Diagnostics.Process.Start("explorer.exe", PrintFolder)
+                System.Diagnostics.Process.Start("explorer.exe", """" & PrintFolder.TrimEnd("\"c) & """")
                 Exit Sub
             Else
                 MsgBox("No prints found.")

@@ -249,4 +249,18 @@ Public Class InfoCentreTests
                                     End Sub)
         Assert.Equal({folder.Replace("\", "/"), "mailto:support@helpdesk.example"}.OrderBy(Function(t) t), targets.OrderBy(Function(t) t))
     End Sub
+
+    <Fact>
+    Public Sub ThisCompetitionOnlyOpensTheCompetitionsPrintFolder()
+        CompetitionTests.CreateCompetition("Print Cup", "Oslo Town")
+        Try
+            Dim folder = ""
+            Program.Run(Sub() folder = spFullPrintFolderName.Replace("\", "/"))
+            Directory.CreateDirectory(folder)
+            Dim targets = OpenedTargets(Sub() Program.MainForm.ThisCompetitionOnlyToolStripMenuItem.PerformClick())
+            Assert.Equal({folder.TrimEnd("/"c)}, targets)
+        Finally
+            Program.CloseCompetition()
+        End Try
+    End Sub
 End Class
