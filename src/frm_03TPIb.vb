@@ -55,8 +55,8 @@ Public Class frm_03TPIb
         rtbox_Info.Width = Me.ClientSize.Width - 20 - 20
 
         ' Fügt an das Ende des Textes eine neue Zeile an
-        rtbox_Info.Text = "The National flag you have chosen can be assigned to both riders or to only one of them." & vbCr
-        rtbox_Info.Text &= "Default is to assign the flag to both riders." & vbCr
+        rtbox_Info.Text = "The National flag you have chosen can be assigned to both riders or to only one of them." & vbCrLf
+        rtbox_Info.Text &= "Default is to assign the flag to both riders." & vbCrLf
         rtbox_Info.Text &= "Use the default or specify the 1st. or the 2nd. rider. Then press OK."
 
         ' The reize of the Textbox takes place due to the ctrl_ContentsResized event

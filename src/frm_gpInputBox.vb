@@ -59,7 +59,7 @@ Public Class frm_gpInputBox
         rtbox_Message.ReadOnly = True
         rtbox_Message.TabStop = False
         rtbox_Message.Location = New Point(20, tbox_Caption.Location.Y + tbox_Caption.Height + 30)
-        rtbox_Message.Text = wrkMessage
+        rtbox_Message.Text = LineBreaks(wrkMessage)
         ' This is set only after the text is in, so the ContentsResized raised by that assignment
         ' can still fit the box. From here on the handler returns at once.
         SupressContentsResizedEvent = True

@@ -102,7 +102,7 @@ Public Class frm_gpMsgBox
         rtbox_Message.ReadOnly = True
         rtbox_Message.TabStop = False
         rtbox_Message.Location = New Point(20, tbox_Caption.Location.Y + tbox_Caption.Height + 30)
-        rtbox_Message.Text = wrkMessage
+        rtbox_Message.Text = LineBreaks(wrkMessage)
         ' Set only after Text is assigned. Moving it above the assignment would stop the message
         ' box growing to fit the text.
         SupressContentsResizedEvent = True

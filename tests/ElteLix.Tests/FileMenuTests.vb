@@ -114,13 +114,14 @@ Public Class FileMenuTests
         End Try
     End Sub
 
-    ''' <summary>Ticks the row holding id in File - Delete Competitions, answers the typed confirmation and returns the rows left with id.</summary>
-    Private Shared Function DeleteComp(id As String, typed As String) As Integer
+    ''' <summary>Ticks the row holding id in File - Delete Competitions, answers the typed confirmation (shown to look first) and returns the rows left with id.</summary>
+    Private Shared Function DeleteComp(id As String, typed As String, Optional look As Action(Of Form) = Nothing) As Integer
         Dim remaining = 0
         Program.Answer(Sub(f As Form)
                            Dim row = f.Controls.OfType(Of TextBox).First(Function(t) t.Text.Contains(id))
                            f.Controls.OfType(Of CheckBox).First(Function(c) c.Top = row.Top).Checked = True
                            Program.Answer(Sub(box As Form)
+                                              If look IsNot Nothing Then look(box)
                                               box.Controls.OfType(Of TextBox).First().Text = typed
                                               box.AcceptButton.PerformClick()
                                           End Sub)
@@ -148,6 +149,24 @@ Public Class FileMenuTests
         Finally
             File.Delete(keep)
             File.Delete(gone)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteConfirmationShowsItsWholePromptAboveTheTextField()
+        Dim file = NewCompFile("Prompt Cup")
+        Try
+            Dim prompt As Label = Nothing, field As TextBox = Nothing, needed = 0
+            DeleteComp(Path.GetFileName(file).Substring(0, 21), "no", Sub(box As Form)
+                                                                          prompt = box.Controls.OfType(Of Label).Single()
+                                                                          field = box.Controls.OfType(Of TextBox).Single()
+                                                                          needed = TextRenderer.MeasureText(prompt.Text, prompt.Font, New Drawing.Size(prompt.MaximumSize.Width, 0), TextFormatFlags.WordBreak).Height
+                                                                      End Sub)
+            Assert.Contains("If so write 'YES'", prompt.Text.Replace(vbCrLf, " "))
+            Assert.True(prompt.Height >= needed, prompt.Height & " < " & needed)
+            Assert.True(field.Top >= prompt.Bottom)
+        Finally
+            IO.File.Delete(file)
         End Try
     End Sub
 

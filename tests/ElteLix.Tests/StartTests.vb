@@ -54,4 +54,16 @@ Public Class StartTests
             End Try
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AGrayMenuItemExplainsItselfOnSeparateLines()
+        Dim lines As String() = Nothing
+        Program.Answer(Sub(f As Windows.Forms.Form)
+                           lines = CType(f, frm_gpMsgBox).rtbox_Message.Lines
+                           f.Close()
+                       End Sub)
+        Program.Run(Sub() Program.MainForm.tsmi1.PerformClick())
+        Assert.Equal("For this Menu to be Enabled you must do one of the following:", lines(0))
+        Assert.StartsWith("Open an existing competition", lines(2))
+    End Sub
 End Class
