@@ -68,7 +68,7 @@ Partial Public Class frm_Start
     Private Sub ForAllCompetToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ForAllCompetToolStripMenuItem.Click
         Dim DirPath As String = PrintFolder
         If System.IO.Directory.Exists(DirPath) Then
-            System.Diagnostics.Process.Start("explorer.exe", DirPath)
+            System.Diagnostics.Process.Start("explorer.exe", """" & DirPath.TrimEnd("\"c) & """")
             Exit Sub
         Else
             MsgBox("No prints found.")
@@ -78,7 +78,7 @@ Partial Public Class frm_Start
 
     Private Sub ThisCompetitionOnlyToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ThisCompetitionOnlyToolStripMenuItem.Click
         If System.IO.Directory.Exists(spFullPrintFolderName) Then
-            System.Diagnostics.Process.Start("explorer.exe", spFullPrintFolderName)
+            System.Diagnostics.Process.Start("explorer.exe", """" & spFullPrintFolderName.TrimEnd("\"c) & """")
             Exit Sub
         Else
             ' The root print folder is offered as a fallback, and it is opened only if it exists.
@@ -87,7 +87,7 @@ Partial Public Class frm_Start
             '       Open the root print folder instead
             '
             If System.IO.Directory.Exists(PrintFolder) Then
-                System.Diagnostics.Process.Start("explorer.exe", PrintFolder)
+                System.Diagnostics.Process.Start("explorer.exe", """" & PrintFolder.TrimEnd("\"c) & """")
                 Exit Sub
             Else
                 MsgBox("No prints found.")
@@ -811,7 +811,7 @@ Partial Public Class frm_Start
             tsmiEnabeledMenu(frmID) = True
         End If
         If tsmiEnabeledMenu(frmID) = True Then
-            If frmID <> sp_ActiveFormNum Then
+            If frmID <> sp_ActiveFormNum Or Frm(1, frmID) Is Nothing Then
                 sp_CompIsClosing = False
                 sp_ActiveFormNum = frmID
                 If Frm(1, frmID) Is Nothing Then
@@ -831,7 +831,7 @@ Partial Public Class frm_Start
                     End If
                     ' When the form is only brought to the front, its panels are not rebuilt.
                     spSuppressRebuildOfPanels = True
-                    Frm(1, frmID).BringToFront()
+                    Frm(1, frmID).Activate()
                     Frm(1, frmID).WindowState = FormWindowState.Maximized
                 End If
             End If

@@ -19,7 +19,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 ' Set before the form is created, so code run during its Load already sees the new
                 ' active number.
@@ -39,10 +39,10 @@ Partial Public Class frm_Start
 
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
-                    ' Set before BringToFront and the maximize, since both can raise the child's
+                    ' Set before Activate and the maximize, since both can raise the child's
                     ' activation and resize events.
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -64,7 +64,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -79,7 +79,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -102,7 +102,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -117,7 +117,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -140,7 +140,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -155,7 +155,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -178,7 +178,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Internal Error: Form " & thisMenuNum & " was already open, but had never been saved.") : End
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -193,7 +193,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -230,7 +230,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -248,7 +248,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -271,7 +271,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -288,7 +288,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -311,7 +311,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -326,7 +326,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
@@ -349,7 +349,7 @@ Partial Public Class frm_Start
                 If tpAutoTest Then MsgBox("Form " & thisMenuNum & " was already open, but had never been saved." & vbCr & "It will be closed before it is reopened.", MsgBoxStyle.Information, "Form Never Saved")
             End If
 
-            If thisMenuNum <> sp_ActiveFormNum Then
+            If thisMenuNum <> sp_ActiveFormNum Or Frm(1, thisMenuNum) Is Nothing Then
 
                 sp_ActiveFormNum = thisMenuNum
 
@@ -364,7 +364,7 @@ Partial Public Class frm_Start
                 Else
                     If tpAutoTest Then spDumpWhenBroughtToFront = True
                     spSuppressRebuildOfPanels = True
-                    Frm(1, thisMenuNum).BringToFront() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
+                    Frm(1, thisMenuNum).Activate() : Frm(1, thisMenuNum).WindowState = FormWindowState.Maximized
                 End If
 
             End If
