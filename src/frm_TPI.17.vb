@@ -165,6 +165,7 @@ Partial Public Class frm_TPI
 
     Private Sub btn_Sort_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_Sort.Click
         SortAll2()
+        WriteCompFile(sp_CompFileName)
         ' Disabled after sorting, so a second click cannot run the sort again.
         btn_Sort.Enabled = False
     End Sub

@@ -561,6 +561,7 @@ Partial Public Class frm_TPI
             _riderAge.Clear()
             _riderPhone.Clear()
             _riderEmail.Clear()
+            _riderClub.Clear()
             _riderLicence.Clear()
             _riderHeight.Clear()
             _riderWeight.Clear()

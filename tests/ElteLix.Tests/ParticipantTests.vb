@@ -197,6 +197,23 @@ Public Class ParticipantTests
     End Sub
 
     <Fact>
+    Public Sub SortedOrderSurvivesReopeningTheCompetition()
+        NewCompetition("Team")
+        Try
+            AddUnit("Cedar") : AddUnit("Alder")
+            Program.Run(Sub() Tpi().btn_Sort.PerformClick())
+            CloseCompetition()
+            Program.Run(Sub()
+                            CompetitionTests.OpenFileMenu()
+                            Program.MainForm.M0.DropDownItems("1").PerformClick()
+                        End Sub)
+            Assert.Equal({"Alder", "Cedar"}, Names())
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MaxLayoutShowsTheAssistantRefereeAndAdditionalInfoPanels()
         NewCompetition("Pair")
         Try
@@ -295,6 +312,28 @@ Public Class ParticipantTests
                 Directory.Delete(d, True)
             End Try
         Next
+    End Sub
+
+    <Fact>
+    Public Sub FormWithoutClubDoesNotTakeTheClubOfTheFormReadBefore()
+        NewCompetition("Pair")
+        Dim d = NewFolder(), d2 = NewFolder()
+        Try
+            WriteXlsx(Path.Combine(d, "a.xlsx"), "Pair", PairTeamNames("Pair", 2), New Dictionary(Of String, Object) From {
+                      {"PairName", "Alta Duo"}, {"PairRider1Name", "Ola Alta"}, {"PairRider1Club", "Alta PK"}, {"PairRider2Club", "Alta PK"}})
+            IO.File.WriteAllLines(Path.Combine(d2, "b.gprf"), {"GPRF version = 1", "Competition Type = Pair", "Pair Name = Free Duo", "Rider 1 Name = Kari Fri"})
+            ReadRegForms(d)
+            ReadRegForms(d2)
+            Program.Run(Sub()
+                            Assert.Equal("Alta PK", Comp.RiderClub(UnitOf("Alta Duo"), 1))
+                            Assert.Equal("", Comp.RiderClub(UnitOf("Free Duo"), 1))
+                            Assert.Equal("", Comp.RiderClub(UnitOf("Free Duo"), 2))
+                        End Sub)
+        Finally
+            CloseCompetition()
+            Directory.Delete(d, True)
+            Directory.Delete(d2, True)
+        End Try
     End Sub
 
     ' ---- Job 29: bulk read of one sheet ----
