@@ -270,7 +270,7 @@ Partial Public Class frm_Start
         spSystemFolder = spAppData & "\System\"
         spRaceAndEquipmentFolder = spAppData & "\RaceAndEquipment\"
         spDocFolder = System.Environment.GetFolderPath(Environment.SpecialFolder.Personal) & "\SyveVel\Documentation\"
-        spNationalFlagsFolder = spInstalledFolder & "NationalFlags\"
+        spNationalFlagsFolder = IO.Path.GetFullPath(spInstalledFolder & "NationalFlags\")
         spOfficialLogosFolder = spInstalledFolder & "Logos\"
 
         ' This is the same file as spSystemFolder & "ImportedLogos.dat".

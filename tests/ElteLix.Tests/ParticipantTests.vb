@@ -147,10 +147,14 @@ Public Class ParticipantTests
         Program.Run(Sub() Tpi().btn_AddNewUnit.PerformClick())
     End Sub
 
-    Private Shared Function PdfText(title As String) As String
+    Private Shared Function PdfFile(title As String) As String
         Dim folder As String = Nothing
         Program.Run(Sub() folder = M12.spFullPrintFolderName.TrimEnd("\"c))
-        Return Program.PdfText(Path.Combine(folder, title & ".pdf"))
+        Return Path.Combine(folder, title & ".pdf")
+    End Function
+
+    Private Shared Function PdfText(title As String) As String
+        Return Program.PdfText(PdfFile(title))
     End Function
 
     ' ---- Job 27: manage participants ----
@@ -252,6 +256,44 @@ Public Class ParticipantTests
             Assert.Contains(Program.Messages, Function(m) m.Contains("3) Riders Club") AndAlso Not m.Contains("New Zealand"))
             Program.Run(Sub() M12.spNationalFlagsFolder = installed)
         Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FlagPickedByHandShowsOnScreenAndInThePdf()
+        NewCompetition("Pair")
+        Dim installed = M12.spNationalFlagsFolder
+        Try
+            AddUnit("Swift Duo")
+            ' The flags beside the exe, in the form start-up gives the folder.
+            Program.Run(Sub() M12.spNationalFlagsFolder = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NationalFlags") & "/")
+            Program.Run(Sub() Tpi().chbox_UseNationality.Checked = True)
+            ' Norway is clicked in the flag dialog, then both riders are chosen.
+            Program.Answer(Sub(f As Form)
+                               Dim tile = DirectCast(f, frm_Flags).pnl_Flags.Controls.OfType(Of GroupBox)().First(Function(g) g.Text = "Norway")
+                               GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(tile.Controls(0), {EventArgs.Empty})
+                           End Sub)
+            Program.Answer(Sub(f As Form)
+                               DirectCast(f, frm_03TPIb).rbtn_Both.Checked = True
+                               DirectCast(f, frm_03TPIb).btn_OK.PerformClick()
+                           End Sub)
+            Program.Run(Sub() Tpi().btn_AttachFlagManually.PerformClick())
+            Program.Run(Sub()
+                            Assert.Equal("Norway", Comp.Nationality(UnitOf("Swift Duo"), 2))
+                            Dim boxes = DirectCast(GetType(frm_TPI).GetField("pbox2_NationalFlag", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Tpi()), PictureBox())
+                            Assert.Equal(Drawing.Imaging.ImageFormat.Png.Guid, boxes(1).Image.RawFormat.Guid)
+                            Assert.Equal(Drawing.Imaging.ImageFormat.Png.Guid, boxes(2).Image.RawFormat.Guid)
+                        End Sub)
+            ' The paddock sign carries the flag, an image of 60 x 40 pixels.
+            Program.Run(Sub() Program.MainForm.tsmi_M11.PerformClick())
+            Program.Run(Sub()
+                            CType(M11.Frm(1, 11), frm_Label).rbtn_P1.Checked = True
+                            CType(M11.Frm(1, 11), frm_Label).btn_P1_PrintExample.PerformClick()
+                        End Sub)
+            Assert.Contains("/Width 60", IO.File.ReadAllText(PdfFile("Paddock Stable Signs"), Text.Encoding.ASCII))
+        Finally
+            Program.Run(Sub() M12.spNationalFlagsFolder = installed)
             CloseCompetition()
         End Try
     End Sub
