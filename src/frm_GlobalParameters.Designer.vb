@@ -1378,7 +1378,7 @@ Partial Class frm_GlobalParameters
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1000, 720)
+        Me.ClientSize = New System.Drawing.Size(1000, 660)
         Me.Controls.Add(Me.tbox_Help)
         Me.Controls.Add(Me.gbox_NumSessionsSeeding)
         Me.Controls.Add(Me.gbox_DrawValidationType)

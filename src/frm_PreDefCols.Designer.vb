@@ -70,7 +70,7 @@ Partial Class frm_PreDefCols
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.AutoScroll = True
         Me.AutoScrollMargin = New System.Drawing.Size(20, 20)
-        Me.ClientSize = New System.Drawing.Size(833, 526)
+        Me.ClientSize = New System.Drawing.Size(833, 660)
         Me.Controls.Add(Me.lbl_Heading)
         Me.Controls.Add(Me.tbox_Info)
         Me.Controls.Add(Me.btn_Close)

@@ -38,7 +38,6 @@ Public Class frm_PreDefCols
 
         '   Positioning of the Form
         Me.Location = New Point(CInt(F0.Width / 2) - CInt(Me.Width / 2), 30)
-        Me.AutoSize = True
 
         If lcMode <> "Config" And lcMode <> "Choose" Then
             Call InternalError(20261214010101)
@@ -154,7 +153,6 @@ Public Class frm_PreDefCols
 
         Next
 
-        Me.Height = ypos + 40
 
     End Sub
 

@@ -232,6 +232,8 @@ Public Class ParticipantTests
                             Assert.True(Comp.UseAddInfo)
                             Dim boxes = Tpi().pnl_FormDataInfo.Controls.Find("AssRefName.2", True)
                             Assert.True(boxes.Length = 1 AndAlso boxes(0).Parent.Visible)
+                            ' The panels, the last of them Additional Info, can be scrolled to on the screen.
+                            Assert.Empty(LayoutTests.OutOfReach(Tpi()))
                         End Sub)
         Finally
             CloseCompetition()
