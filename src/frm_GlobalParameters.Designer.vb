@@ -1402,6 +1402,8 @@ Partial Class frm_GlobalParameters
         Me.Controls.Add(Me.lbl_Heading)
         Me.Controls.Add(Me.tctrl_Parms)
         Me.Name = "frm_GlobalParameters"
+        Me.Location = New System.Drawing.Point(22, 22)
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Global Parameters"
         Me.tctrl_Parms.ResumeLayout(False)
         Me.tpg_1.ResumeLayout(False)
