@@ -27,7 +27,6 @@ Public Class WorkerTests
             Program.Run(Sub() CType(M11.Frm(1, 3), frm_TPI).btn_AddNewUnit.PerformClick())
         Next
         Program.Run(Sub() Program.MainForm.tsmi4.PerformClick())
-        Program.Answer(Sub(f As Form) f.DialogResult = DialogResult.OK)
         Program.Run(Sub() CType(M11.Frm(1, 4), frm_Draw).btn_DrawAllSessions.PerformClick())
         Program.Messages.Clear()
     End Sub
