@@ -216,7 +216,7 @@ Partial Class frm_Finals
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1197, 714)
+        Me.ClientSize = New System.Drawing.Size(1130, 714)
         Me.Controls.Add(Me.pnl_FormData)
         Me.Controls.Add(Me.pnl_FormCtrl)
         Me.Controls.Add(Me.pnl_FormHeader)

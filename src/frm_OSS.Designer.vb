@@ -288,6 +288,7 @@ Partial Class frm_OSS
         Me.pnl_OssSwitches.Controls.Add(Me.chbox_AutoUploadCurHeat)
         Me.pnl_OssSwitches.Controls.Add(Me.chbox_AssistLiveStream)
         Me.pnl_OssSwitches.Controls.Add(Me.chbox_OSSTestMode)
+        Me.pnl_OssSwitches.AutoScroll = True
         Me.pnl_OssSwitches.Name = "pnl_OssSwitches"
         Me.pnl_OssSwitches.Size = New System.Drawing.Size(250, 110)
         Me.pnl_OssSwitches.TabIndex = 2
@@ -661,7 +662,7 @@ Partial Class frm_OSS
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(1197, 714)
+        Me.ClientSize = New System.Drawing.Size(1130, 660)
         Me.Controls.Add(Me.pnl_FormData)
         Me.Controls.Add(Me.pnl_FormCtrl)
         Me.Controls.Add(Me.pnl_FormHeader)

@@ -28,7 +28,7 @@ Public Class DrawTests
     End Function
 
     ''' <summary>A saved team competition with two (or more) sessions, one final and eight teams, and its Draw screen open.</summary>
-    Private Shared Sub OpenDrawOfEightTeams(Optional sessions As Integer = 2)
+    Friend Shared Sub OpenDrawOfEightTeams(Optional sessions As Integer = 2)
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)

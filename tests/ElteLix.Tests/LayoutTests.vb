@@ -57,6 +57,40 @@ Public Class LayoutTests
     End Sub
 
     <Fact>
+    Public Sub ScoreSheetsLieOnTheScreen()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            Program.Run(Sub() Assert.Empty(OutOfReach(oss)))
+        Finally
+            CompetitionTests.CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub DrawScreenLiesOnTheScreen()
+        DrawTests.OpenDrawOfEightTeams()
+        Try
+            Program.Run(Sub() Assert.Empty(OutOfReach(M11.Frm(1, 4))))
+        Finally
+            CompetitionTests.CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub FinalsScreenLiesOnTheScreen()
+        ScoreSheetTests.OpenScoreSheets(final:=True)
+        Try
+            Program.Run(Sub()
+                            Program.MainForm.tsmi5.PerformClick()
+                            ' The data panel is laid out for the maximised main window, which only a window manager fits to the screen.
+                            Assert.Empty(OutOfReach(M11.Frm(1, 5)).Where(Function(s) Not s.StartsWith("frm_Finals/pnl_FormData ")))
+                        End Sub)
+        Finally
+            CompetitionTests.CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StartUpParametersLieOnTheScreen()
         Assert.Empty(DialogOutOfReach(Function() Program.MainForm.M0_GlobalParameters))
     End Sub
