@@ -1718,6 +1718,7 @@ Public Class frm_ChOss2
                     For R1 = 1 To NumRaces(S, H)
                         For LineNum = 1 To NumLines(S, H)
                             If RRE(S, H, R1, LineNum) <> "" Then     '<> "" then a Points have been given
+                                ScoresEntered = True
                             End If
                         Next
                     Next

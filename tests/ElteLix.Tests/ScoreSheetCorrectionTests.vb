@@ -309,4 +309,34 @@ Public Class ScoreSheetCorrectionTests
             CloseComp()
         End Try
     End Sub
+
+    ' Issue 17 item 4 (races): a race of a session with points is moved through Score Sheet
+    ' Corrections -> Races and, answering Yes to "Also move Points", takes its points to the new
+    ' position in every heat of the session.
+    <Fact>
+    Public Sub RaceMovedInASessionWithPointsTakesItsPoints()
+        Dim oss = ScoreSheetTests.OpenScoreSheets(final:=True)
+        Try
+            ScoreSheetTests.RunHeat(oss, 1, 1)
+            ScoreSheetTests.RunHeat(oss, 1, 2)
+            Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeRaces.PerformClick()))
+            Expect(Of frm_ChOss2)(Sub(f) f.BeginInvoke(Sub()
+                                                          Ctl(Of Button())(f, "btn_MoveRaceToPosS")(1).PerformClick()
+                                                          Ctl(Of ComboBox())(f, "cbox_NewPosNumS")(1).SelectedIndex = 0
+                                                          f.btn_Close.PerformClick()
+                                                      End Sub))
+            Press("Yes - OK")   ' the confirmation of the move
+            Press("Yes")        ' also move the points
+            Press("Yes")        ' save the changes before closing
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+            Assert.Contains(Program.Messages, Function(m) m.StartsWith("Also move Points"))
+            Program.Run(Sub()
+                            Assert.Equal({"Race 2", "Race 1"}, {Comp.OsxRaces(1, 2, 1), Comp.OsxRaces(1, 2, 2)})
+                            Assert.Equal({"1", "4"}, {Comp.OssRRE(1, 2, 1, 4), Comp.OssRRE(1, 2, 2, 4)})
+                            Assert.Equal("11", Comp.OssTotal(1, 2, 4))
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
 End Class
