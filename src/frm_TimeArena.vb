@@ -989,6 +989,8 @@ Public Class frm_TimeArena
         Me.Height = IdealClientSizeHeight
         ' Centred horizontally on the main form's client area, 75 pixels from its top.
         Me.Location = New Point(CInt(M11.F0.ClientRectangle.Width / 2) - CInt(Me.ClientRectangle.Width / 2), 75)
+        ' A maximised form keeps its maximised bounds on Windows; Mono moves it, and a new size puts it back.
+        Me.Height = IdealClientSizeHeight
 
         Call DumpControlCoordinates()
 

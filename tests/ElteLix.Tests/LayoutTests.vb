@@ -91,6 +91,26 @@ Public Class LayoutTests
     End Sub
 
     <Fact>
+    Public Sub StartTimesScreenLiesOnTheScreen()
+        Dim normal As Drawing.Rectangle
+        ' The main window fills the screen, as a window manager maximises it.
+        Program.Run(Sub()
+                        normal = Program.MainForm.Bounds
+                        Program.MainForm.Bounds = Screen
+                    End Sub)
+        WorkerTests.CreateDrawnTeamComp(8)
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi_M14.PerformClick())
+            ' Mono moves the form's window when the messages of the move are handled.
+            Program.Run(Sub() Application.DoEvents())
+            Program.Run(Sub() Assert.Empty(OutOfReach(M11.Frm(1, 14))))
+        Finally
+            CompetitionTests.CloseCompetition()
+            Program.Run(Sub() Program.MainForm.Bounds = normal)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StartUpParametersLieOnTheScreen()
         Assert.Empty(DialogOutOfReach(Function() Program.MainForm.M0_GlobalParameters))
     End Sub

@@ -6,7 +6,7 @@ Imports System.Windows.Forms
 ''' with one session, made and drawn through the program's own screens.
 ''' </summary>
 Public Class WorkerTests
-    Private Shared Sub CreateDrawnTeamComp(teams As Integer, Optional finals As Boolean = False)
+    Friend Shared Sub CreateDrawnTeamComp(teams As Integer, Optional finals As Boolean = False)
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
