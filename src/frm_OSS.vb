@@ -371,6 +371,7 @@ Partial Public Class frm_OSS
             chbox_CountBack_Set(spUseCountBack, True, True)
             chbox_AssistLiveStream_Set(False, True, True)
         Else
+            chbox_AutoUploadCurHeat_ExecuteCode = True : chbox_CountBack_ExecuteCode = True : chbox_AssistLiveStream_ExecuteCode = True
             chbox_AutoUploadCurHeat_Set(Comp.OSSAutoUploadMode, True, False)
             chbox_CountBack_Set(Comp.OSSCountBack, True, False)
             chbox_AssistLiveStream_Set(Comp.AssistLiveStream, True, False)
@@ -448,15 +449,15 @@ Partial Public Class frm_OSS
 
         '-----------Sign In---------
 
-        If FirstTimeLoad = True Then chbox_PosMode_Set(False, True, True) Else chbox_PosMode_Set(Comp.PosMode, True, False)
+        If FirstTimeLoad = True Then chbox_PosMode_Set(False, True, True) Else chbox_PosMode_ExecuteCode = True : chbox_PosMode_Set(Comp.PosMode, True, False)
 
         '----------Test Mode-------
 
-        If FirstTimeLoad = True Then chbox_OSSTestMode_Set(False, True, True) Else chbox_OSSTestMode_Set(Comp.OSSTestMode, True, False)
+        If FirstTimeLoad = True Then chbox_OSSTestMode_Set(False, True, True) Else chbox_OSSTestMode_ExecuteCode = True : chbox_OSSTestMode_Set(Comp.OSSTestMode, True, False)
 
         '----------Total Mode-----------
 
-        If FirstTimeLoad = True Then chbox_TotalsOnly_Set(False, True, True) Else chbox_TotalsOnly_Set(Comp.TotalsOnly, True, False)
+        If FirstTimeLoad = True Then chbox_TotalsOnly_Set(False, True, True) Else chbox_TotalsOnly_ExecuteCode = True : chbox_TotalsOnly_Set(Comp.TotalsOnly, True, False)
 
         '-------Save---------
         If Comp.FormIsSaved(6) = False Then

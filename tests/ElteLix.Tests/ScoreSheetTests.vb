@@ -304,6 +304,35 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
+    ' Issue 22, item 1: reopened, the score sheets show the switches the competition file holds,
+    ' and Count Back can then be turned off in the switches dialog.
+    <Fact>
+    Public Sub ReopenedScoreSheetsShowTheSavedSwitchesAndCountBackTurnsOff()
+        OpenScoreSheets(Sub(f As Form)
+                            CType(f, frm_OSSswitches).chbox_CountBack.Checked = True
+                            CType(f, frm_OSSswitches).btn_OK.PerformClick()
+                        End Sub)
+        Try
+            CloseComp()
+            Dim oss As frm_OSS = Nothing
+            Program.Run(Sub()
+                            CompetitionTests.OpenFileMenu()
+                            Program.MainForm.M0.DropDownItems("1").PerformClick()
+                            Program.MainForm.tsmi6.PerformClick()
+                            oss = CType(M11.Frm(1, 6), frm_OSS)
+                            Assert.True(oss.chbox_CountBack.Checked)
+                        End Sub)
+            Program.Answer(Sub(f As Form)
+                               CType(f, frm_OSSswitches).chbox_CountBack.Checked = False
+                               CType(f, frm_OSSswitches).btn_OK.PerformClick()
+                           End Sub)
+            Program.Run(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oss.pnl_OssSwitches, {EventArgs.Empty}))
+            Program.Run(Sub() Assert.False(Comp.OSSCountBack))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
     ' Job 41: after the last session, all results go to Race Results.xlsx with the entered points.
     <Fact>
     Public Sub AllResultsAreExportedToRaceResultsXlsx()
