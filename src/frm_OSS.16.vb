@@ -291,6 +291,8 @@ Partial Public Class frm_OSS
         For i = 1 To TB_NumTPIinGroups(xPanel, TBG)
             If cbox_TB_Pos(xPanel, TBG, i).Text = "" Then
                 MsgBox("You must fill in all the Tie-break positions before Closing this Tie Break group!")
+                ' Under Mono a click gives no box its focus after the message box, so GotFocus must come from here.
+                cbox_TB_Pos(xPanel, TBG, i).Focus()
                 Exit Sub
             End If
         Next

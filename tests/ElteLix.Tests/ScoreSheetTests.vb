@@ -285,6 +285,49 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
+    ' Issue 22, item 2: a tie-break group closed empty is refused; the positions picked after the
+    ' refusal close the group and settle the finals.
+    <Fact>
+    Public Sub TieBreakGroupClosesWithThePositionsPickedAfterARefusedEmptyClose()
+        Dim oss = OpenScoreSheets(final:=True)
+        Try
+            Program.Run(Sub()
+                            Dim t = Comp.Draw(2, 2, 2)
+                            Comp.Draw(2, 2, 2) = Comp.Draw(2, 2, 4)
+                            Comp.Draw(2, 2, 4) = t
+                        End Sub)
+            For s = 1 To 2
+                For h = 1 To 2
+                    RunHeat(oss, s, h)
+                Next
+            Next
+            Program.Run(Sub()
+                            Ctl(Of Button)(oss, "btn_TBsBeforeFinals").PerformClick()
+                            Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick()
+                        End Sub)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("You must fill in all the Tie-break positions"))
+            Program.Run(Sub()
+                            Dim order = {"Team 7", "Team 4", "Team 3", "Team 2"}
+                            For l = 1 To 4
+                                Dim box = Ctl(Of ComboBox(,,))(oss, "cbox_TB_Pos")(2, 1, l)
+                                box.Select()   ' as a click selects it
+                                box.SelectedIndex = Array.IndexOf(order, Ctl(Of Label(,,))(oss, "lbl_TB_Name")(2, 1, l).Text) + 1
+                            Next
+                        End Sub)
+            Program.Answer(Sub(x As Form)
+                               Ctl(Of TextBox)(x, "tbox_UserResponce").Text = "close"
+                               Find(x, "OK").PerformClick()
+                           End Sub)
+            Program.Run(Sub() Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick())
+            Program.Run(Sub()
+                            Assert.Equal({"u1", "u5", "u6", "u7"}, Units(Comp.FirstFinal, 1))
+                            Assert.Equal({"u2", "u3", "u4", "u8"}, Units(Comp.FirstFinal, 2))
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
     ' Job 36 rules: a race cannot close with a point missing, and a heat cannot close while a race
     ' is still open; the data stays as it was.
     <Fact>
