@@ -696,6 +696,8 @@ Partial Public Class frm_Start
         '
         Comp.Name = tmpCompNam
         Comp.UseMultiLguPrints = False
+        Comp.UpperLeftLogo = GlobVar.DefaultLeftLogo
+        Comp.UpperRightLogo = GlobVar.DefaultRightLogo
         spPaperFontSizeCompNameReduced = 0
         '
     End Sub

@@ -198,9 +198,12 @@ Partial Public Class frm_TPI
             M11.F0.UpdateMainMenuItems9()
 
         ElseIf UserResponce = Windows.Forms.DialogResult.Cancel Then
-            ' Cancelling puts the check box back to the state it had before the request.
+            ' Cancelling puts the check box back to the state it had before the request, without
+            ' raising CheckedChanged, which would run this routine again.
             ' Comp.UseNationalFlags was not touched on this path, so the two stay in step.
+            RemoveHandler chbox_UseNationality.CheckedChanged, AddressOf chbox_UseNationality_CheckedChanged
             chbox_UseNationality.Checked = Not newValue
+            AddHandler chbox_UseNationality.CheckedChanged, AddressOf chbox_UseNationality_CheckedChanged
 
         Else
             ' Any result other than OK or Cancel saves nothing and only reports the numeric

@@ -77,6 +77,23 @@ Public Class LogoTests
     End Sub
 
     <Fact>
+    Public Sub ANewCompetitionStartsWithTheDefaultLogos()
+        Program.Run(Sub()
+                        GlobVar.DefaultLeftLogo = "ImgaOfficialLogos\OfficialLogo.png"
+                        GlobVar.DefaultRightLogo = "SecondaryOfficialLogos\SecondaryLogo.png"
+                    End Sub)
+        Try
+            Dim id = CompetitionTests.CreateCompetition("Default Cup", "Lund")
+            Dim lines = File.ReadAllLines(Directory.GetFiles(Program.AppData & "Competitions", id & "_*.dat").Single())
+            Assert.Contains("UpperLeftLogo, Key=N/A, Value=ImgaOfficialLogos\OfficialLogo.png", lines)
+            Assert.Contains("UpperRightLogo, Key=N/A, Value=SecondaryOfficialLogos\SecondaryLogo.png", lines)
+        Finally
+            CompetitionTests.CloseCompetition()
+            Program.Run(Sub() GlobVar.ReadAllGlobalValues())
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnImportedLogoIsSavedForThisCompetitionOnlyAndPrintedInItsHeader()
         Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)

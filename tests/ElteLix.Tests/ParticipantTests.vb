@@ -300,6 +300,21 @@ Public Class ParticipantTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub UseNationalFlagsIsRefusedOnceWhenTheScoreSheetsHaveStarted()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            ScoreSheetTests.EnterRace(oss, 1)
+            Program.Run(Sub() Program.MainForm.tsmi3.PerformClick())
+            Program.Messages.Clear()
+            Program.Run(Sub() Tpi().chbox_UseNationality.Checked = True)
+            Assert.Single(Program.Messages, Function(m) m.Contains("This Form is Closed"))
+            Program.Run(Sub() Assert.False(Tpi().chbox_UseNationality.Checked))
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
     ' ---- Job 28: registration forms from a folder ----
 
     <Fact>
