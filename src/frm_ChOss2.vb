@@ -244,7 +244,8 @@ Public Class frm_ChOss2
         Call FindSessionStatus()
 
         ' The race count is taken once here and later sizes the name arrays used when adding a
-        ' race.
+        ' race. The catalogue is loaded here, as only the Races screen loads it otherwise.
+        Race.ReadAllRaces(Comp.RaceType, Comp.Type)
         tmpOrgNumRaces = Race.NumRaces()
 
         Call CreateSHButtons()

@@ -339,4 +339,30 @@ Public Class ScoreSheetCorrectionTests
             CloseComp()
         End Try
     End Sub
+
+    ' Issue 22 item 3: in a run in which the Races screen was not opened (its race list is empty as
+    ' at start-up), Score Sheet Corrections -> Races -> Add Race offers the competition's catalogue.
+    <Fact>
+    Public Sub AddRaceOffersTheCatalogueWithoutTheRacesScreen()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            Program.Run(Sub() GetType(Race).GetMethod("ClearAllRaces", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, Nothing))
+            Dim offered = 0
+            Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeRaces.PerformClick()))
+            Expect(Of frm_ChOss2)(Sub(f) f.BeginInvoke(Sub()
+                                                          f.btn_AddRaceS.PerformClick()
+                                                          f.btn_Close.PerformClick()
+                                                      End Sub))
+            Expect(Of frm_ChOss1Add)(Sub(f)
+                                         offered = Ctl(Of ComboBox)(f, "cbox_Values1").Items.Count
+                                         f.Close()
+                                     End Sub)
+            Press("Yes")   ' close without changes
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+            Assert.DoesNotContain(Program.Messages, Function(m) m.Contains("There are no Races to add."))
+            Assert.True(offered > 0)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
 End Class
