@@ -49,6 +49,7 @@ Public Class frm_ChOss0
         Dim obj_F0 As New frm_ChOss1
         Dim result As DialogResult
         result = obj_F0.ShowDialog()
+        obj_F0.Dispose()
         ' Setting DialogResult closes this modal form as well, handing the editor's own result
         ' back to whoever opened this warning.
         Me.DialogResult = result
@@ -57,12 +58,14 @@ Public Class frm_ChOss0
         Dim obj_F0 As New frm_ChOss2
         Dim result As DialogResult
         result = obj_F0.ShowDialog()
+        obj_F0.Dispose()
         Me.DialogResult = result
     End Sub
     Private Sub btn_ChangePoints_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_ChangePoints.Click
         Dim obj_F0 As New frm_ChOss3
         Dim result As DialogResult
         result = obj_F0.ShowDialog()
+        obj_F0.Dispose()
         Me.DialogResult = result
     End Sub
     Private Sub btn_Cancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.Click

@@ -531,6 +531,7 @@ Partial Public Class frm_ChOss1
                 'Back           = YES
                 Dim tfm As New frm_ChOss1Msg(1, Errors, Warnings)
                 tfm.ShowDialog()
+                tfm.Dispose()
 
                 'This is equal NO, hence save cannot be done
                 Exit Sub
@@ -545,6 +546,7 @@ Partial Public Class frm_ChOss1
                 'Back           = YES / NO
                 Dim tfm As New frm_ChOss1Msg(2, Errors, Warnings)
                 iR = tfm.ShowDialog()
+                tfm.Dispose()
                 ' Only Yes saves. No leaves the changes pending for a later save or close.
                 If iR = Windows.Forms.DialogResult.Yes Then
                     'Call the save sub
@@ -589,6 +591,7 @@ Partial Public Class frm_ChOss1
                 'Form with ADD, Delete Heat = NO, Label = YES, Back = YES
                 Dim tfm As New frm_ChOss1Msg(3, Errors, Warnings)
                 iR = tfm.ShowDialog()
+                tfm.Dispose()
                 ' Yes sets no DialogResult, so the form stays open for the errors to be fixed.
                 If iR = Windows.Forms.DialogResult.Yes Then
                 ElseIf iR = Windows.Forms.DialogResult.No Then
@@ -604,6 +607,7 @@ Partial Public Class frm_ChOss1
                 'Form with ADD, Delete Heat = YES, Label = YES, Back = YES
                 Dim tfm As New frm_ChOss1Msg(4, Errors, Warnings)
                 iR = tfm.ShowDialog()
+                tfm.Dispose()
                 If iR = Windows.Forms.DialogResult.Yes Then
                     SaveAllData()
                     'Log of the Return status MUST be looked at to determine if Saved or not and if ok.
@@ -650,6 +654,7 @@ Partial Public Class frm_ChOss1
                 'Form with ADD, Delete Heat = NO, Label = YES, Back = YES
                 Dim tfm As New frm_ChOss1Msg(5, Errors, Warnings)
                 iR = tfm.ShowDialog()
+                tfm.Dispose()
                 If iR = Windows.Forms.DialogResult.Yes Then
                 ElseIf iR = Windows.Forms.DialogResult.No Then
                     ' OK tells the caller that a save happened earlier in this form, even though

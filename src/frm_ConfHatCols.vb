@@ -242,8 +242,8 @@ Public Class frm_ConfHatCols
             tbox_Name(index).Text = NewName(0)
             tbox_ShortCode(index).Text = NewShortcode(0)
             tbox_Color(index).BackColor = NewColor(0)
-            myForm.Dispose()
         End If
+        myForm.Dispose()
 
     End Sub
 
