@@ -242,7 +242,8 @@ Public Class ScoreSheetTests
     End Sub
 
     ' Issue 17, item 1: a tie across the A and B finals leaves its places open on the tie-break
-    ' panel, and the places set there fill the finals.
+    ' panel, and the places set there fill the finals. Issue 22, item 2: the group closed empty is
+    ' refused, and the places picked after the refusal close it.
     <Fact>
     Public Sub TieAcrossTheFinalsIsSettledOnTheTieBreakPanel()
         Dim oss = OpenScoreSheets(final:=True)
@@ -264,45 +265,6 @@ Public Class ScoreSheetTests
                             Assert.Equal({"u1", "u5", "u6", "uTB"}, Units(f, 1))
                             Assert.Equal({"u8", "uTB", "uTB", "uTB"}, Units(f, 2))
                             Ctl(Of Button)(oss, "btn_TBsBeforeFinals").PerformClick()
-                            Dim order = {"Team 7", "Team 4", "Team 3", "Team 2"}
-                            For l = 1 To 4
-                                Dim box = Ctl(Of ComboBox(,,))(oss, "cbox_TB_Pos")(2, 1, l)
-                                box.Focus()
-                                box.SelectedIndex = Array.IndexOf(order, Ctl(Of Label(,,))(oss, "lbl_TB_Name")(2, 1, l).Text) + 1
-                            Next
-                        End Sub)
-            Program.Answer(Sub(x As Form)
-                               Ctl(Of TextBox)(x, "tbox_UserResponce").Text = "close"
-                               Find(x, "OK").PerformClick()
-                           End Sub)
-            Program.Run(Sub() Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick())
-            Program.Run(Sub()
-                            Assert.Equal({"u1", "u5", "u6", "u7"}, Units(f, 1))
-                            Assert.Equal({"u2", "u3", "u4", "u8"}, Units(f, 2))
-                        End Sub)
-        Finally
-            CloseComp()
-        End Try
-    End Sub
-
-    ' Issue 22, item 2: a tie-break group closed empty is refused; the positions picked after the
-    ' refusal close the group and settle the finals.
-    <Fact>
-    Public Sub TieBreakGroupClosesWithThePositionsPickedAfterARefusedEmptyClose()
-        Dim oss = OpenScoreSheets(final:=True)
-        Try
-            Program.Run(Sub()
-                            Dim t = Comp.Draw(2, 2, 2)
-                            Comp.Draw(2, 2, 2) = Comp.Draw(2, 2, 4)
-                            Comp.Draw(2, 2, 4) = t
-                        End Sub)
-            For s = 1 To 2
-                For h = 1 To 2
-                    RunHeat(oss, s, h)
-                Next
-            Next
-            Program.Run(Sub()
-                            Ctl(Of Button)(oss, "btn_TBsBeforeFinals").PerformClick()
                             Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick()
                         End Sub)
             Assert.Contains(Program.Messages, Function(m) m.Contains("You must fill in all the Tie-break positions"))
@@ -320,8 +282,8 @@ Public Class ScoreSheetTests
                            End Sub)
             Program.Run(Sub() Ctl(Of Button(,))(oss, "btn_TieBreakOK2")(2, 1).PerformClick())
             Program.Run(Sub()
-                            Assert.Equal({"u1", "u5", "u6", "u7"}, Units(Comp.FirstFinal, 1))
-                            Assert.Equal({"u2", "u3", "u4", "u8"}, Units(Comp.FirstFinal, 2))
+                            Assert.Equal({"u1", "u5", "u6", "u7"}, Units(f, 1))
+                            Assert.Equal({"u2", "u3", "u4", "u8"}, Units(f, 2))
                         End Sub)
         Finally
             CloseComp()
