@@ -659,6 +659,8 @@ Partial Public Class frm_OSS
         ' re-enable screen update
 
         MyMdiClient.Refresh()
+        ' Mono does not pass that repaint on to the panel with the race-name headings.
+        pnl_FormDataInfo.Invalidate()
 
         ' Focus is set only after redraw resumes. An Active heat moves the caret to the first free
         ' cell. Other states park focus on the status label so no input cell holds it.

@@ -144,14 +144,27 @@ Partial Public Class frm_TPI
 
                             'If Individual then
                             Case "Ind"
+                                For Each UnitId In Comp.AllUnitIDs
+                                    Comp.Nationality(UnitId, 1) = ""
+                                Next
 
                                 'If Pair then
                             Case "Pair"
+                                For Each UnitId In Comp.AllUnitIDs
+                                    Comp.Nationality(UnitId, 1) = ""
+                                    Comp.Nationality(UnitId, 2) = ""
+                                Next
 
                                 'If Team then
                             Case "Team"
+                                For Each UnitId In Comp.AllUnitIDs
+                                    Comp.Nationality(UnitId, 1) = ""
+                                Next
 
                         End Select
+
+                        'Show the displayed participant without flags
+                        PopulateIndPairTeam(Comp.UnitIdFromIndex(lcCurrentlyDisplayedTPI, 1))
 
                     End If
 

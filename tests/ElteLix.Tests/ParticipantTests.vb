@@ -315,6 +315,29 @@ Public Class ParticipantTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TickingUseNationalFlagsCanDeleteTheFlagsOfBothRiders()
+        NewCompetition("Pair")
+        Try
+            AddUnit("Swift Duo")
+            Program.Run(Sub()
+                            Comp.Nationality(UnitOf("Swift Duo"), 1) = "Norway"
+                            Comp.Nationality(UnitOf("Swift Duo"), 2) = "Sweden"
+                        End Sub)
+            Program.Answer(Sub(f As Form) f.DialogResult = DialogResult.Yes)
+            Program.Run(Sub() Tpi().chbox_UseNationality.Checked = True)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("delete all national flags"))
+            Program.Run(Sub()
+                            Assert.Equal("", Comp.Nationality(UnitOf("Swift Duo"), 1))
+                            Assert.Equal("", Comp.Nationality(UnitOf("Swift Duo"), 2))
+                        End Sub)
+            Assert.DoesNotContain("Norway", CompFileText())
+            Assert.DoesNotContain("Sweden", CompFileText())
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
     ' ---- Job 28: registration forms from a folder ----
 
     <Fact>
