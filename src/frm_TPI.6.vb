@@ -144,22 +144,15 @@ Partial Public Class frm_TPI
 
                             'If Individual then
                             Case "Ind"
-                                For Each UnitId In Comp.AllUnitIDs
-                                    Comp.Nationality(UnitId, 1) = ""
-                                Next
+                                Comp.ClearDict("Nationality")
 
                                 'If Pair then
                             Case "Pair"
-                                For Each UnitId In Comp.AllUnitIDs
-                                    Comp.Nationality(UnitId, 1) = ""
-                                    Comp.Nationality(UnitId, 2) = ""
-                                Next
+                                Comp.ClearDict("Nationality")
 
                                 'If Team then
                             Case "Team"
-                                For Each UnitId In Comp.AllUnitIDs
-                                    Comp.Nationality(UnitId, 1) = ""
-                                Next
+                                Comp.ClearDict("Nationality")
 
                         End Select
 
