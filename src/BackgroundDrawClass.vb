@@ -88,10 +88,10 @@ Public Class BackgroundDrawClass
         Dim u, i, Weigth, Counter As Integer
 
         If Not BestDraw Then
-            ' "/" returns a Double that is rounded to the Integer, so status is raised about every
-            ' 1% of the draws. Example: 250000 draws give 2500. With fewer than 50 draws this is
-            ' 0, and since Counter only reaches 0 by reset, no status events are raised.
-            Weigth = DrawNumTot / 100
+            ' "/" returns a Double that is rounded up to the Integer, so status is raised about every
+            ' 1% of the draws and never more than 100 times. Example: 250000 draws give 2500. With
+            ' no draws this is 0, and since Counter only reaches 0 by reset, no status events are raised.
+            Weigth = CInt(Math.Ceiling(DrawNumTot / 100))
             Counter = 0
         Else
             Weigth = 10000
