@@ -1145,6 +1145,7 @@ Public NotInheritable Class ChOss
         ' The new draw number is one above the current highest. For example, numbers 1, 2, 5 give
         ' 6. With no units in _unitID the result is 1.
         UnitDrawNumber(newUnitID) = CStr(MaxInt + 1)
+        Return True
     End Function
 
 #Region "ChaOSFinals ownFinals"
