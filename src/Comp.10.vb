@@ -23,7 +23,7 @@ Partial Public NotInheritable Class Comp
 		Try
 			Dim lines As List(Of String) = System.IO.File.ReadAllLines(fileToRead).ToList
 			' A non-numeric first line or an empty file throws here, and the outer Catch then ends
-			' the load with nothing read.
+			' the load and hands the error to the caller.
 			Dim CurrentCompetitonID As Integer = lines(0)
 			lines.RemoveAt(0)
 			For Each line As String In lines
@@ -41,6 +41,7 @@ Partial Public NotInheritable Class Comp
 			AdditionalPostConfiguration(CurrentCompetitonID)
 		Catch ex As Exception
 			If tpAutoTest Then MsgBox("Reading of 460 Failed!") : Exit Sub
+			Throw
 		End Try
 		sw.Stop()
 	End Sub

@@ -267,7 +267,12 @@ Partial Public Module M3
         ' Now re-Read the competition file as a comma delimited file, for new code.
 
         If FileVersionNumber > 459 Then
-            Call Comp.ReadComp460x(CompFolder & FileName)
+            Try
+                Call Comp.ReadComp460x(CompFolder & FileName)
+            Catch ex As Exception
+                ReadSuccess = False
+                MsgBox("Comp file could not be Read!", MsgBoxStyle.Critical, "Critical Error!")
+            End Try
         End If
 
     End Sub
