@@ -212,6 +212,8 @@ Partial Public NotInheritable Class Comp
 
             For SE = 1 To LastFinal()
                 OssNumHeats(SE) = CC(1).OssNumHeats(SE)
+                ' Readers of 4.4 and later keep race counts per heat only and leave this array unset.
+                If CC(1).OssNumRaces IsNot Nothing Then OssNumRaces(SE) = CC(1).OssNumRaces(SE)
                 OsxAdvancedRacesMode(SE) = CC(1).OsxAdvancedRacesMode(SE)
             Next
 
