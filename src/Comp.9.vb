@@ -184,7 +184,7 @@ Partial Public NotInheritable Class Comp
       strAll.Add(Comp.SaveVariable("NumUpperFinals", _numUpperFinals))
       strAll.Add(Comp.SaveVariable("NumLowerFinals", _numLowerFinals))
       strAll.Add(Comp.SaveVariable("B_FinalNum", _b_FinalNum))
-      strAll.Add(Comp.SaveVariable("SfAndOrFinalConfigHaveBeenUpdated", _finalCheckForTieBreaks))
+      strAll.Add(Comp.SaveVariable("FinalCheckForTieBreaks", _finalCheckForTieBreaks))
     End If
 
     If Comp.FormIsSaved(6) = True Then
@@ -347,6 +347,7 @@ Partial Public NotInheritable Class Comp
       ' exception, such as a bad path, a locked file or no access, leads to the one message below;
       ' ex is neither shown nor kept.
       IO.File.WriteAllLines(fileToSaveTo, strAll.ToArray)
+      SaveComp460x = True
     Catch ex As Exception
       MessageBox.Show("Could not save Competition file!", "Write Error!", MessageBoxButtons.OK, MessageBoxIcon.Error)
     End Try
