@@ -210,11 +210,11 @@ Partial Public NotInheritable Class Comp
 
             Select Case Type
                 Case "Ind"
-                    Return "Riders"
+                    Return If(allLowerCase, "riders", "Riders")
                 Case "Pair"
-                    Return "Pairs"
+                    Return If(allLowerCase, "pairs", "Pairs")
                 Case "Team"
-                    Return "Teams"
+                    Return If(allLowerCase, "teams", "Teams")
                 Case Else
                     If tpAutoTest Then MsgBox("Internal Error in Comp.DisplayTypePlural, Invalid CompType = " & Type)
                     If allLowerCase = True Then
@@ -243,11 +243,11 @@ Partial Public NotInheritable Class Comp
 
             Select Case Type
                 Case "Ind"
-                    Return "Individual"
+                    Return If(allLowerCase, "individual", "Individual")
                 Case "Pair"
-                    Return "Pair"
+                    Return If(allLowerCase, "pair", "Pair")
                 Case "Team"
-                    Return "Team"
+                    Return If(allLowerCase, "team", "Team")
                 Case Else
                     If tpAutoTest Then MsgBox("Internal Error in Comp.DisplayTypeAsText, Invalid CompType = " & Type)
                     If allLowerCase = True Then
@@ -588,12 +588,13 @@ Partial Public NotInheritable Class Comp
         Dim cs As Integer
 
         'If a Singal session then 
-        cs = NumSessions
-        For ch = 1 To NumHeats(cs)
-            ' Any status other than NotOpenedYet or Active counts as closed here.
-            If OssHS(cs, ch) = HeatStatus.NotOpenedYet Or OssHS(cs, ch) = HeatStatus.Active Then
-                Return False
-            End If
+        For cs = 1 To NumSessions
+            For ch = 1 To NumHeats(cs)
+                ' Any status other than NotOpenedYet or Active counts as closed here.
+                If OssHS(cs, ch) = HeatStatus.NotOpenedYet Or OssHS(cs, ch) = HeatStatus.Active Then
+                    Return False
+                End If
+            Next
         Next
 
         Return True
