@@ -398,6 +398,7 @@ Partial Public NotInheritable Class Comp
 
         ExecutionTime.Stop()
 
+        Return True
     End Function
 #End Region
 
