@@ -211,10 +211,9 @@ Partial Public Module M3
                     Case Is < 470
                         MsgBox("Invalid version read from" & strScratch)
                         DeprecatedFile = True
-                    ' Versions 470 and above land here. Nothing past the version line is read, no
-                    ' message is shown, and ReadResult can still end True.
+                    ' Versions 470 and above land here and are read with the same layout.
                     Case Else
-
+                        xReadAllRaces43(sr, RT)
                 End Select
             Catch ex As Exception
                 MsgBox("There were errors reading data from" & strScratch)
@@ -315,7 +314,7 @@ Partial Public Module M3
         End If
     End Sub
 
-    Public Sub xReadAllEquipment(ByVal FileName As String, ByRef ET As xOriginalEquipment, ByVal ReadResult As Boolean)
+    Public Sub xReadAllEquipment(ByVal FileName As String, ByRef ET As xOriginalEquipment, ByRef ReadResult As Boolean)
         'The function reads the Equipment from a .dat file and sets the info into the ET structure
         Dim sr As System.IO.StreamReader
         Dim FileOpen, FileClose, ReadException, DeprecatedFile As Boolean
