@@ -28,6 +28,7 @@ Partial Public Module M3
             ' Layout: version, teams, sessions, heats, one line count per heat, then draw entries
             ' ordered by session, then heat, then line. For 2 sessions and heats of 4, 4 and 5
             ' lines, 26 draw entries follow.
+            Try
             sw.WriteLine(sp_thisGP_VersionRelease)
 
             sw.WriteLine(SD.NumTeams)
@@ -45,13 +46,20 @@ Partial Public Module M3
                     Next
                 Next
             Next
+            Catch
+                Try
+                    sw.Close()
+                Catch
+                End Try
+                Throw
+            End Try
         End If
 
         ' The success message is not shown while spDevelopmentPhase is set.
-        If OKtoWrite And Not spDevelopmentPhase Then MsgBox("Draw file sucessfully saved.")
         If OKtoWrite Then
             Try
                 sw.Close()          '27NOV2010
+                If Not spDevelopmentPhase Then MsgBox("Draw file sucessfully saved.")
             Catch ex As Exception
                 MsgBox("Not able to close the Competition file.")
             End Try
