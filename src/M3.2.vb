@@ -156,18 +156,20 @@ Partial Public Module M3
             CC.DrawValidationType = CChar(FileStream.ReadLine)
 
             ReDim CC.NumHeats(CC.LastFinal)
+            Dim maxDrawHeats As Integer = 0
             For i As Integer = spFirstSession To CC.LastSession
                 CC.NumHeats(i) = CInt(FileStream.ReadLine)
+                If maxDrawHeats < CC.NumHeats(i) Then maxDrawHeats = CC.NumHeats(i)
             Next i
 
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, maxDrawHeats)
             For i As Integer = spFirstSession To CC.LastSession
                 For k As Integer = 1 To CC.NumHeats(i)
                     CC.NumLines(i, k) = CInt(FileStream.ReadLine)
                 Next k
             Next
 
-            ReDim CC.DrawName(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.LastFinal, maxDrawHeats, GlobVar.MaxNumLines)
             For i As Integer = spFirstSession To CC.LastSession
                 For k As Integer = 1 To CC.NumHeats(i)
                     For j As Integer = 1 To CC.NumLines(i, k)
