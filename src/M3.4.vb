@@ -173,17 +173,19 @@ Partial Public Module M3
                 CC.IMGADrawPartsDone = CInt(FileStream.ReadLine())
             End If
             ReDim CC.NumHeats(CC.LastFinal)
+            Dim MaxHeats As Integer = 0
             For h = spFirstSession To CC.LastSession
                 CC.NumHeats(h) = CInt(FileStream.ReadLine())
+                If MaxHeats < CC.NumHeats(h) Then MaxHeats = CC.NumHeats(h)
             Next
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, MaxHeats)
             For h = spFirstSession To CC.LastSession
                 For l = 1 To CC.NumHeats(h)
                     CC.NumLines(h, l) = CInt(FileStream.ReadLine())
                 Next
             Next
-            ReDim CC.DrawNumber(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.LastFinal, MaxHeats, GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.LastFinal, MaxHeats, GlobVar.MaxNumLines)
             For h = spFirstSession To CC.LastSession
                 For l = 1 To CC.NumHeats(h)
                     For r = 1 To CC.NumLines(h, l)
