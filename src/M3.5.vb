@@ -25,6 +25,7 @@ Partial Public Module M3
         Dim MostRacesInHeat As Integer
         Dim MostTPIsInOss As Integer
         Dim MostTPIsInGroup As Integer
+        Dim MostHeatsInSession As Integer
         Dim LastActionInFile As String      'used to keep two lists (new, old files in sync)
 
         CC.Read_Only = FileStream.ReadLine
@@ -189,17 +190,19 @@ Partial Public Module M3
                 CC.IMGADrawPartsDone = FileStream.ReadLine
             End If
             ReDim CC.NumHeats(CC.LastFinal)
+            MostHeatsInSession = 0
             For b = spFirstSession To CC.LastSession
                 CC.NumHeats(b) = FileStream.ReadLine
+                If MostHeatsInSession < CC.NumHeats(b) Then MostHeatsInSession = CC.NumHeats(b)
             Next
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, MostHeatsInSession)
             For b = spFirstSession To CC.LastSession
                 For c = 1 To CC.NumHeats(b)
                     CC.NumLines(b, c) = FileStream.ReadLine
                 Next c
             Next
-            ReDim CC.DrawNumber(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.LastFinal, MostHeatsInSession, GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.LastFinal, MostHeatsInSession, GlobVar.MaxNumLines)
             For b = spFirstSession To CC.LastSession
                 For c = 1 To CC.NumHeats(b)
                     For d = 1 To CC.NumLines(b, c)
