@@ -192,18 +192,20 @@ Partial Public Module M3
             CC.DrawValidationType = CChar(FileStream.ReadLine)
             If CC.DrawMode = "IMGADraw" Then CC.IMGADrawPartsDone = CInt(FileStream.ReadLine)
             ReDim CC.NumHeats(CC.LastFinal)
+            Dim MaxHeats As Integer = 0
             For c = spFirstSession To CC.LastSession
                 CC.NumHeats(c) = CInt(FileStream.ReadLine)
+                If MaxHeats < CC.NumHeats(c) Then MaxHeats = CC.NumHeats(c)
             Next c
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, MaxHeats)
             For c = spFirstSession To CC.LastSession
                 k = CC.NumHeats(c)
                 For b = 1 To k
                     CC.NumLines(c, b) = CInt(FileStream.ReadLine)
                 Next b
             Next c
-            ReDim CC.DrawNumber(CC.NumSessions, CC.NumHeats(1), M3b.GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.NumSessions, CC.NumHeats(1), M3b.GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.NumSessions, MaxHeats, M3b.GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.NumSessions, MaxHeats, M3b.GlobVar.MaxNumLines)
             For c = spFirstSession To CC.LastSession
                 k = CC.NumHeats(c)
                 For b = 1 To k
