@@ -201,16 +201,17 @@ Partial Public Module M3
             ReDim CC.NumHeats(CC.LastFinal)                                                                                                                  'FMC5410C
             For s = spFirstSession To CC.LastSession                                                                                                         'FMC5410C
                 CC.NumHeats(s) = FileStream.ReadLine
+                If xMaxNumHeats < CC.NumHeats(s) Then xMaxNumHeats = CC.NumHeats(s)
             Next s
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, xMaxNumHeats)
             For s = spFirstSession To CC.LastSession                                                                                                         'FMC5410C
                 For k = 1 To CC.NumHeats(s)
                     CC.NumLines(s, k) = FileStream.ReadLine
                 Next k
             Next s
-            ReDim CC.DrawNumber(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawFlag(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.NumSessions, xMaxNumHeats, GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.NumSessions, xMaxNumHeats, GlobVar.MaxNumLines)
+            ReDim CC.DrawFlag(CC.NumSessions, xMaxNumHeats, GlobVar.MaxNumLines)
             For s = spFirstSession To CC.LastSession                                                                                                         'FMC5410C
                 For k = 1 To CC.NumHeats(s)
                     For L = 1 To CC.NumLines(s, k)
