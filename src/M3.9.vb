@@ -242,6 +242,7 @@ Public Module M3
                 End If
 
             Catch ex As Exception
+                MsgBox("There were errors reading data from file! (Start-Up parameter file)")
                 iFileStream.Close()
             End Try
 
