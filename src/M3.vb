@@ -83,6 +83,7 @@ Partial Public Module M3
             FileName = Directory.GetFiles(FolderName, SearchPattern)
             ListResult = True
         Catch ex As Exception
+            FileName = New String() {}
             ListResult = False
         End Try
 
