@@ -223,21 +223,23 @@ Partial Public Module M3
 			
 			' Sized to LastFinal, but only qualifying sessions are read.
 			ReDim CC.NumHeats(CC.LastFinal)
+			Dim xMaxHeats As Integer = 0
 			For h = spFirstSession To CC.LastSession
 				CC.NumHeats(h) = FileStream.ReadLine
+				If xMaxHeats < CC.NumHeats(h) Then xMaxHeats = CC.NumHeats(h)
 			Next h
 			
-			' The heat bound comes from session 1, so no session may have more heats than the
-			' first. Line counts must also fit GlobVar.MaxNumLines for the draw arrays.
-			ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+			' The heat bound is the largest heat count over the qualifying sessions. Line counts
+			' must also fit GlobVar.MaxNumLines for the draw arrays.
+			ReDim CC.NumLines(CC.LastFinal, xMaxHeats)
 			For h = spFirstSession To CC.LastSession
 				For l = 1 To CC.NumHeats(h)
 					CC.NumLines(h, l) = FileStream.ReadLine
 				Next l
 			Next h
 			
-			ReDim CC.DrawNumber(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
-			ReDim CC.DrawName(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
+			ReDim CC.DrawNumber(CC.NumSessions, xMaxHeats, GlobVar.MaxNumLines)
+			ReDim CC.DrawName(CC.NumSessions, xMaxHeats, GlobVar.MaxNumLines)
 			For h = spFirstSession To CC.LastSession
 				For l = 1 To CC.NumHeats(h)
 					For i = 1 To CC.NumLines(h, l)
