@@ -254,7 +254,15 @@ Partial Public Module M3
                 CC.NumHeats(Session) = FileStream.ReadLine
             Next Session
             '
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ' The heat dimension must fit the stage with the most heats, not only stage 1.
+            Dim MaxDrawHts As Integer = CC.NumHeats(1)
+            For Session = spFirstSession To CC.LastSession
+                If MaxDrawHts < CC.NumHeats(Session) Then
+                    MaxDrawHts = CC.NumHeats(Session)
+                End If
+            Next Session
+            '
+            ReDim CC.NumLines(CC.LastFinal, MaxDrawHts)
             For Session = spFirstSession To CC.LastSession
                 NumHts = CC.NumHeats(Session)
                 For Ht = 1 To NumHts
@@ -262,8 +270,8 @@ Partial Public Module M3
                 Next Ht
             Next Session
             '
-            ReDim CC.DrawNumber(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.NumSessions, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.NumSessions, MaxDrawHts, GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.NumSessions, MaxDrawHts, GlobVar.MaxNumLines)
             '
             For Session = spFirstSession To CC.LastSession
                 NumHts = CC.NumHeats(Session)
