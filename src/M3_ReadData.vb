@@ -156,18 +156,20 @@ Partial Public Module M3
                 CC.IMGADrawPartsDone = FileStream.ReadLine
             End If
             ReDim CC.NumHeats(CC.LastFinal)
+            MaxNumberOfHeats = 0
             For NumberOfHeats = spFirstSession To CC.LastSession
                 CC.NumHeats(NumberOfHeats) = FileStream.ReadLine
+                If MaxNumberOfHeats < CC.NumHeats(NumberOfHeats) Then MaxNumberOfHeats = CC.NumHeats(NumberOfHeats)
             Next NumberOfHeats
-            ReDim CC.NumLines(CC.LastFinal, CC.NumHeats(1))
+            ReDim CC.NumLines(CC.LastFinal, MaxNumberOfHeats)
             For NumberOfHeats = spFirstSession To CC.LastSession
                 For TPI = 1 To CC.NumHeats(NumberOfHeats)
                     CC.NumLines(NumberOfHeats, TPI) = FileStream.ReadLine
                 Next TPI
             Next NumberOfHeats
 
-            ReDim CC.DrawNumber(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
-            ReDim CC.DrawName(CC.LastFinal, CC.NumHeats(1), GlobVar.MaxNumLines)
+            ReDim CC.DrawNumber(CC.LastFinal, MaxNumberOfHeats, GlobVar.MaxNumLines)
+            ReDim CC.DrawName(CC.LastFinal, MaxNumberOfHeats, GlobVar.MaxNumLines)
             For NumberOfHeats = spFirstSession To CC.LastSession
                 For NumberOfRaces = 1 To CC.NumHeats(NumberOfHeats)
                     For R = 1 To CC.NumLines(NumberOfHeats, NumberOfRaces)
