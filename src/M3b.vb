@@ -582,6 +582,7 @@ Public Module M3b
 
             Try
                 IO.File.WriteAllLines(spSystemFolder + "GP.dat", lines)
+                Return True
 
             Catch ex As Exception
                 MessageBox.Show("Global Parameter File could not be written", "Error writing file")
