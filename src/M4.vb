@@ -197,7 +197,7 @@ AA:
                 _btn_Ctrl.Text = txtComT004 '"Display Buttons CheckBoxes etc"
                 If tpAutoTest = True Then _btn_Ctrl.Text = "Expand Buttons CheckBoxes etc"
 
-            Case "Low"
+            Case "MoveDown"
                 _CtrlButtonTextHeight = 7
                 HP.Height = extraMargin + HL_onHL + extraMargin + _PDlen + extraMargin
                 _btn_Ctrl.Width = 100 - _CtrlButtonTextHeight - _CtrlButtonTextHeight
@@ -218,11 +218,11 @@ AA:
         DP.BringToFront()
 
         Select Case DataPanelMotion
-            Case "High"
+            Case "MoveUp"
                 DP.Location = New Point(spFormMargin, spFormMargin + HP.Height + spFormMargin)
                 DP.Height = PF.ClientRectangle.Height - (spFormMargin + HP.Height + spFormMargin) - spFormMargin
                 CP.Visible = False
-            Case "Low"
+            Case "MoveDown"
                 DP.Location = New Point(spFormMargin, spFormMargin + HP.Height + spFormMargin + CP.Height + spFormMargin)
                 DP.Height = PF.ClientRectangle.Height - (spFormMargin + HP.Height + spFormMargin + CP.Height + spFormMargin) - spFormMargin
                 CP.Visible = True
@@ -1756,7 +1756,9 @@ AA:
         Dim img_wid As Integer = 20
 
         ' Get the size.
-        size = rbtn.CreateGraphics.MeasureString(rbtn.Text, rbtn.Font)
+        Using g As Graphics = rbtn.CreateGraphics
+            size = g.MeasureString(rbtn.Text, rbtn.Font)
+        End Using
 
         ' Add the checkbox and the text, rounding the text width up.
         Return img_wid + CInt(Math.Ceiling(size.Width))
@@ -1993,6 +1995,7 @@ AA:
                 Next
                 ReDim Preserve tmpChars(tmpMax - 1)
                 tmpMax = tmpMax - 1
+                Cntr -= 1
             End If
         Loop
 
@@ -2221,7 +2224,7 @@ AA:
         'This Sub Assumes that these vars have all received correct values
 
         spFirstSession = 1
-        CC(1).LastSession = NumSessions
+        CC(SlotNum).LastSession = NumSessions
         If NumSessions < 1 Or NumSessions > 4 Then MsgBox("Invalid number of sessions <" & NumSessions & "> in CreateFirstLast!")
 
         Select Case NumSemiFinals               'ASSUMPTION: SEMIFINALS are never played in the same slot as Preliminary Rounds
