@@ -307,12 +307,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "Race", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, 2) = Nothing
                 Try
                     Frm(1, 2).Dispose()
                     DumpReleaseOpenForms(caller, "Race", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, 2) = Nothing
             End If
         End If
         If F3 Then
@@ -322,12 +322,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "TPI", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, 3) = Nothing
                 Try
                     Frm(1, 3).Dispose()
                     DumpReleaseOpenForms(caller, "TPI", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, 3) = Nothing
             End If
         End If
         If F4 Then
@@ -337,12 +337,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "Draw", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, 4) = Nothing
                 Try
                     Frm(1, 4).Dispose()
                     DumpReleaseOpenForms(caller, "Draw", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, 4) = Nothing
             End If
         End If
         If F5 Then
@@ -353,12 +353,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "Final", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, tpnum) = Nothing
                 Try
                     Frm(1, tpnum).Dispose()
                     DumpReleaseOpenForms(caller, "Final", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         If F6 Then
@@ -369,12 +369,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "OSS", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, tpnum) = Nothing
                 Try
                     Frm(1, tpnum).Dispose()
                     DumpReleaseOpenForms(caller, "OSS", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         If F11 Then
@@ -385,12 +385,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "Signs", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, tpnum) = Nothing
                 Try
                     Frm(1, tpnum).Dispose()
                     DumpReleaseOpenForms(caller, "Signs", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         If F12F13 Then
@@ -401,12 +401,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "AP", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, tpnum) = Nothing
                 Try
                     Frm(1, tpnum).Dispose()
                     DumpReleaseOpenForms(caller, "AP", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         If F12F13 Then
@@ -417,12 +417,12 @@ Module M4x
                     DumpReleaseOpenForms(caller, "AR", "Closed")
                 Catch ex As Exception
                 End Try
-                Frm(1, tpnum) = Nothing
                 Try
                     Frm(1, tpnum).Dispose()
                     DumpReleaseOpenForms(caller, "AR", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         If F14 Then
@@ -438,6 +438,7 @@ Module M4x
                     DumpReleaseOpenForms(caller, "TimeArena", "Disposed")
                 Catch ex As Exception
                 End Try
+                Frm(1, tpnum) = Nothing
             End If
         End If
         ' The menu is refreshed after all releases, so it sees the final state of the slots.
