@@ -28,6 +28,7 @@ Partial Class PrtInfo
       Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
       Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
       Me.ClientSize = New System.Drawing.Size(705, 267)
+      Me.AutoSize = True
       Me.Name = "PrtInfo"
       Me.Text = "PrtInfo"
       Me.ResumeLayout(False)
