@@ -1,6 +1,6 @@
 ''' <summary>
-''' Print confirmation built entirely in code at Load. A click on the form or on any of its controls
-''' closes it.
+''' Print confirmation built entirely in code at Load. A click on the form or on any of its controls,
+''' other than the check box, closes it.
 ''' </summary>
 Public Class PrtInfo
 
@@ -97,10 +97,12 @@ Public Class PrtInfo
       lbl_InfoLine3.Text = "Document Name: "
       lbl_InfoLine4.Text = "Located in: "
       btn_OK.Text = "OK"
+      chbox_DisableThis.Text = "Do not show this again"
       lbl_OKInfo.Text = "Click anywhere inside this window or press ENTER to close"
    End Sub
 
    Private Sub Handler_Close(ByVal Sender As Object, ByVal e As System.EventArgs)
+      If Sender Is chbox_DisableThis Then Return
       Me.Close()
    End Sub
 
