@@ -242,6 +242,7 @@ Public NotInheritable Class Race
         Dim arrayOut As String() = out.ToArray
         System.IO.File.WriteAllLines(spRaceAndEquipmentFolder & "RaceAndEquipment_" & category & "_" & compType & ".dat", arrayOut)
         stpWatch.Stop()
+        Return True
     End Function
 
     ''' <summary>
