@@ -173,17 +173,20 @@ Public NotInheritable Class RaceAdm
 
         ' replace raceID with the sorted dictionary _values
         _id.Clear()
+        _sortedIndex.Clear()
         For Each mRaceID In tSortedDictionary
             _id.Add(mRaceID)
+            _sortedIndex.Add(mRaceID, _id.Count - 1)
         Next
 
+        Return True
     End Function
 
     ' returns the raceID for a given sorted index
     Public Shared Function RaceIdFromSortedIndex(ByVal index As Integer) As String
 
         For Each mR In _id
-            If _sortedIndex(mR) = index Then
+            If _sortedIndex.ContainsKey(mR) AndAlso _sortedIndex(mR) = index Then
                 Return mR
             End If
         Next
@@ -361,8 +364,16 @@ Public NotInheritable Class RaceAdm
     ' removes a raceID from sp's race dictionaries
     ' @param raceID must be prefixed with a lowercase 'r'
     Public Shared Function DeleteRace(ByVal raceID As String) As Boolean
-        _id.Remove(raceID)
-
+        Dim removed As Boolean = _id.Remove(raceID)
+        _name.Remove(raceID)
+        _equipmentLayoutPart1.Remove(raceID)
+        _equipmentLayoutPart2.Remove(raceID)
+        _equipmentLayoutPart3.Remove(raceID)
+        _speed.Remove(raceID)
+        _agility.Remove(raceID)
+        _accuracy.Remove(raceID)
+        _sortedIndex.Remove(raceID)
+        Return removed
     End Function
 
     ' writes every loaded race to the file RaceAndEquipment_<category>_<compType>.dat in the race and equipment folder
