@@ -15,6 +15,8 @@ Public Class frm_03TPIExt2
     ''' One Font instance is shared by every checkbox.
     ''' </summary>
     Dim chboxFont As New Font("Microsoft Sans Serif", 20, FontStyle.Bold Or FontStyle.Italic)
+    Dim wrkFont As Font
+    Dim wrkFont2 As Font
     Dim chbox_ExecuteCode As Boolean = False
 
 
@@ -70,6 +72,12 @@ Public Class frm_03TPIExt2
         Me.ThisFormIsLoading = False
     End Sub
 
+    Private Sub frm_03TPIExt2_Disposed(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        chboxFont.Dispose()
+        If wrkFont IsNot Nothing Then wrkFont.Dispose()
+        If wrkFont2 IsNot Nothing Then wrkFont2.Dispose()
+    End Sub
+
     '- - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - 
     '-      CONFIGURE
     '- - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - - 
@@ -91,7 +99,7 @@ Public Class frm_03TPIExt2
         lbl_Header.Text = "Specify Input TextBoxes for " & wrkTextString
 
         'set up the form controls
-        Dim wrkFont As New Font("Microsoft Sans Serif", 16, FontStyle.Bold Or FontStyle.Italic)
+        wrkFont = New Font("Microsoft Sans Serif", 16, FontStyle.Bold Or FontStyle.Italic)
 
         ApplyButtonStyle(btn_Close)
         btn_Close.Font = wrkFont
@@ -112,7 +120,7 @@ Public Class frm_03TPIExt2
                             & "on the " & Comp.DisplayTypePlural(False) & " screen." & vbCrLf
         Dim Line3 As String = "Information that is already entered will not be " _
                             & "deleted from the disabled textboxes."
-        Dim wrkFont2 As New Font("Microsoft Sans Serif", 12, FontStyle.Bold Or FontStyle.Italic)
+        wrkFont2 = New Font("Microsoft Sans Serif", 12, FontStyle.Bold Or FontStyle.Italic)
         rtbox_UserInfo.Text = Line1 & Line2 & Line3
         ' Same Y as btn_Close, so the text and the button start on one line under the header.
         rtbox_UserInfo.Location = New Point(20, lbl_Header.Location.Y + lbl_Header.Height + 20)
