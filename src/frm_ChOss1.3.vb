@@ -396,8 +396,9 @@ Partial Public Class frm_ChOss1
                     ReDimPreserveControls()
                     CCR(MaxUsedControlRows)
                 End If
-                ' Shows session 1, heat 1, where the new entrant was placed.
-                ReDisplayHeatPanel(1, 1)
+                ' Shows session 1, heat 1, where the new entrant was placed, and makes it the active
+                ' session and heat, as a click on its heat button does.
+                Handler_btn_Heat_Click(btn_Heat(1, 1), EventArgs.Empty)
 
                 RegisterUserInput(ActiveHeat, False)
                 tmpReSeed = True
