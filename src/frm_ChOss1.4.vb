@@ -115,6 +115,7 @@ Partial Public Class frm_ChOss1
                 ' After the sort, Nothing stays in element 0 and an empty draw sorts ahead of any
                 ' name, so element 1 is empty when the final has at least one empty line. The
                 ' previous session's draws are then copied over the array from element 1.
+                Array.Sort(varRflPrevTPIDraw)
                 If varRflPrevTPIDraw(1) = "" Then
                     z = 0
                     For h = 1 To ChOss.NumHeats(sessionNr - 1) 'for each heat in the previous session
