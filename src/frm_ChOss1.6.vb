@@ -165,6 +165,24 @@ Partial Public Class frm_ChOss1
                         End If
                     End If
                 Next
+                If cL = NumLines(cS, cH) Then
+                    Draw(cS, cH, cL) = ""
+                    If isFirstDblFinal(cS) Then
+                        Draw(cS + 1, cH, cL) = ""
+                    End If
+                    If ReCalcButton Then
+                        For y = 1 To NumRaces(cS, cH)
+                            RRE(cS, cH, y, cL) = ""
+                            If isFirstDblFinal(cS) Then
+                                RRE(cS + 1, cH, y, cL) = ""
+                            End If
+                        Next
+                        PP(cS, cH, cL) = ""
+                        If isFirstDblFinal(cS) Then
+                            PP(cS + 1, cH, cL) = ""
+                        End If
+                    End If
+                End If
 
                 'Reduce the NumLines() counter by one
                 NumLines(cS, cH) = NumLines(cS, cH) - 1
@@ -408,10 +426,10 @@ Partial Public Class frm_ChOss1
         If UserResponce = System.Windows.Forms.DialogResult.Yes Then
             tmpActiveHeat = False
             If isFinal(cS) Then
-                ' Checks whether this final already has an active heat, so that the active status
-                ' can be handed to the new last heat.
+                ' Checks whether the last heat of this final is the active heat, so that the active
+                ' status can be handed to the new last heat.
                 For c1 = 1 To NumHeats(cS)
-                    If HS(cS, c1) = HeatStatus.Active Then
+                    If HS(cS, c1) = HeatStatus.Active And c1 = NumHeats(cS) Then
                         tmpActiveHeat = True
                     End If
                 Next
