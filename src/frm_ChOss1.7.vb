@@ -94,25 +94,25 @@ Partial Public Class frm_ChOss1
         End If
 
         If UserResponce = Windows.Forms.DialogResult.Yes Then
-            ' This is worked out before the shift, which overwrites heat statuses. If any heat of
-            ' a final was Active, the new last heat is made Active and its first race Open
+            ' This is worked out before the shift, which overwrites heat statuses. If the deleted
+            ' heat of a final was Active, the new last heat is made Active and its first race Open
             ' afterwards.
             keepActive = False
             If isFinal(cS) Then
                 For cH = 1 To NumHeats(cS)
-                    If HS(cS, cH) = HeatStatus.Active Then
+                    If cH = H2 And HS(cS, cH) = HeatStatus.Active Then
                         keepActive = True
                     End If
                 Next
             End If
-            ' One pass closes the gap. The first heat with no lines takes the next heat's data,
+            ' One pass closes the gap. The first heat from H2 on with no lines takes the next heat's data,
             ' and that next heat is then emptied, so the empty slot moves down one step per
             ' iteration until it reaches the old last heat. Example: with heats 1 to 4 and heat 2
             ' empty, heat 3 moves to 2, heat 4 moves to 3, and heat 4 is left empty and then
-            ' dropped. The slot that moves is the first heat with zero lines, which is H2 only
-            ' when no earlier heat is empty.
+            ' dropped. The slot that moves is H2; earlier heats with zero lines are left in
+            ' place.
             For cH = 1 To NumHeats(cS) - 1
-                If NumLines(cS, cH) = 0 Then
+                If cH >= H2 And NumLines(cS, cH) = 0 Then
                     For L = 1 To NumLines(cS, cH + 1)
                         Draw(cS, cH, L) = Draw(cS, cH + 1, L)
                         Draw(cS, cH + 1, L) = ""
