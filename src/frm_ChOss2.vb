@@ -2171,7 +2171,7 @@ Public Class frm_ChOss2
             LM = Strings.Left(LM, 40) & "..."
         End If
 
-        lbl_MoveRaceToPosLeadTextH(R).Text = "Move <" & lbl_RaceNameH(R).Text & "> to position # "
+        lbl_MoveRaceToPosLeadTextH(R).Text = "Move <" & LM & "> to position # "
 
         ' The list is placed only after the auto-sized lead text has its new width. The X position
         ' given when the row was built is only provisional.
@@ -2612,15 +2612,15 @@ Public Class frm_ChOss2
             If RS(cS, H, cR) = RaceStatus.Open Then
                 SavedReSeedValue = True
             End If
-            ' The status shift uses the race count of heat 1. In session view every heat has the
-            ' same count, so this matches the name and point shifts.
-            For C = cR To (NumRaces(cS, 1) - 1)
+            ' The status shift uses the race count of each heat, so it matches the name and point
+            ' shifts.
+            For C = cR To (NumRaces(cS, H) - 1)
                 RS(cS, H, C) = RS(cS, H, C + 1)      'Copy RS levels from right to left
             Next
             If SavedReSeedValue = True Then
-                If cR > 0 And cR < NumRaces(cS, 1) Then
+                If cR > 0 And cR < NumRaces(cS, H) Then
                     RS(cS, H, cR) = RaceStatus.Open
-                ElseIf cR = NumRaces(cS, 1) Then
+                ElseIf cR = NumRaces(cS, H) Then
                     RS(cS, H, cR - 1) = RaceStatus.Open
                 Else
                     MsgBox("Internal ERROR in Sub CommonHandler_DelRace!", MsgBoxStyle.Critical, "Internal ERROR!")
@@ -3388,7 +3388,14 @@ Public Class frm_ChOss2
             PendingUpdatesInUnit(3) = True
 
             'Register the Final Heat Number of this race change
-            PendingUpdatesInFinal(ActiveHeat) = True
+            If DisplayView = "SessionView" Then
+                Dim FH As Integer
+                For FH = 1 To NumHeats(ActiveSession)
+                    PendingUpdatesInFinal(FH) = True
+                Next FH
+            Else
+                PendingUpdatesInFinal(ActiveHeat) = True
+            End If
 
             'If final then also store that a recalculation is necessary and added points have been given
             If _recalcFinal = True Then
