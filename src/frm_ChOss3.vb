@@ -1238,6 +1238,7 @@ Public Class frm_ChOss3
         e.Graphics.RotateTransform(-20)
         e.Graphics.TranslateTransform(X, Y, System.Drawing.Drawing2D.MatrixOrder.Append)
         e.Graphics.DrawString(ValPrtTxt(RaceName), tmpFont, Colour, 0, 0)
+        tmpFont.Dispose()
 
     End Sub ''End WriteRaceWithAngle(
 
@@ -1605,7 +1606,11 @@ Public Class frm_ChOss3
 
         Else
 
-            Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            If ThisFormHaveSavedChanges = True Then
+                Me.DialogResult = Windows.Forms.DialogResult.OK
+            Else
+                Me.DialogResult = Windows.Forms.DialogResult.Cancel
+            End If
 
         End If
 
