@@ -133,8 +133,8 @@ Public Class frm_ChOssMsg
         btn_OK.Font = New Font("Arial", 16, FontStyle.Italic Or FontStyle.Bold)
         btn_OK.Text = "OK"
 
-        ' Leaves 50 pixels below the button; a button at Y 400 and 50 high gives 500.
-        Me.Height = btn_OK.Location.Y + btn_OK.Height + LblPosY + 20 + 5
+        ' Leaves 50 pixels of client area below the button; a button at Y 400 and 50 high gives 500.
+        Me.ClientSize = New Size(Me.ClientSize.Width, btn_OK.Location.Y + btn_OK.Height + LblPosY + 20 + 5)
 
     End Sub
 
