@@ -216,10 +216,11 @@ Public Class frm_CrashDialogue
             request3.Method = WebRequestMethods.Ftp.UploadFile
             ' ASCII encoding sends every non-ASCII character in the report as "?".
             Dim bytesToSend() As Byte = System.Text.Encoding.ASCII.GetBytes(ErrorReport)
-            Dim FileUpStream As IO.Stream = request3.GetRequestStream
-            FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
-            ' Closing the request stream ends the file transfer.
-            FileUpStream.Close()
+            Using FileUpStream As IO.Stream = request3.GetRequestStream
+                FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
+                ' Closing the request stream ends the file transfer.
+                FileUpStream.Close()
+            End Using
         Catch ex As Exception
             If tpAutoTest = True Then
                 MsgBox("Could not upload ErrorReport.txt", MsgBoxStyle.OkOnly, Nothing)
