@@ -48,12 +48,12 @@ Public Class frm_CreateRaceList
         'Do it using the Shuffle Array
         'ShuffleArray1 Musn't start at value zero otherwise the shuffle doesn't work properly
         ' Initialise augArray to contain 56 or 262 random integers between  1 to numRaces
-        Dim augArray(Race.NumRaces) As Byte 'In general, Byte is the most efficient integral numeric type to use.
+        Dim augArray(Race.NumRaces) As Integer 'Integer holds race indexes above 255.
         ' Slot 0 stays unused. Slots 1..NumRaces start as 1..NumRaces, so each slot is a 1-based
         ' race index.
         Dim x As Integer = 1
         For Each r As String In Race.AllRaceIDs()
-            augArray(x) = CByte(x)
+            augArray(x) = x
             x += 1
         Next r
 
@@ -63,8 +63,8 @@ Public Class frm_CreateRaceList
         Dim i As Integer = Race.NumRaces   'Used to remove WorksheetFunction.Randbetween
         Dim x1 As Integer = 0   'Used to remove WorksheetFunction.Randbetween
         Dim y1 As Integer = 0   'Used to remove WorksheetFunction.Randbetween
-        Dim temp As Byte = 0
-        Dim temp1 As Byte = 0
+        Dim temp As Integer = 0
+        Dim temp1 As Integer = 0
 
         ' The array is not reset between sessions. Each session reshuffles the previous session's
         ' order.
