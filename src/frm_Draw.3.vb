@@ -452,7 +452,7 @@ Partial Public Class frm_Draw
 
 
         ' *** MOVEHEAT ARROWS - SESSION1 ***
-        For Session = 1 To Comp.NumSessions
+        For Session = 1 To EndSession
             For Heat = 1 To Comp.NumHeats(Session)
 
                 For Line = 1 To Comp.NumLines(Session, Heat)
