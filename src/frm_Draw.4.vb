@@ -205,7 +205,7 @@ Partial Public Class frm_Draw
 
             ' Decide whether Heat Header will fit on same page
             If iHeat <> Comp.NumHeats(1) Then
-                Dim dTEMP As Double = YPos
+                Dim dTEMP As Double = LastYPos + ssnHt + SpHtDr + Math.Max(LCount(iHeat) * (TextHt + SpDrDr) - SpDrDr, 0)
                 dTEMP = dTEMP + HtDrHt
                 dTEMP = dTEMP + Gr(PageNum).MeasureString("Heat", SessFont, XStringFormats.TopLeft).Height
                 dTEMP = dTEMP + SpHtDr
@@ -414,7 +414,7 @@ Partial Public Class frm_Draw
 
             ' Decide whether Heat Header will fit on same page
             If iHeat <> Comp.NumHeats(1) Then
-                Dim dTEMP As Double = YPos
+                Dim dTEMP As Double = LastYPos + ssnHt + SpHtDr + Math.Max(LCount(iHeat) * (TextHt + SpDrDr) - SpDrDr, 0)
                 dTEMP = dTEMP + HtDrHt
                 dTEMP = dTEMP + Gr(PageNum).MeasureString("Heat", SessFont, XStringFormats.TopLeft).Height
                 dTEMP = dTEMP + SpHtDr
