@@ -59,6 +59,7 @@ Partial Public Class frm_Draw
             Dim frm_DrawNewLine1 As New frm_DrawNewLine(SelectedValues, CS, CH, CL, cNumHeats, cNumLines)
 
             Reply = frm_DrawNewLine1.ShowDialog()
+            frm_DrawNewLine1.Dispose()
         End If
 
 
@@ -361,6 +362,7 @@ Partial Public Class frm_Draw
             Dim frm_DrawMoveHeat1 As New frm_DrawMoveHeat(SelectedValues, CS, CH, Comp.NumHeats(1))
 
             Reply = frm_DrawMoveHeat1.ShowDialog()
+            frm_DrawMoveHeat1.Dispose()
         End If
 
 
@@ -822,7 +824,7 @@ Partial Public Class frm_Draw
                     ' Comp.
                     AddingSavedDrawToScreen = True
                     For lcSs As Integer = 1 To Comp.NumSessions
-                        For lcH As Integer = 1 To Comp.NumHeats(1)
+                        For lcH As Integer = 1 To Comp.NumHeats(lcSs)
                             For lcL As Integer = 1 To Comp.NumLines(lcSs, lcH)
                                 ' NormalDraw tokens are participant indexes turned into unit ids.
                                 ' IMGADraw tokens are kept as draw numbers, and Draw is emptied.
