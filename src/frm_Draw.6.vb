@@ -226,7 +226,7 @@ Partial Public Class frm_Draw
         ' entries are reported first, then unknown names, then missing units.
         For S = 1 To SessionMax
 
-            For HeatNum = 1 To NumHeats(1)
+            For HeatNum = 1 To NumHeats(S)
                 For L = 1 To NumLines(S, HeatNum)
                     If DrawName(S, HeatNum, L) = "" Then
                         strResponse = strResponse & "TextBox entry for Session " & S & ", Heat " & HeatNum & ", Line " & L & " is empty." & vbCrLf
@@ -242,7 +242,7 @@ Partial Public Class frm_Draw
 
             'Testing to see if the name is in the original partisipant list
             For S = 1 To SessionMax
-                For HeatNum = 1 To NumHeats(1)
+                For HeatNum = 1 To NumHeats(S)
                     For L = 1 To NumLines(S, HeatNum)
                         MyOK = False
                         For T = 1 To TotNumTPIs()
@@ -270,7 +270,7 @@ Partial Public Class frm_Draw
                 ' participants, this means exactly once.
                 For D = 1 To TotNumTPIs()
                     MyOK = False
-                    For HeatNum = 1 To NumHeats(1)
+                    For HeatNum = 1 To NumHeats(S)
                         For L = 1 To NumLines(S, HeatNum)
                             If TpiName(D) = DrawName(S, HeatNum, L) Then
                                 MyOK = True
@@ -318,7 +318,7 @@ Partial Public Class frm_Draw
             ' JJ restarts each session, so the arrays are refilled for every session. Each session
             ' needs as many lines as TotNumTPIs to overwrite every slot.
             JJ = 0
-            For H As Integer = 1 To NumHeats(1)
+            For H As Integer = 1 To NumHeats(i)
                 For L As Integer = 1 To NumLines(i, H)
                     JJ += 1
                     MyUnitDrawNumber(JJ) = GPC_StrToInt(CStr(DrawNumber(i, H, L)))
@@ -760,7 +760,7 @@ Partial Public Class frm_Draw
 
             'Validation of the drawn number with the name for this number being set!
 
-            If CDbl(tbox2_DrawNumber(cKey(PLL, Pos, Line)).Text) <> DrawNumber(PLL, Pos, Line) Then
+            If Val(tbox2_DrawNumber(cKey(PLL, Pos, Line)).Text) <> DrawNumber(PLL, Pos, Line) Then
                 ProcessUserInputDrawNumberName("Number", PLL, Pos, Line)
             End If
 
