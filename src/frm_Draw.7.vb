@@ -168,8 +168,9 @@ Partial Public Class frm_Draw
             If InfoType = "Number" Then
 
                 ' Test3 starts True, meaning invalid, and is cleared only when the value is in
-                ' range. With 24 units, 1 to 24 pass and 0 or 25 fail. The text must be numeric,
-                ' since CInt is applied to it directly.
+                ' range. With 24 units, 1 to 24 pass and 0 or 25 fail. An emptied box counts as 0,
+                ' and "05" is compared below as "5".
+                LineUp = CStr(CInt(Val(LineUp)))
                 If CInt(LineUp) >= 1 And CInt(LineUp) <= TotNumTPIs() Then Test3 = False
 
             ElseIf InfoType = "Name" Then
