@@ -80,7 +80,7 @@ Partial Public Class frm_Draw
 
         Me.KeyPreview = True
 
-        Process.GetCurrentProcess.PriorityClass = ProcessPriorityClass.RealTime
+        Process.GetCurrentProcess.PriorityClass = ProcessPriorityClass.Normal
 
         ' The loading flag for form 4 must be set before this form loads. Shown clears it once the
         ' form is on screen.
