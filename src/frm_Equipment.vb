@@ -280,9 +280,12 @@ Public Class frm_Equipment
         lbl_RaceName.Text = RaceAdm.Name(RaceID)
         ' Text is shown through RetrieveCRLFs2 and written back through HideCRLFs2, so the two
         ' conversions must stay paired.
+        Dim WasLoading As Boolean = TextBoxesAreLoading
+        TextBoxesAreLoading = True
         rtbox_Layout1.Text = RetrieveCRLFs2(RaceAdm.EquipmentLayoutPart1(RaceID))
         rtbox_Layout2.Text = RetrieveCRLFs2(RaceAdm.EquipmentLayoutPart2(RaceID))
         rtbox_Layout3.Text = RetrieveCRLFs2(RaceAdm.EquipmentLayoutPart3(RaceID))
+        TextBoxesAreLoading = WasLoading
 
         rtbox_Layout1.Enabled = True
         rtbox_Layout2.Enabled = True
@@ -320,7 +323,7 @@ Public Class frm_Equipment
         ' Down wraps from the last race to the first. With nothing selected it starts at the first
         ' race. Setting SelectedIndex raises SelectedIndexChanged while the flag is still set.
         If cbox_AllRaces.SelectedIndex < 0 Then
-            cbox_AllRaces.SelectedIndex = 0
+            cbox_AllRaces.SelectedIndex = Math.Min(0, cbox_AllRaces.Items.Count - 1)
         ElseIf cbox_AllRaces.SelectedIndex = RaceAdm.NumRaces - 1 Then
             cbox_AllRaces.SelectedIndex = 0
         Else
@@ -355,6 +358,7 @@ Public Class frm_Equipment
 
         Dim myPoints() As Point = New Point() {PointTop, PointLeft, PointRight}
         e.Graphics.FillPolygon(blackBrush, myPoints)
+        blackBrush.Dispose()
     End Sub
 
     Private Sub btn_Up_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles btn_Up.Paint
@@ -368,6 +372,7 @@ Public Class frm_Equipment
 
         Dim myPoints() As Point = New Point() {PointTop, PointLeft, PointRight}
         e.Graphics.FillPolygon(blackBrush, myPoints)
+        blackBrush.Dispose()
     End Sub
 
     Private Sub rtbox_Info_ContentsResized(ByVal sender As Object, ByVal e As ContentsResizedEventArgs) Handles rtbox_Info.ContentsResized
