@@ -1417,7 +1417,7 @@ Public Class frm_Finals
                 Line2 = "Only two Semi-Finals must exist for the competition when Lower Finals is used."
                 gpMsgBox(Line1 & Line2, LineC, gpMsgBoxButtons.OK, gpMsgBoxIcon.Information, 1)
                 Response = DialogResult.Cancel
-            ElseIf wrkNumHeatsSF > TotNumTPIs() Then
+            ElseIf wrkNumHeatsSF >= TotNumTPIs() Then
                 LineC = "Cannot Add more Semi-Finals"
                 Line1 = "It is not possible to add more Semi-Finals than there are participants." & vbNewLine
                 gpMsgBox(Line1, LineC, gpMsgBoxButtons.OK, gpMsgBoxIcon.Information, 1)
@@ -2006,8 +2006,8 @@ Public Class frm_Finals
                 ' Keeps the synced Text assignments below from running this handler again.
                 DisableLineUpdates = True
                 If cboxSfOrF <= 2 Then
-                    If cboxSfOrF <> 1 Then cbox_SF(1).Text = CStr(cboxNewNumLinesValue)
-                    If cboxSfOrF <> 2 Then cbox_SF(2).Text = CStr(cboxNewNumLinesValue)
+                    If cboxSfOrF <> 1 Or SandOrF <> "Semi-Final" Then cbox_SF(1).Text = CStr(cboxNewNumLinesValue)
+                    If cboxSfOrF <> 2 Or SandOrF <> "Semi-Final" Then cbox_SF(2).Text = CStr(cboxNewNumLinesValue)
 
                     cbox_Final(1).Text = CStr(cboxNewNumLinesValue)
                     cbox_Final(2).Text = CStr(cboxNewNumLinesValue)
