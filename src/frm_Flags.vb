@@ -48,6 +48,12 @@ Public Class frm_Flags
     Private Sub frm_Flags_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         lbl_MembersOfIMGA.Focus()
     End Sub
+    Private Sub frm_Flags_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        If NationalFlag Is Nothing Then Return
+        For Each Pic As PictureBox In NationalFlag
+            If Pic IsNot Nothing AndAlso Pic.Image IsNot Nothing Then Pic.Image.Dispose()
+        Next
+    End Sub
     Private Sub CreateControls2()
         Dim FF0() As String = Directory.GetFiles(spNationalFlagsFolder, "*.png")
         Dim FileCount As Integer = FF0.Count - 1
@@ -91,7 +97,9 @@ Public Class frm_Flags
             NationalFlag(CX).AccessibleName = CX
             NationalFlag(CX).Size = New Size(FlagWidth, FlagHeight)
             NationalFlag(CX).Location = New Point(L, T)
-            NationalFlag(CX).Image = New Bitmap(FullName)
+            Using Src As New Bitmap(FullName)
+                NationalFlag(CX).Image = New Bitmap(Src)
+            End Using
             NationalFlag(CX).BorderStyle = BorderStyle.FixedSingle
             NationalFlag(CX).SizeMode = PictureBoxSizeMode.StretchImage
             NationalFlag(CX).TabIndex = CX
