@@ -370,6 +370,8 @@ Partial Public Class frm_Label
                             NameMaxWidth = PageWidth - NameStartX - spPaperMargin
                         End If
                     End If
+                    If NationalFlag IsNot Nothing Then NationalFlag.Dispose()
+                    If NationalFlagPic2 IsNot Nothing Then NationalFlagPic2.Dispose()
 
                     '-------------------------------------------------------------------------------------------------------------------------
                     '   define one-line or two-line version of the
