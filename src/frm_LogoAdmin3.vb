@@ -140,7 +140,8 @@ Public Class frm_LogoAdmin3
 
         ' display the open file dialog and check that one is selected
         If ofd_SelectFile.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            ' store the selected Image file's with path
+            ' store the selected Image file's with path, keeping the one shown until this one is read
+            Dim previousFile As String = Me.AccessibleDescription
             Me.AccessibleDescription = ofd_SelectFile.FileName
             ' try to display the selected Image file as Bitmap
             Try
@@ -167,12 +168,15 @@ Public Class frm_LogoAdmin3
                 pbox_NewLogo.Size = New Size(CInt(bm.Width * ratio), CInt(bm.Height * ratio))
 
                 ' set bm as the new picture for the picture box
+                Dim oldImage As Image = pbox_NewLogo.Image
                 pbox_NewLogo.Image = bm
+                If oldImage IsNot Nothing Then oldImage.Dispose()
 
                 ' save the file name to the text box
                 tbox_NewLogoName.Text = System.IO.Path.GetFileNameWithoutExtension(Me.AccessibleDescription)
 
             Catch ex As Exception
+                Me.AccessibleDescription = previousFile
                 Dim MsgTitle As String = "Invalid Picture File"
                 Dim MsgText1 As String = "The File you selected does not contain a valid Picture or its extension is either wrong or missing." & vbNewLine & vbNewLine
                 Dim MsgText2 As String = "Please select another Picture File before Saving, or press Cancel."
