@@ -124,7 +124,7 @@ Public Class frm_NamedColors
 
         ' For example, 3 columns give 3*300-50+35 = 885 pixels.
         pnl_Colors.Width = NumColumns * (XColColorWidth + XColNameWidth + Xspace) - Xspace + 35
-        pnl_Colors.Location = New System.Drawing.Point(CInt(0.3 * (Me.Width - pnl_Colors.Width)), rtbox_UserInfo.Location.X + rtbox_UserInfo.Height)
+        pnl_Colors.Location = New System.Drawing.Point(CInt(0.3 * (Me.Width - pnl_Colors.Width)), rtbox_UserInfo.Location.Y + rtbox_UserInfo.Height)
         pnl_Colors.Height = Me.Height - 200
         btn_Cancel.Location = New System.Drawing.Point(Me.Width - btn_Cancel.Width - 30, btn_Cancel.Location.Y)
 
