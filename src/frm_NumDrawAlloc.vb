@@ -74,14 +74,18 @@ Public Class frm_NumDrawAlloc
       ' the window title from here remains.
       Call ApplyLanguage()
 
-      ' These arrays are indexed directly by draw number. With TotNumTPIs = 40, valid indices are
-      ' 0 to 90, and a draw number above 90 throws IndexOutOfRangeException.
-      ReDim tbox_Number(Comp.TotNumTPIs + 50)
-      ReDim cbox_TPIName(Comp.TotNumTPIs + 50)
-      ReDim tbox_TPIName(Comp.TotNumTPIs + 50)
-      ReDim btn_Clear(Comp.TotNumTPIs + 50)
+      ' These arrays are indexed directly by draw number, so they are sized to reach at least the
+      ' largest draw number.
+      Dim MaxIndex As Integer = Comp.TotNumTPIs + 50
+      For Each DrawNum As Integer In DrawNumbers
+         MaxIndex = Math.Max(MaxIndex, DrawNum)
+      Next
+      ReDim tbox_Number(MaxIndex)
+      ReDim cbox_TPIName(MaxIndex)
+      ReDim tbox_TPIName(MaxIndex)
+      ReDim btn_Clear(MaxIndex)
 
-      ReDim cbox_TPIName_UserFocus(Comp.TotNumTPIs + 50)
+      ReDim cbox_TPIName_UserFocus(MaxIndex)
 
       '1  ░░░░░  Create a list of all the candidates that should appear
       '          in the drop down list(s).  We start with a list of all 
@@ -290,13 +294,12 @@ Public Class frm_NumDrawAlloc
       Dim MaxRow As Integer = 0
 
       ' The width is measured on the three-digit sample so every number column fits, then the
-      ' label is restored. Draw number 1 must exist, since tbox_Number(1) and btn_Clear(1) are
-      ' used here.
-      tbox_Number(1).Text = "188)"
-      Wid_Number = ControlTextWidth(tbox_Number(1))
-      tbox_Number(1).Text = "1)"
+      ' label is restored. The controls of the first draw number in the list are used here.
+      tbox_Number(DrawNumbers(0)).Text = "188)"
+      Wid_Number = ControlTextWidth(tbox_Number(DrawNumbers(0)))
+      tbox_Number(DrawNumbers(0)).Text = CStr(DrawNumbers(0)) & ")"
 
-      Wid_Clear = btn_Clear(1).Width
+      Wid_Clear = btn_Clear(DrawNumbers(0)).Width
 
       ' This splits the width left after margins and gaps among three name columns. With client
       ' width 728, Wid_Number 40 and Wid_Clear 60: (728 - 120 - 180 - 40 - 100 - 60) / 3 = 76.
@@ -383,10 +386,11 @@ Public Class frm_NumDrawAlloc
       '          the name of the selected index.
       Dim index As Integer = CInt(CType(Sender, ComboBox).Name)
       Dim NameString As String
-      ' Only a mouse press on this box sets the flag, so item changes made by code are ignored
+      ' A mouse press on this box sets the flag, and a keyboard change needs the box focused with
+      ' an item selected, so item changes made by code are ignored
       ' here. The flag is cleared before the items are removed, because removing the selected item
       ' raises this event again for the same box, and that second call then exits.
-      If cbox_TPIName_UserFocus(index) = True Then
+      If cbox_TPIName_UserFocus(index) = True OrElse (cbox_TPIName(index).Focused AndAlso cbox_TPIName(index).SelectedIndex >= 0) Then
          cbox_TPIName_UserFocus(index) = False
       Else
          Exit Sub
