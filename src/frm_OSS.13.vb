@@ -446,7 +446,7 @@ Partial Public Class frm_OSS
 
             ' CF for the next heat is filled from the previous session before that heat is made
             ' Active.
-            If (isSession(CurrentlyDisplayedSession) Or isSemiFinal(CurrentlyDisplayedSession)) And hasCF(CurrentlyDisplayedSession) Then Call UpdateCF(CurrentlyDisplayedSession, NextDH)
+            If (isSession(CurrentlyDisplayedSession) Or isSemiFinal(CurrentlyDisplayedSession)) And hasCF(CurrentlyDisplayedSession) And NextDH > 0 Then Call UpdateCF(CurrentlyDisplayedSession, NextDH)
 
             'Set the next heat Active and the next race open for fill-in.
             If isSession(CurrentlyDisplayedSession) Then
