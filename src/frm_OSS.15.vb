@@ -95,7 +95,7 @@ Partial Public Class frm_OSS
 
             Loop
 
-            Dim sw1 As StreamWriter = File.CreateText(spFullPrintFolderName & "OssHeatDump_s" & CStr(cS) & "_h" & CStr(cH) & "_v" & CStr(xk) & "_" & xPPFile & ".txt")
+            Using sw1 As StreamWriter = File.CreateText(spFullPrintFolderName & "OssHeatDump_s" & CStr(cS) & "_h" & CStr(cH) & "_v" & CStr(xk) & "_" & xPPFile & ".txt")
 
             sw1.WriteLine("This file containes a snapshot of Session " & CStr(cS) & ", Heat " & CStr(cH))
             sw1.WriteLine("Reason for this dump: " & DumpReason)
@@ -174,6 +174,7 @@ Partial Public Class frm_OSS
             Next
 
             sw1.Close()
+            End Using
 
         End If
 
@@ -433,6 +434,7 @@ Partial Public Class frm_OSS
             ' last dimension. Panel 1's controls are therefore parked here and restored after the
             ' resize. The code assumes the arrays still have panel 1's sizes from its own build.
             Dim Hlp_lbl_TBG_Status(MaxTBG1) As System.Windows.Forms.Label
+            Dim Hlp_lbl_TBG_Title(MaxTBG1) As System.Windows.Forms.Label
             Dim hlp_cbox_TB_Pos(MaxTBG1, MaxTPI1) As System.Windows.Forms.ComboBox
             Dim Hlp_lbl_TB_Name(MaxTBG1, MaxTPI1) As System.Windows.Forms.Label
             Dim Hlp_lbl_TB_Points(MaxTBG1, MaxTPI1) As System.Windows.Forms.Label
@@ -441,6 +443,7 @@ Partial Public Class frm_OSS
             For xTBGG = 1 To MaxTBG1
 
                 Hlp_lbl_TBG_Status(xTBGG) = lbl_TBG_Status(1, xTBGG)
+                Hlp_lbl_TBG_Title(xTBGG) = lbl_TBG_Title(1, xTBGG)
 
                 For L1 = 1 To MaxTPI1
                     hlp_cbox_TB_Pos(xTBGG, L1) = cbox_TB_Pos(1, xTBGG, L1)
@@ -482,6 +485,7 @@ Partial Public Class frm_OSS
             For xTBGG = 1 To MaxTBG1
 
                 lbl_TBG_Status(1, xTBGG) = Hlp_lbl_TBG_Status(xTBGG)
+                lbl_TBG_Title(1, xTBGG) = Hlp_lbl_TBG_Title(xTBGG)
 
                 For L1 = 1 To MaxTPI1
                     cbox_TB_Pos(1, xTBGG, L1) = hlp_cbox_TB_Pos(xTBGG, L1)
