@@ -82,6 +82,7 @@ Partial Public Class frm_OSS
                         Next p
                         If TBdone Then Exit For
                     Next h
+                    If Not TBdone Then Continue For
                     For NumPos1 = 1 To Comp.OsxNumRaces(n, nH)
                         TB_Temp = Comp.OssRRE(n, nH, NumPos1, nP, False)
                         TempList.Clear()
