@@ -106,7 +106,7 @@ Partial Public Class frm_OSS
             ReDim AllSums(NumTPIs)
             For i = 1 To NumTPIs
                 AllUnitIDs(i) = SesSeedingUnitID(i)
-                AllSums(i) = CDbl(OssGTorTotal(SesPreResUnitID(cS, i), cS))
+                AllSums(i) = CDbl(OssGTorTotal(SesSeedingUnitID(i), cS))
             Next
 
         End If
