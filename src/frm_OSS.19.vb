@@ -244,9 +244,9 @@ Partial Public Class frm_OSS
             Next
         Next
         '========================================================================
-        ReDim tmpTBeFGroup(10)
-        ReDim tmpTBeFPos(10)
-        ReDim tmpOssPos(10)
+        ReDim tmpTBeFGroup(Comp.NumLines(cS, cH))
+        ReDim tmpTBeFPos(Comp.NumLines(cS, cH))
+        ReDim tmpOssPos(Comp.NumLines(cS, cH))
         ' The snapshot is taken before any OssPos is rewritten. The loop below therefore always
         ' starts from the original shared position, never from one it has just changed.
         For k = 1 To Comp.NumLines(cS, cH)
@@ -419,6 +419,7 @@ Partial Public Class frm_OSS
                             Next
                             If FoundLine Then Exit For
                         Next
+                        If Not FoundLine Then Continue For
                         For TBeFRace = 1 To Comp.OsxNumRaces(session, t_Heat)
                             TmpSingle = CSng(Comp.OssRRE(session, t_Heat, TBeFRace, t_TBeFLine, False))
                             tmpSortArray.Clear()
