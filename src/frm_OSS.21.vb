@@ -286,11 +286,11 @@ Partial Public Class frm_OSS
                 'Final Letter at the beginning of each Final
                 If Comp.isFinal(CurSesPreRes) AndAlso CurLine = 1 Then
                     ' The letter's right edge sits 20 points left of the total column. Its width
-                    ' is measured at NumLines * 16 points, so a 5-line heat is measured at 80
+                    ' is measured at the drawn letter's size, so a 5-line heat is measured at 80
                     ' points.
-                    FinMargin = RightJustMarginRank - 20 - PDFSharpTextWidth(FinalLetter(CurHeat), spPaperFontName, Comp.NumLines(CurSesPreRes, CurHeat) * 16, True, True)
+                    FinMargin = RightJustMarginRank - 20 - PDFSharpTextWidth(FinalLetter(CurHeat), spPaperFontName, Math.Min(Math.Max(Comp.NumLines(CurSesPreRes, CurHeat), 3), 8) * 16, True, True)
                     If Comp.hasDoubleFinal() AndAlso Comp.isLastOverallSession(CurSesPreRes) Then
-                        FinMargin = RightJustMargin1stRank - 20 - PDFSharpTextWidth(FinalLetter(CurHeat), spPaperFontName, Comp.NumLines(CurSesPreRes, CurHeat) * 16, True, True)
+                        FinMargin = RightJustMargin1stRank - 20 - PDFSharpTextWidth(FinalLetter(CurHeat), spPaperFontName, Math.Min(Math.Max(Comp.NumLines(CurSesPreRes, CurHeat), 3), 8) * 16, True, True)
                     End If
                     npArray(CurSesPreRes, iPage).DrawString(FinalLetter(CurHeat), pdfFinlInfoFont(Comp.NumLines(CurSesPreRes, CurHeat)), XBrushes.Blue, FinMargin, CurY, XStringFormats.TopLeft)
                 End If
@@ -318,7 +318,7 @@ Partial Public Class frm_OSS
                         ' This is the angle in degrees whose sine is the drop over the text width,
                         ' so the label slants across the heat's block of lines. For example, 4
                         ' lines in one-line mode give a drop of 4 * 19 * 1 - 19 - 19 = 38 points.
-                        rotationAngle = CInt(Math.Asin(textLineLength / ptFinlDerInfoWidth) / (Math.PI / 180))
+                        rotationAngle = CInt(Math.Asin(Math.Min(1.0, textLineLength / ptFinlDerInfoWidth)) / (Math.PI / 180))
                         ' The rotation is undone right after drawing, around the same point.
                         ' Everything drawn later on this page depends on that exact reversal.
                         npArray(CurSesPreRes, iPage).RotateAtTransform(0 - rotationAngle, PointFinDer)
@@ -380,6 +380,7 @@ Partial Public Class frm_OSS
                             picNationality = XImage.FromFile(spNationalFlagsFolder & Replace(Comp.Nationality(SesPreResUnitID(CurSesPreRes, CurRes), 1), " ", "_") & ".png")
                             ' draw picture
                             npArray(CurSesPreRes, iPage).DrawImage(picNationality, NatX, CurY + 3, NatWidth, NatHeight)
+                            picNationality.Dispose()
                             txtLayout = New XRect(NatX - 1, CurY + 3 - 1, NatWidth + 2, NatHeight + 2)
                             npArray(CurSesPreRes, iPage).DrawRectangle(FlagPen, txtLayout)
                         Catch ex As Exception
@@ -393,6 +394,7 @@ Partial Public Class frm_OSS
                             Try
                                 picNationality = XImage.FromFile(spNationalFlagsFolder & f2)
                                 npArray(CurSesPreRes, iPage).DrawImage(picNationality, Nat2X, CurY + 3, NatWidth, NatHeight)
+                                picNationality.Dispose()
                                 txtLayout = New XRect(Nat2X - 1, CurY + 3 - 1, NatWidth + 2, NatHeight + 2)
                                 npArray(CurSesPreRes, iPage).DrawRectangle(FlagPen, txtLayout)
                                 SecondFlag = True
@@ -457,6 +459,7 @@ Partial Public Class frm_OSS
                             Try
                                 picNationality = XImage.FromFile(spNationalFlagsFolder & f)
                                 npArray(CurSesPreRes, iPage).DrawImage(picNationality, NatX, CurY + 3, NatWidth, NatHeight)
+                                picNationality.Dispose()
                                 txtLayout = New XRect(NatX - 1, CurY + 3 - 1, NatWidth + 2, NatHeight + 2)
                                 npArray(CurSesPreRes, iPage).DrawRectangle(FlagPen, txtLayout)
                             Catch ex As Exception
