@@ -18,7 +18,7 @@ Partial Public Class frm_OSS
         ' Mid from position 2 drops the leading "0" of the remainder. For example, 12.34 becomes
         ' 12.3, the remainder prints as "0.3" and this returns ".3". For a whole number CStr gives
         ' "0", and Mid returns an empty string.
-        Return Mid(CStr(newNum - intvar), 2)
+        Return Mid(CStr(Math.Round(Math.Abs(newNum - intvar), 1)), 2)
     End Function
 
 #End Region
@@ -206,9 +206,9 @@ Partial Public Class frm_OSS
                     hSession2Mult = 2
                     hSession6Mult = 3
                 Else
-                    ' Beyond 10 lines only a message is shown. Drawing continues with whatever
-                    ' sizes are still set.
+                    ' Beyond 10 lines a message is shown and printing stops.
                     MsgBox("Invalid number of lines!")
+                    Exit Sub
                 End If
 
 
