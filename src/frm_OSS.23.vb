@@ -26,10 +26,11 @@ Partial Public Class frm_OSS
             ' CreateDirectory does nothing when the folder already exists.
             fDir = System.IO.Directory.CreateDirectory(spFullPrintFolderName)
             ' The folder name is joined without a separator, so spFullPrintFolderName must end
-            ' with one. If this block fails, the previous spFullPrintName is used below.
+            ' with one. If this block fails, the export stops.
             spFullPrintName = spFullPrintFolderName & sFname & "." & ExtentioN
         Catch ex As Exception
             MsgBox(ex.Message)
+            Exit Sub
         End Try
 
         fOut = New FileInfo(spFullPrintName)
@@ -37,7 +38,12 @@ Partial Public Class frm_OSS
         ' old sheets, and creating or renaming sheets to names already present fails. FileInfo
         ' caches Exists, so a fresh instance is taken after the delete.
         If fOut.Exists Then
-            fOut.Delete()
+            Try
+                fOut.Delete()
+            Catch ex As Exception
+                MsgBox(ex.Message)
+                Exit Sub
+            End Try
             fOut = New FileInfo(spFullPrintName)
         End If
 
