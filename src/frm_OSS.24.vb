@@ -28,9 +28,8 @@ Partial Public Class frm_OSS
         xlRg.Value = Text1
         ' The body holds rows X+1 to X+L, one per competitor, under the header cell in row X.
         xlRg = xlWS.Cells(X + 1, 2 + RR + I, X + L + 0, 2 + RR + I)
-        ' The body is bordered, sized and shaded only when there is more than one competitor row.
-        ' With L = 1 the single row keeps its default style.
-        If L > 1 Then
+        ' The body is bordered, sized and shaded only when there is at least one competitor row.
+        If L >= 1 Then
             xlRg.Style.Border.Left.Style = Style.ExcelBorderStyle.Thin
             xlRg.Style.Border.Right.Style = Style.ExcelBorderStyle.Thin
             xlRg.Style.Border.Top.Style = Style.ExcelBorderStyle.Thin
