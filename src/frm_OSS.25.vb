@@ -419,7 +419,7 @@ Partial Public Class frm_OSS
                             ' The hat colour is looked up by line number alone, without session or
                             ' heat.
                             XBrushHatCol = New PdfSharp.Drawing.XSolidBrush(XColor.FromArgb(Comp.OSSTPIHatColor(i).R, Comp.OSSTPIHatColor(i).G, Comp.OSSTPIHatColor(i).B))
-                            PageGraphics(PageNum).DrawRectangle(XPenAll, XBrushHatCol, PrintPosX + TheWidth, PrintPosY, (4 * CellWidth), NumLinesCell)
+                            PageGraphics(PageNum).DrawRectangle(XPenAll, XBrushHatCol, PrintPosX + TheWidth, PrintPosY, (4 * CellWidth) - TheWidth, NumLinesCell)
                             If PrintHatColShortCode Then
                                 ' A one-letter code is centred at 95% across the block. A
                                 ' two-letter code is stacked, with the first letter at 30% and the
@@ -724,15 +724,15 @@ Partial Public Class frm_OSS
                     End If
                     If PrintArenaParty Then
                         Dim ArenaPartyStr As String = Nothing
-                        ' Index 1 applies to sessions, 2 to semi-finals and 3 to finals. CInt
-                        ' needs numeric text here, unlike the GPC_StrToInt used when the dialog
-                        ' was prepared. When no stage matches, the string stays Nothing and this
+                        ' Index 1 applies to sessions, 2 to semi-finals and 3 to finals. The
+                        ' text is read with GPC_StrToInt, as when the dialog was prepared.
+                        ' When no stage matches, the string stays Nothing and this
                         ' part is left out.
-                        If Comp.isSession(Session) AndAlso CInt(Comp.ArenaPartyType(1)) >= 0 Then
+                        If Comp.isSession(Session) AndAlso GPC_StrToInt(Comp.ArenaPartyType(1)) >= 0 Then
                             ArenaPartyStr = CalculateSuportingHeat(Session, Heat, Comp.ArenaPartyType(1), Comp.NumHeats(Session))
-                        ElseIf Comp.isSemiFinal(Session) AndAlso CInt(Comp.ArenaPartyType(2)) >= 0 Then
+                        ElseIf Comp.isSemiFinal(Session) AndAlso GPC_StrToInt(Comp.ArenaPartyType(2)) >= 0 Then
                             ArenaPartyStr = CalculateSuportingHeat(Session, Heat, Comp.ArenaPartyType(2), Comp.NumHeats(Session))
-                        ElseIf Comp.isFinal(Session) AndAlso CInt(Comp.ArenaPartyType(3)) >= 0 Then
+                        ElseIf Comp.isFinal(Session) AndAlso GPC_StrToInt(Comp.ArenaPartyType(3)) >= 0 Then
                             ArenaPartyStr = CalculateSuportingHeat(Session, Heat, Comp.ArenaPartyType(3), Comp.NumHeats(Session))
                         End If
                         If ArenaPartyStr IsNot Nothing Then
@@ -741,11 +741,11 @@ Partial Public Class frm_OSS
                     End If
                     If PrintAssistantReferees Then
                         Dim AssistantRefereesStr As String = Nothing
-                        If Comp.isSession(Session) AndAlso CInt(Comp.AssistantRefereesType(1)) >= 0 Then
+                        If Comp.isSession(Session) AndAlso GPC_StrToInt(Comp.AssistantRefereesType(1)) >= 0 Then
                             AssistantRefereesStr = CalculateSuportingHeat(Session, Heat, Comp.AssistantRefereesType(1), Comp.NumHeats(Session))
-                        ElseIf Comp.isSemiFinal(Session) AndAlso CInt(Comp.AssistantRefereesType(2)) >= 0 Then
+                        ElseIf Comp.isSemiFinal(Session) AndAlso GPC_StrToInt(Comp.AssistantRefereesType(2)) >= 0 Then
                             AssistantRefereesStr = CalculateSuportingHeat(Session, Heat, Comp.AssistantRefereesType(2), Comp.NumHeats(Session))
-                        ElseIf Comp.isFinal(Session) AndAlso CInt(Comp.AssistantRefereesType(3)) >= 0 Then
+                        ElseIf Comp.isFinal(Session) AndAlso GPC_StrToInt(Comp.AssistantRefereesType(3)) >= 0 Then
                             AssistantRefereesStr = CalculateSuportingHeat(Session, Heat, Comp.AssistantRefereesType(3), Comp.NumHeats(Session))
                         End If
                         If AssistantRefereesStr IsNot Nothing Then
