@@ -9,6 +9,13 @@ Partial Public Class frm_OSS
     Dim CountryCompHasBeenValidated As Boolean
 
     ''' <summary>
+    ''' The latest heat that finished while a last-heat upload was still running. It is sent when
+    ''' that upload completes.
+    ''' </summary>
+    Dim PendingUploadS, PendingUploadH As Integer
+    Dim HasPendingUpload As Boolean
+
+    ''' <summary>
     ''' Builds the full competition layout for the live stream, one value per line. The counts come
     ''' before the blocks they size, so a reader must take the blocks in exactly this order.
     ''' </summary>
@@ -164,10 +171,17 @@ Partial Public Class frm_OSS
             MyArgs = New ArgumentType
             MyArgs._S = S
             MyArgs._H = H
-            ' RunWorkerAsync throws if the worker is still busy. The empty Catch then drops this
-            ' request, so a heat finished during an upload is not sent.
+            ' RunWorkerAsync throws if the worker is still busy. The heat is then kept and sent
+            ' once the running upload completes.
             bgw_UploadLastRace.RunWorkerAsync(MyArgs)
         Catch ex As Exception
+            If bgw_UploadLastRace.IsBusy Then
+                PendingUploadS = S
+                PendingUploadH = H
+                HasPendingUpload = True
+            Else
+                MsgBox(ex.Message)
+            End If
         End Try
     End Sub
     ''' <summary>
@@ -532,6 +546,10 @@ Partial Public Class frm_OSS
     End Sub
 
     Private Sub bgw_UploadLastRace_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgw_UploadLastRace.RunWorkerCompleted
+        If HasPendingUpload Then
+            HasPendingUpload = False
+            AutoUploadCurrentHeat(PendingUploadS, PendingUploadH)
+        End If
     End Sub
 
     '*****************************************************************************************************
