@@ -422,6 +422,9 @@ Partial Public Class frm_OSS
     End Sub
 
     Private Sub bgw_UpdateDetailedResults_RunWorkerCompleted(sender As Object, e As RunWorkerCompletedEventArgs) Handles bgw_UpdateDetailedResults.RunWorkerCompleted
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing Then
+            MsgBox(e.Result, MsgBoxStyle.Information, "Detailed Results update status...")
+        End If
     End Sub
 
     ''' <summary>
