@@ -460,7 +460,7 @@ Partial Public Class frm_OSS
             '"Check if it is legal to open this heat. All previous sessions must be closed (sessions = another method not necessary.
             AllFinished = True
             For SessionToCheck = 1 To tmpS - 1
-                For HeatToBeOpened = 1 To Comp.NumHeats(tmpS)
+                For HeatToBeOpened = 1 To Comp.NumHeats(SessionToCheck)
                     If Comp.OssHS(SessionToCheck, HeatToBeOpened) = M14.HeatStatus.Active Or Comp.OssHS(SessionToCheck, HeatToBeOpened) = M14.HeatStatus.NotOpenedYet Then
                         AllFinished = False
                     End If
