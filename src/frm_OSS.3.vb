@@ -475,7 +475,7 @@ Partial Public Class frm_OSS
             ' just filled before it. E.g. heat 2 has 5 races and heats 3 and 4 have 0, so both end
             ' up with heat 2's 5 races and names.
             For H = 1 To NH
-                If Comp.OsxNumRaces(S, H) = 0 Then
+                If Comp.OsxNumRaces(S, H) = 0 AndAlso H > 1 AndAlso Comp.OsxNumRaces(S, H - 1) > 0 Then
                     AddedNew = True
                     Comp.OsxNumRaces(S, H) = Comp.OsxNumRaces(S, H - 1)
                     NR = Comp.OsxNumRaces(S, H)
