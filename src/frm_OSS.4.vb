@@ -290,7 +290,7 @@ Partial Public Class frm_OSS
         Next 'h
 
         xWidth = X5
-        For h = 1 To PreparedOSSRaces
+        For h = 1 To Math.Min(1, PreparedOSSRaces)
             xLocate = X2 + X3 + X4 + h * (X7 + X8) - X7 - X8
             For l = 1 To PreparedOSSLines
                 YCL = Y1 + Y2 + Y3 + Y4 + l * Y5 - Y5
@@ -544,7 +544,7 @@ Partial Public Class frm_OSS
         xbtn_TestCloseHeat(1) = New Button
         xbtn_TestCloseHeat(1).AutoSize = True
         xbtn_TestCloseHeat(1).Text = txtF05T200
-        xbtn_TestCloseHeat(1).Location = New Point(180, 400)
+        xbtn_TestCloseHeat(1).Location = New Point(260, 400)
         AddHandler xbtn_TestCloseHeat(1).Click, AddressOf Handler_btn_TestCloseHeat_Click
         pnl_FormDataInfo.Controls.Add(xbtn_TestCloseHeat(1))
         NumCtrls += 1
@@ -553,7 +553,7 @@ Partial Public Class frm_OSS
         xbtn_TestCloseHeat(2) = New Button
         xbtn_TestCloseHeat(2).AutoSize = True
         xbtn_TestCloseHeat(2).Text = txtF05T200
-        xbtn_TestCloseHeat(2).Location = New Point(680, 400)
+        xbtn_TestCloseHeat(2).Location = New Point(760, 400)
         AddHandler xbtn_TestCloseHeat(2).Click, AddressOf Handler_btn_TestCloseHeat_Click
         pnl_FormDataInfo.Controls.Add(xbtn_TestCloseHeat(2))
         NumCtrls += 1
