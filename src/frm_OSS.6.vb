@@ -359,8 +359,8 @@ Partial Public Class frm_OSS
                 For L = 1 To Comp.NumLines(S, H)
                     tbox_TeamHCN1(L).Visible = False
                     tbox_TeamHCo1(L).Visible = False
-                    tbox_TeamHCN1(L).Visible = False
-                    tbox_TeamHCo1(L).Visible = False
+                    tbox_TeamHCN2(L).Visible = False
+                    tbox_TeamHCo2(L).Visible = False
                 Next L
 
                 If Comp.TotalsOnly Then
@@ -602,8 +602,8 @@ Partial Public Class frm_OSS
                 For L = 1 To Comp.NumLines(S, H)
                     tbox_TeamHCN1(L).Visible = False
                     tbox_TeamHCo1(L).Visible = False
-                    tbox_TeamHCN1(L).Visible = False
-                    tbox_TeamHCo1(L).Visible = False
+                    tbox_TeamHCN2(L).Visible = False
+                    tbox_TeamHCo2(L).Visible = False
                 Next L
 
                 If Comp.TotalsOnly Then
