@@ -300,13 +300,14 @@ Partial Public Class frm_OSS
 
     Private Sub WriteRacesWithAngle(ByVal e As PaintEventArgs, ByVal X As Int32, ByVal Y As Int32, ByVal xyAngle As Single, ByVal Colour As System.Drawing.Brush, ByVal RaceName As String)
         ' FontStyle.Regular is zero, so this style is just Bold.
-        Dim Afont As New Font("Arial", 14, FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Pixel)
-        ' The rotation is applied first and the translation appended, so the text turns about its
-        ' own origin and is then moved to (X, Y). A negative angle tilts the text upward to the
-        ' right. The caller must reset the transform.
-        e.Graphics.RotateTransform(xyAngle)
-        e.Graphics.TranslateTransform(X, Y, System.Drawing.Drawing2D.MatrixOrder.Append)
-        e.Graphics.DrawString(ValPrtTxt(RaceName), Afont, Colour, 0, 0)
+        Using Afont As New Font("Arial", 14, FontStyle.Bold Or FontStyle.Regular, GraphicsUnit.Pixel)
+            ' The rotation is applied first and the translation appended, so the text turns about its
+            ' own origin and is then moved to (X, Y). A negative angle tilts the text upward to the
+            ' right. The caller must reset the transform.
+            e.Graphics.RotateTransform(xyAngle)
+            e.Graphics.TranslateTransform(X, Y, System.Drawing.Drawing2D.MatrixOrder.Append)
+            e.Graphics.DrawString(ValPrtTxt(RaceName), Afont, Colour, 0, 0)
+        End Using
     End Sub
 
     Private Sub WriteDoNotUseWithAngle(ByVal e As PaintEventArgs, ByVal X As Int32, ByVal Y As Int32, ByVal xyAngle As Single, ByVal Colour As System.Drawing.Brush, ByVal RaceName As String)
