@@ -57,7 +57,7 @@ Public Class frm_PrtSesSum
         'NOTE  for UseNationalFlags   if True then flags to be printed
         If lcEnabled(2) = True Then
             chbox_UseNationalFlags.Enabled = True
-            chbox_UseNationalFlags.Checked = True
+            chbox_UseNationalFlags.Checked = lcOptions(2)
         Else
             chbox_UseNationalFlags.Enabled = False
             chbox_UseNationalFlags.Checked = False
