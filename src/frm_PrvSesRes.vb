@@ -39,6 +39,7 @@ Public Class frm_PrvSesRes
         numTPIs = NumTPI(wrkSessionNumber)
 
         Call CreateDynamicControls()
+        Call ConfigureUpDownButtons()
 
     End Sub
 
