@@ -163,7 +163,7 @@ Public Class frm_RST2
         Dim newSize As Size
 
         lbl_Heading.Font = spPopupWindowHeaderFont
-        lbl_Heading.Text = "Specify what to Restore"
+        lbl_Heading.Text = txtF48T102
         lbl_Heading.Location = New Point(15, 15)
         newFont = New Font("Arial", 15 - 1, FontStyle.Bold Or FontStyle.Italic)
 
@@ -312,7 +312,7 @@ Public Class frm_RST2
             Next i
 
             ' Are we reached the bottom of the screen?
-            If pnl_RestoreEntries.ClientSize.Height < (yLocation + chbox_RestoreEntry(FileNumber).Height + yGap) Then EndOfCheckBoxes = True
+            If pnl_RestoreEntries.ClientSize.Height < (yLocation + 2 * chbox_RestoreEntry(FileNumber).Height + yGap) Then EndOfCheckBoxes = True
 
         End While
 
