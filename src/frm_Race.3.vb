@@ -85,9 +85,9 @@ Partial Public Class frm_Race
         'Start download the official races
         If UserResponce <> DialogResult.Cancel AndAlso NewValue = "Int" Then
             ' Only a confirmed switch to "Int" starts the check. RunWorkerAsync raises
-            ' InvalidOperationException while the worker IsBusy, so this call requires the
-            ' previous download to have finished.
-            bgw_DownloadUpdateOfficialRaces.RunWorkerAsync()
+            ' InvalidOperationException while the worker IsBusy, so no new check is started
+            ' while the previous download is still running.
+            If Not bgw_DownloadUpdateOfficialRaces.IsBusy Then bgw_DownloadUpdateOfficialRaces.RunWorkerAsync()
         End If
 
         'Need to modify any changes to Online Score Sheets (if any)
