@@ -460,9 +460,9 @@ Partial Public Class frm_Race
 
             SecondColumn = ""
             For colNum = 1 To Comp.NumTBRaces
-                If Comp.Type = "Ind" Then SecondColumn = Replace(Me.cbox_TieBreakRace(colNum).Text, "Ind", "TPI_I")
-                If Comp.Type = "Pair" Then SecondColumn = Replace(Me.cbox_TieBreakRace(colNum).Text, "Pair", "TPI_P")
-                If Comp.Type = "Team" Then SecondColumn = Replace(Me.cbox_TieBreakRace(colNum).Text, "Team", "TPI_T")
+                If Comp.Type = "Ind" Then SecondColumn &= Replace(Me.cbox_TieBreakRace(colNum).Text, "Ind", "TPI_I").PadRight(30, " "c)
+                If Comp.Type = "Pair" Then SecondColumn &= Replace(Me.cbox_TieBreakRace(colNum).Text, "Pair", "TPI_P").PadRight(30, " "c)
+                If Comp.Type = "Team" Then SecondColumn &= Replace(Me.cbox_TieBreakRace(colNum).Text, "Team", "TPI_T").PadRight(30, " "c)
             Next
             sw.WriteLine(SecondColumn)
             sw.WriteLine()
