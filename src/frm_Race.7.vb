@@ -253,15 +253,15 @@ Partial Public Class frm_Race
             End If
 
             MaxWordLength = FindLongestWord2(NoSailsLine, RiderFont, tNoSailsNumWords)
-            ' SpaceE is still 0 here, so the third column takes 10% of the usable width, e.g. 50
+            ' The third column is at least 10% of the usable width and at most 15%, e.g. 50 to 75
             ' of 500.
-            If SpaceE > CInt(0.01 * LongestSpace * EquipmentBoxHeightPct) Then
-                EquipmentBoxHeight(s) = SpaceE
+            If MaxWordLength > CInt(0.01 * LongestSpace * EquipmentBoxHeightPct) Then
+                EquipmentBoxHeight(s) = MaxWordLength
             Else
                 EquipmentBoxHeight(s) = 0.01 * LongestSpace * EquipmentBoxHeightPct
             End If
 
-            If SpaceE > CInt(0.01 * LongestSpace * NoSailsBoxWidthPct) Then
+            If MaxWordLength > CInt(0.01 * LongestSpace * NoSailsBoxWidthPct) Then
                 EquipmentBoxHeight(s) = 0.01 * LongestSpace * NoSailsBoxWidthPct
             End If
 
