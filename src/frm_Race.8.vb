@@ -42,6 +42,8 @@ Partial Public Class frm_Race
                 Next w
             Next r
         Next s
+        gfx.Dispose()
+        doc.Dispose()
     End Sub
 
     Private Function CreateTextStringFromWordArray(ByRef WordArray(,,) As String, S As Integer,
@@ -133,6 +135,9 @@ Partial Public Class frm_Race
                     OutputString = tmpText
                     tmpLineIndex = 0
                     tmpText = ""
+                ElseIf w = tmpNumWords Then
+                    n = n + 1
+                    OutputString = tmpText
                 End If
             End If
         Next w
