@@ -442,7 +442,8 @@ Partial Public Class frm_Race
             ' empty and the loop does not run.
             NumFilesFound = ReturnedFileNames.Length - 1
         Catch ex As Exception
-            NumFilesFound = 0
+            NumFilesFound = -1
+            MsgBox("Not possible to read the Race List folder (" & spRaceListFolder & "): " & ex.Message)
         End Try
         ReDim RaceListStoreAllFilenames(NumFilesFound)
         FileNamePrefix = GetRacelistFileNamePrefix(Comp.Type, Comp.RaceType, Comp.NumSessions, Comp.NumSemiFinals, Comp.NumFinals)
