@@ -381,7 +381,7 @@ Handles tsmi_EquLayoutIntInd.Click
                 t_MsgBoxTitle = "The Competition could not be Imported"
                 t_MsgBoxMsgPart1 = "Something went wrong while atempting to import the competition." & CR & CR
                 t_MsgBoxMsgPart2 = "Please copy the competition manually using the Windows File Explorer." & CR & CR
-                t_MsgBoxMsgPart3 = "Competition File Name: " & sp_CompFileName
+                t_MsgBoxMsgPart3 = "Competition File Name: " & t_NewFile
                 gpMsgBox(t_MsgBoxMsgPart1 & t_MsgBoxMsgPart2 & t_MsgBoxMsgPart3, t_MsgBoxTitle, _
                      M14.gpMsgBoxButtons.OK, gpMsgBoxIcon.Error, 1)
             End If
@@ -524,6 +524,7 @@ Handles tsmi_EquLayoutIntInd.Click
             ' UseBinary False sends the file in FTP ASCII mode.
             request.UseBinary = False
             request.UsePassive = True
+            request.KeepAlive = False
             ' A one-element array is the whole payload: one byte, one file.
             Dim fileContents(0) As Byte  'Declaring a byte array with one element
             fileContents(0) = t_IsoByte
@@ -541,6 +542,10 @@ Handles tsmi_EquLayoutIntInd.Click
             End Try
             Try
                 stream.Dispose()
+            Catch ex As Exception
+            End Try
+            Try
+                request.GetResponse().Close()
             Catch ex As Exception
             End Try
         End If
