@@ -196,6 +196,7 @@ Partial Public Class frm_Start
                         newHead = inputLines(7)
                     Case Else
                         MsgBox("Error! Unknown file format (Sub VerifyCompFileNames)")
+                        Continue For
                 End Select
 
                 ' A missing part in the file name asks for a rename. A missing part in the content
