@@ -244,14 +244,15 @@ Partial Public Class frm_TPI
 
             Dim ColumnCount As Integer = 0
             Dim LineWidth As Integer = 0
-            ' Columns are counted until their summed width reaches the panel width, so the last
-            ' counted column may run past the edge. For example, with PanWidth 500 and butTextW
+            ' Columns are counted until their summed width reaches the panel width, then the last
+            ' one is dropped if it runs past the edge. For example, with PanWidth 500 and butTextW
             ' 30, each column takes 40; 12 columns give 480, so the loop stops at 13 columns
-            ' (520). If PanWidth is 0 or less, the loop never runs.
+            ' (520) and 12 are kept. If PanWidth is 0 or less, the loop never runs.
             Do While LineWidth < PanWidth
                 ColumnCount = ColumnCount + 1
                 LineWidth = LineWidth + butTextW + butHMarg
             Loop
+            If LineWidth > PanWidth AndAlso ColumnCount > 1 Then ColumnCount = ColumnCount - 1
             ' Leaving here skips the height update and RePos_FormDataInfoPanel, so both panels
             ' keep their previous layout.
             If ColumnCount = 0 Then Exit Sub
