@@ -1170,9 +1170,11 @@ Partial Public Class frm_TPI
         lbl2_NationalFlag.Location = New Point(5, 5)
         pbox2_NationalFlag(1).Location = New Point(lbl2_NationalFlag.Location.X + lbl2_NationalFlag.Width + 10, 5)
         ' The caption box sits 5 px under the picture and uses its left edge. The panel is sized
-        ' from this box, so the picture's width must not exceed the box's width.
+        ' from the second caption box, so the picture's width must not exceed the box's width.
         tbox2_NationalFlag(1).Location = New Point(pbox2_NationalFlag(1).Location.X, pbox2_NationalFlag(1).Location.Y + pbox2_NationalFlag(1).Height + 5)
-        pnl2_NationalFlag.Width = tbox2_NationalFlag(1).Location.X + tbox2_NationalFlag(1).Width + 5
+        pbox2_NationalFlag(2).Location = New Point(tbox2_NationalFlag(1).Location.X + tbox2_NationalFlag(1).Width + 10, 5)
+        tbox2_NationalFlag(2).Location = New Point(pbox2_NationalFlag(2).Location.X, pbox2_NationalFlag(2).Location.Y + pbox2_NationalFlag(2).Height + 5)
+        pnl2_NationalFlag.Width = tbox2_NationalFlag(2).Location.X + tbox2_NationalFlag(2).Width + 5
         pnl2_NationalFlag.Height = tbox2_NationalFlag(1).Location.Y + tbox2_NationalFlag(1).Height + 5
         ' As in the additional info panel, the label is fixed at Y 15 rather than being aligned to
         ' a box.
