@@ -422,7 +422,7 @@ Partial Public Class frm_TPI
                     If Comp.UseUnitPanelClub Then
                         NumVisible += 1
                     End If
-                    Width = (pnl2_Parents.ClientSize.Width - NewLeft - (NumVisible * OtherGap))
+                    Width = (pnl2_Unit.ClientSize.Width - NewLeft - (NumVisible * OtherGap))
                     NameFraction = ((Width * NameFraction) / 100)
                     If Comp.UseUnitPanelColor Then
                         ColourFraction = ((Width * ColourFraction) / 100)
