@@ -107,9 +107,9 @@ Partial Public Class frm_TPI
                         ' use.
                         BitMapNationalFlag = New Bitmap(spNationalFlagsFolder _
                                 & Replace(Comp.Nationality(uid, 1), " ", "_") & ".png")
-                        pbox2_NationalFlag(1).Image = BitMapNationalFlag
+                        SetNationalFlagImage(1, BitMapNationalFlag)
                     Else
-                        pbox2_NationalFlag(1).Image = Nothing
+                        SetNationalFlagImage(1, Nothing)
                     End If
 
                 Case "Pair"
@@ -117,9 +117,9 @@ Partial Public Class frm_TPI
                     If Comp.Nationality(uid, 1) <> "" Then
                         BitMapNationalFlag = New Bitmap(spNationalFlagsFolder _
                                 & Replace(Comp.Nationality(uid, 1), " ", "_") & ".png")
-                        pbox2_NationalFlag(1).Image = BitMapNationalFlag
+                        SetNationalFlagImage(1, BitMapNationalFlag)
                     Else
-                        pbox2_NationalFlag(1).Image = Nothing
+                        SetNationalFlagImage(1, Nothing)
                     End If
 
                 Case "Team"
@@ -127,9 +127,9 @@ Partial Public Class frm_TPI
                     If Comp.Nationality(uid, 1) <> "" Then
                         BitMapNationalFlag = New Bitmap(spNationalFlagsFolder _
                                 & Replace(Comp.Nationality(uid, 1), " ", "_") & ".png")
-                        pbox2_NationalFlag(1).Image = BitMapNationalFlag
+                        SetNationalFlagImage(1, BitMapNationalFlag)
                     Else
-                        pbox2_NationalFlag(1).Image = Nothing
+                        SetNationalFlagImage(1, Nothing)
                     End If
 
             End Select
@@ -142,7 +142,7 @@ Partial Public Class frm_TPI
                     , FontStyle.Bold Or FontStyle.Italic)
             TextRenderer.DrawText(g, "No Flag Found!", fnt _
                         , New Point(0, 20), Color.Black)
-            pbox2_NationalFlag(1).Image = BitMapNationalFlag
+            SetNationalFlagImage(1, BitMapNationalFlag)
             g.Dispose()
         End Try
 
@@ -155,9 +155,9 @@ Partial Public Class frm_TPI
                 If Comp.Nationality(uid, 2) <> "" Then
                     BitMapNationalFlag = New Bitmap(spNationalFlagsFolder _
                             & Replace(Comp.Nationality(uid, 2), " ", "_") & ".png")
-                    pbox2_NationalFlag(2).Image = BitMapNationalFlag
+                    SetNationalFlagImage(2, BitMapNationalFlag)
                 Else
-                    pbox2_NationalFlag(2).Image = Nothing
+                    SetNationalFlagImage(2, Nothing)
                 End If
 
             End If
@@ -172,10 +172,15 @@ Partial Public Class frm_TPI
                     , FontStyle.Bold Or FontStyle.Italic)
             TextRenderer.DrawText(g, "No Flag Found!", fnt _
                         , New Point(0, 20), Color.Black)
-            pbox2_NationalFlag(2).Image = BitMapNationalFlag
+            SetNationalFlagImage(2, BitMapNationalFlag)
             g.Dispose()
         End Try
 
+    End Sub
+    Private Sub SetNationalFlagImage(ByVal box As Integer, ByVal img As Image)
+        Dim old As Image = pbox2_NationalFlag(box).Image
+        pbox2_NationalFlag(box).Image = img
+        If old IsNot Nothing AndAlso old IsNot img Then old.Dispose()
     End Sub
     Private Sub DeleteDisplayedTPI()
 
