@@ -44,7 +44,10 @@ Partial Public Class frm_TPI
         Dim UserOption As DialogResult = DialogResult.None
 
 
-        PreFormsClosed(THIS_FORM_ID)
+        If PreFormsClosed(THIS_FORM_ID) Then
+            PreFormsClosedMsg()
+            UserOption = DialogResult.Cancel
+        End If
 
 
         If UserOption <> DialogResult.Cancel Then
@@ -257,9 +260,9 @@ Partial Public Class frm_TPI
                 Comp.UseAssRefPanelGrade = MyArray_UseAssRefPanel(3)
                 Comp.UseAssRefPanelAge = MyArray_UseAssRefPanel(4)
 
-                FormReconfigureInputPanels.Dispose()
 
             End If
+            FormReconfigureInputPanels.Dispose()
             ' This runs for every result that is not Cancel, including Yes. The panels are rebuilt
             ' from Comp and the same entry stays on display.
             chbox_UseNationality.Checked = Comp.UseNationalFlags
@@ -477,6 +480,7 @@ Partial Public Class frm_TPI
                     ' This shared notice appears once, before the separate per-kind messages.
                     Dim Form_TPI_RW As New frm_TPI_RW
                     Form_TPI_RW.ShowDialog()
+                    Form_TPI_RW.Dispose()
                 End If
                 If StatusMsg(1) <> "" Then
                     MsgBox("The following Folders where found in the Registration Form Input folder: " & vbCrLf & StatusMsg(1))
