@@ -140,6 +140,7 @@ Partial Public Class frm_TPI
                     Dim Dialog As New frm_03TPIBulkRead(Fields, ColumnLetter, ExcelFirstDataRow_Dialogue_Parent_Level)
 
                     ResponseFromSaveConfirmBox = Dialog.ShowDialog
+                    Dialog.Dispose()
 
 
                     If ResponseFromSaveConfirmBox = Windows.Forms.DialogResult.OK Then
@@ -407,10 +408,10 @@ Partial Public Class frm_TPI
                     End If
                 Catch ex As Exception
 
-                    ' Errors outside the row loop are shown only in auto-test mode. The response
-                    ' keeps its earlier value, so the release and save below still run unless it
-                    ' was Cancel.
-                    If tpAutoTest Then MsgBox(ex.Message)
+                    ' Errors outside the row loop are shown, and the response becomes Cancel, so
+                    ' the release and save below do not run.
+                    MsgBox(ex.Message)
+                    ResponseFromSaveConfirmBox = Windows.Forms.DialogResult.Cancel
 
                 End Try
             Else
