@@ -719,7 +719,10 @@ Partial Public Class frm_TPI
         Dim sMsgHead As String = "Enable or Disable the use of Rider Start Numbers"
 
 
-        PreFormsClosed(1)
+        If PreFormsClosed(1) Then
+            PreFormsClosedMsg()
+            ResultFromSaveConfDialog = DialogResult.Cancel
+        End If
 
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
@@ -744,7 +747,9 @@ Partial Public Class frm_TPI
         ' On Cancel the checkbox is put back to the state it had before the click.
         If ResultFromSaveConfDialog = DialogResult.Cancel Then
             'bring the checkbox back to its orginal position
+            RemoveHandler chbox_UseStartNumbers.CheckedChanged, AddressOf chbox_UseStartNumbers_CheckedChanged
             chbox_UseStartNumbers.Checked = Not chbox_UseStartNumbers.Checked
+            AddHandler chbox_UseStartNumbers.CheckedChanged, AddressOf chbox_UseStartNumbers_CheckedChanged
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then             ' do this only if this form data was not saved
@@ -854,7 +859,10 @@ Partial Public Class frm_TPI
         Dim sMsgHead As String = "Reconfigure Start Numbers"
 
 
-        PreFormsClosed(1)
+        If PreFormsClosed(1) Then
+            PreFormsClosedMsg()
+            ResultFromSaveConfDialog = DialogResult.Cancel
+        End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
             ' examine forms for SAVED flag and flag those not saved for messageBox
