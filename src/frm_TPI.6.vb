@@ -790,7 +790,10 @@ Partial Public Class frm_TPI
 
 
         'CHECK IF A PARENT OR CHILD FORM DICTATES IF THIS PROCEDURE CAN BE INITIATED
-        M4.PreFormsClosed(1)
+        If M4.PreFormsClosed(1) Then
+            M4.PreFormsClosedMsg()
+            UserResponce = Windows.Forms.DialogResult.Cancel
+        End If
 
 
         'SELECT A NATIONAL FLAG
@@ -1053,7 +1056,10 @@ Partial Public Class frm_TPI
 
 
         'CHECK IF A PARENT OR CHILD FORM DICTATES IF THIS PROCEDURE CAN BE INITIATED
-        M4.PreFormsClosed(1)
+        If M4.PreFormsClosed(1) Then
+            M4.PreFormsClosedMsg()
+            UserResponce = Windows.Forms.DialogResult.Cancel
+        End If
 
 
         'OPEN FORM TO MOVE TPI
