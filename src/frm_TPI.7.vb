@@ -102,6 +102,7 @@ Partial Public Class frm_TPI
 
             Dim MyForm As New frm_TPIa(inpArray, lcUnitNamesArray)
             MyReturnCode = MyForm.ShowDialog()
+            MyForm.Dispose()                     ' Frees up memory
 
             If MyReturnCode = DialogResult.OK Then
                 lcNewUnitName = inpArray(2)
