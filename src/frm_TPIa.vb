@@ -152,7 +152,7 @@ Public Class frm_TPIa
             End If
         Next
 
-        wrk_Parameter(2) = tbox_TPI.Text
+        wrk_Parameter(2) = LTrim(RTrim(tbox_TPI.Text))
         ' Under ShowDialog this closes the form and returns OK.
         Me.DialogResult = DialogResult.OK
     End Sub
