@@ -1017,7 +1017,7 @@ Public Class frm_TimeArena
         ReDim mPrevDate2(Comp.TotNumSessionsF14, MaxUsedHeatsF14)
         For s = 1 To Comp.TotNumSessionsF14
             For h = 1 To CInt(Comp.NumHeatsF14(s))
-                mPrevDate2(s, h) = Form14.dtp2_StartDateTime(s, h).Value
+                mPrevDate2(s, h) = Comp.HeatStartTime(s, h)
             Next
         Next
 
@@ -2886,8 +2886,9 @@ Public Class frm_TimeArena
 
 
                         Dim pts As Point() = {New Point(PX(1), PY(1)), New Point(PX(2), PY(2)), New Point(PX(3), PY(3)), New Point(PX(4), PY(4)), New Point(PX(5), PY(5)), New Point(PX(6), PY(6))}
-                        Dim eggs As New Pen(Color.Black, CSng(2))
-                        e.Graphics.DrawLines(eggs, pts)
+                        Using eggs As New Pen(Color.Black, CSng(2))
+                            e.Graphics.DrawLines(eggs, pts)
+                        End Using
                     Next
                 Next
 
