@@ -235,7 +235,7 @@ Public Class frm_UKread
         For i = 1 To NumBoxes
             If cbox_ColunmLetter(i).Visible Then
                 ' This only runs with exactly one character, so CChar takes that character.
-                If Char.IsLetter(CChar(cbox_ColunmLetter(i).Text)) = False Then
+                If CChar(cbox_ColunmLetter(i).Text.ToUpperInvariant()) < "A"c Or CChar(cbox_ColunmLetter(i).Text.ToUpperInvariant()) > "Z"c Then
                     MsgBox("Column identifier for Info Type <" & chbox_DataType(i).Text & "> is not a letter." & vbCrLf & vbCrLf & _
                            Line2 & Line3 _
                            , MsgBoxStyle.Information, Header)
@@ -249,7 +249,7 @@ Public Class frm_UKread
             For j = 1 To NumBoxes
                 If (cbox_ColunmLetter(i).Visible And cbox_ColunmLetter(j).Visible) Then
                     If i <> j Then
-                        If cbox_ColunmLetter(i).Text = cbox_ColunmLetter(j).Text Then
+                        If String.Equals(cbox_ColunmLetter(i).Text, cbox_ColunmLetter(j).Text, StringComparison.OrdinalIgnoreCase) Then
                             MsgBox("The column letter " & cbox_ColunmLetter(i).Text & " is selected more than once." & vbCrLf & vbCrLf & _
                                    Line2 & Line3 _
                                    , MsgBoxStyle.Information, Header)
