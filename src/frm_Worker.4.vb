@@ -423,17 +423,17 @@ Partial Public Class frm_Worker
                     End If
                     If FormType = "AR" AndAlso ArLinesSes = "Normal" Then
                         rbtn_NormalSes.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_NormalSes.Checked = False
                     End If
                     If FormType = "AR" AndAlso ArLinesSes = "Double" Then
                         rbtn_DoubleSes.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_DoubleSes.Checked = False
                     End If
                     If FormType = "AR" AndAlso IsNumeric(ArLinesSes) Then
                         cbox_NumLinesSes.Text = ArLinesSes
-                    Else
+                    ElseIf FormType = "AR" Then
                         cbox_NumLinesSes.SelectedIndex = -1
                     End If
                 ElseIf CType(sender, RadioButton).Name = "rbtn_NormalSF" Then
@@ -454,17 +454,17 @@ Partial Public Class frm_Worker
                     End If
                     If FormType = "AR" AndAlso ArLinesSF = "Normal" Then
                         rbtn_NormalSF.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_NormalSF.Checked = False
                     End If
                     If FormType = "AR" AndAlso ArLinesSF = "Double" Then
                         rbtn_DoubleSF.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_DoubleSF.Checked = False
                     End If
                     If FormType = "AR" AndAlso IsNumeric(ArLinesSF) Then
                         cbox_NumLinesSF.Text = ArLinesSF
-                    Else
+                    ElseIf FormType = "AR" Then
                         cbox_NumLinesSF.SelectedIndex = -1
                     End If
                 ElseIf CType(sender, RadioButton).Name = "rbtn_NormalFin" Then
@@ -485,17 +485,17 @@ Partial Public Class frm_Worker
                     End If
                     If FormType = "AR" AndAlso ArLinesFin = "Normal" Then
                         rbtn_NormalFin.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_NormalFin.Checked = False
                     End If
                     If FormType = "AR" AndAlso ArLinesFin = "Double" Then
                         rbtn_DoubleFin.Checked = True
-                    Else
+                    ElseIf FormType = "AR" Then
                         rbtn_DoubleFin.Checked = False
                     End If
                     If FormType = "AR" AndAlso IsNumeric(ArLinesFin) Then
                         cbox_NumLinesFin.Text = ArLinesFin
-                    Else
+                    ElseIf FormType = "AR" Then
                         cbox_NumLinesFin.SelectedIndex = -1
                     End If
                 Else
