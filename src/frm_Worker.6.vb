@@ -194,7 +194,7 @@ Partial Public Class frm_Worker
                         If tbox_Team(SesNum, HeatNum, LineNum) IsNot Nothing Then
                             Line += Strings.Left(tbox_Team(SesNum, HeatNum, LineNum).Text & "                              ", 29) + " "
                         Else
-                            Line += "                              " + " "
+                            Line += Strings.Left("                              ", 29) + " "
                         End If
                     Next SesNum
                     OutFile.WriteLine(Line)
