@@ -112,18 +112,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesSes = "Normal" Then
                     rbtn_NormalSes.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalSes.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesSes = "Double" Then
                     rbtn_DoubleSes.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleSes.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesSes) Then
                     cbox_NumLinesSes.Text = Comp.ArLinesSes
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesSes.SelectedIndex = -1
                 End If
 
@@ -147,18 +147,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesSF = "Normal" Then
                     rbtn_NormalSF.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalSF.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesSF = "Double" Then
                     rbtn_DoubleSF.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleSF.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesSF) Then
                     cbox_NumLinesSF.Text = Comp.ArLinesSF
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesSF.SelectedIndex = -1
                 End If
 
@@ -182,18 +182,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesFin = "Normal" Then
                     rbtn_NormalFin.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalFin.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesFin = "Double" Then
                     rbtn_DoubleFin.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleFin.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesFin) Then
                     cbox_NumLinesFin.Text = Comp.ArLinesFin
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesFin.SelectedIndex = -1
                 End If
 
@@ -319,18 +319,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesSes = "Normal" Then
                     rbtn_NormalSes.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalSes.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesSes = "Double" Then
                     rbtn_DoubleSes.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleSes.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesSes) Then
                     cbox_NumLinesSes.Text = Comp.ArLinesSes
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesSes.SelectedIndex = -1
                 End If
 
@@ -408,7 +408,6 @@ Partial Public Class frm_Worker
                 If tpAutoTest Then MsgBox("ERROR in cbox_NumLines_SelectedIndexChanged")
             End If
 
-            cbox_NumLinesSes.SelectedIndex = -1
             DisableReset = False
         Else
             MsgBox("Internal Error! Invalid UserResponce in <" & StepDescription & ">" & vbCrLf & vbCrLf & "UserResponce = " & CStr(UserResponce))
