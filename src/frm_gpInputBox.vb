@@ -162,6 +162,7 @@ Public Class frm_gpInputBox
         ' box.
         e.Graphics.FillEllipse(Brushes.Blue, 0, 0, pboxIconSize - 2, pboxIconSize - 2)
         e.Graphics.DrawString("?", par_font, Brushes.White, 9, 4)
+        par_font.Dispose()
 
     End Sub
 
