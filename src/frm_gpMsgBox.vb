@@ -290,11 +290,13 @@ Public Class frm_gpMsgBox
                 ' clipped.
                 e.Graphics.FillEllipse(Brushes.Blue, 0, 0, pboxIconSize - 2, pboxIconSize - 2)
                 e.Graphics.DrawString("i", iconFont, Brushes.White, 19, 4)
+                iconFont.Dispose()
 
             Case gpMsgBoxIcon.Question
                 Dim iconFont As Font = New Font("Arial", 60, FontStyle.Bold, GraphicsUnit.Pixel)
                 e.Graphics.FillEllipse(Brushes.Blue, 0, 0, pboxIconSize - 2, pboxIconSize - 2)
                 e.Graphics.DrawString("?", iconFont, Brushes.White, 9, 4)
+                iconFont.Dispose()
 
             Case gpMsgBoxIcon.Warning
                 Dim iconFont As Font = New Font("Arial", 60, FontStyle.Bold, GraphicsUnit.Pixel)
@@ -308,16 +310,19 @@ Public Class frm_gpMsgBox
                 e.Graphics.FillPolygon(Brushes.Orange, curvePoints)
 
                 e.Graphics.DrawString("!", iconFont, Brushes.Black, 19, 11)
+                iconFont.Dispose()
 
             Case gpMsgBoxIcon.Error
                 Dim iconFont As Font = New Font("Arial", 60, FontStyle.Bold, GraphicsUnit.Pixel)
                 e.Graphics.FillEllipse(Brushes.Red, 0, 0, pboxIconSize - 2, pboxIconSize - 2)
                 e.Graphics.DrawString("X", iconFont, Brushes.White, 9, 4)
+                iconFont.Dispose()
 
             Case gpMsgBoxIcon.Stop
                 Dim iconFont As Font = New Font("Arial", 60, FontStyle.Bold, GraphicsUnit.Pixel)
                 e.Graphics.FillEllipse(Brushes.Red, 0, 0, pboxIconSize - 2, pboxIconSize - 2)
                 e.Graphics.DrawString("X", iconFont, Brushes.White, 9, 4)
+                iconFont.Dispose()
 
             Case Else
                 ' Any other icon type draws nothing, leaving the box in the form's back colour.
