@@ -2081,6 +2081,7 @@ AA:
                 Next
                 ReDim Preserve tmpChars(tmpMax - 1)
                 tmpMax = tmpMax - 1
+                tmpCharOld -= 1
             End If
         Loop
 
