@@ -225,6 +225,30 @@ Public Class CompetitionTests
     End Sub
 
     <Fact>
+    Public Sub TieBreakCheckOfTheFinalsComesBackWhenTheCompetitionIsOpenedAgain()
+        Dim id = CreateCompetition("Tie Cup", "Voss")
+        Try
+            ' The Finals screen belongs to another job: the flags it leaves are set here directly.
+            Program.Run(Sub()
+                            Comp.FormIsSaved(5) = True
+                            Comp.SfAndOrFinalConfigHaveBeenUpdated = False
+                            Comp.FinalCheckForTieBreaks = True
+                            M3.WriteCompFile(M12.sp_CompFileName)
+                        End Sub)
+            CloseCompetition()
+            Program.Run(Sub()
+                            OpenFileMenu()
+                            Program.MainForm.M0.DropDownItems("1").PerformClick()
+                            Assert.Equal(id, M12.sp_CompID)
+                            Assert.True(Comp.FinalCheckForTieBreaks)
+                            Assert.False(Comp.SfAndOrFinalConfigHaveBeenUpdated)
+                        End Sub)
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub LanguageFileChangedInOneLineIsReadBackIntoCurrentLanguage()
         Dim fields = GetType(Language).GetFields()
         Dim before = fields.Select(Function(f) CStr(f.GetValue(CurrentLanguage))).ToList()
