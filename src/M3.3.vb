@@ -186,12 +186,13 @@ Partial Public Module M3
             With CC
                 ' This is sized to LastFinal, but only session days are filled here.
                 ReDim .NumHeats(.LastFinal)
+                Dim MaxHeats As Integer = 0
                 For day = spFirstSession To .LastSession
                     .NumHeats(day) = CInt(FileStream.ReadLine)
+                    If MaxHeats < .NumHeats(day) Then MaxHeats = .NumHeats(day)
                 Next
-                ' The heat bound is taken from NumHeats(1), so no session may have more heats than
-                ' that entry.
-                ReDim .NumLines(.LastFinal, .NumHeats(1))
+                ' The heat bound is the largest heat count over the sessions.
+                ReDim .NumLines(.LastFinal, MaxHeats)
                 For day = spFirstSession To .LastSession
                     For he = 1 To .NumHeats(day)
                         .NumLines(day, he) = CInt(FileStream.ReadLine)
@@ -199,8 +200,8 @@ Partial Public Module M3
                 Next
                 ' The line bound is GlobVar.MaxNumLines, not the CC.MaxNumLines read above, so no
                 ' heat's line count may go past the global value.
-                ReDim .DrawNumber(.LastFinal, .NumHeats(1), GlobVar.MaxNumLines)
-                ReDim .DrawName(.LastFinal, .NumHeats(1), GlobVar.MaxNumLines)
+                ReDim .DrawNumber(.LastFinal, MaxHeats, GlobVar.MaxNumLines)
+                ReDim .DrawName(.LastFinal, MaxHeats, GlobVar.MaxNumLines)
                 For day = spFirstSession To .LastSession
                     For he = 1 To .NumHeats(day)
                         For l = 1 To .NumLines(day, he)
