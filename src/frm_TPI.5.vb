@@ -528,6 +528,7 @@ Partial Public Class frm_TPI
             Next
             Dim fAddData As New frm_TPIa(str1, str2)                           'call form 
             ResultFromSaveConfDialog = fAddData.ShowDialog                                  'read how users chooses to end form data input
+            fAddData.Dispose()
             If ResultFromSaveConfDialog = DialogResult.OK Then                              'IF statement to determine how to end form data input 
                 UnitName = str1(2)                                                  'hold the new unit name 
             ElseIf ResultFromSaveConfDialog = DialogResult.Cancel Then
