@@ -183,6 +183,17 @@ Public Class ParticipantTests
     End Sub
 
     <Fact>
+    Public Sub ANameTypedWithSpacesAroundItIsStoredWithoutThem()
+        NewCompetition("Team")
+        Try
+            AddUnit(" Cedar ")
+            Assert.Equal({"Cedar"}, Names())
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub SortOrdersByNameAndDeleteRemovesTheDisplayedParticipant()
         NewCompetition("Team")
         Try
@@ -310,6 +321,24 @@ Public Class ParticipantTests
             Program.Run(Sub() Tpi().chbox_UseNationality.Checked = True)
             Assert.Single(Program.Messages, Function(m) m.Contains("This Form is Closed"))
             Program.Run(Sub() Assert.False(Tpi().chbox_UseNationality.Checked))
+        Finally
+            CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UseStartNumbersIsRefusedOnceWhenTheScoreSheetsHaveStarted()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            ScoreSheetTests.EnterRace(oss, 1)
+            Program.Run(Sub() Program.MainForm.tsmi3.PerformClick())
+            Program.Messages.Clear()
+            Program.Run(Sub() Tpi().chbox_UseStartNumbers.Checked = True)
+            Assert.Single(Program.Messages, Function(m) m.Contains("This Form is Closed"))
+            Program.Run(Sub()
+                            Assert.False(Tpi().chbox_UseStartNumbers.Checked)
+                            Assert.False(Comp.UseRiderStartNumbers)
+                        End Sub)
         Finally
             CloseCompetition()
         End Try
