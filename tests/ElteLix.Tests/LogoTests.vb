@@ -160,6 +160,38 @@ Public Class LogoTests
     End Sub
 
     <Fact>
+    Public Sub AFileThatIsNoPictureIsNotImportedAsALogo()
+        Dim fake = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N") & ".png")
+        File.WriteAllText(fake, "not a picture")
+        Try
+            Program.Answer(Sub(f As Form) f.BeginInvoke(Sub()
+                                                            CType(f, frm_LogoAdmin1).btn_ImportNewLogo.PerformClick()
+                                                            CType(f, frm_LogoAdmin1).btn_CancelClose.PerformClick()
+                                                        End Sub))
+            Program.Answer(Sub(f As Form) f.BeginInvoke(Sub()
+                                                            CType(f, frm_LogoAdmin3).btn_OpenFileDialog.PerformClick()
+                                                            CType(f, frm_LogoAdmin3).btn_SaveClose.PerformClick()
+                                                            CType(f, frm_LogoAdmin3).btn_CancelClose.PerformClick()
+                                                        End Sub))
+            Program.Answer(Sub(f As Form)
+                               f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.Text = "").Text = fake
+                               f.AcceptButton.PerformClick()
+                           End Sub)
+            Program.Messages.Clear()
+            FileMenu(Program.MainForm.DefaultLogosToolStripMenuItem)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Invalid Picture File"))
+            Assert.Contains(Program.Messages, Function(m) m.Contains("No Logo Selected"))
+            Program.Run(Sub() Assert.DoesNotContain(fake, Enumerable.Range(0, ImportedLogos.NumImportedLogos).Select(Function(i) ImportedLogos.Logo(i))))
+        Finally
+            Program.Run(Sub()
+                            ImportedLogos.DeleteLogo(fake)
+                            ImportedLogos.SaveToFile()
+                        End Sub)
+            File.Delete(fake)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AnImportedLogoWhoseFileIsGoneIsReportedAndCanBeDeletedFromTheList()
         Dim gone = Path.Combine(Path.GetTempPath(), "rlogo-gone", "Old-Crest.png")
         Dim installed = UseShippedLogos()
