@@ -354,18 +354,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesSF = "Normal" Then
                     rbtn_NormalSF.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalSF.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesSF = "Double" Then
                     rbtn_DoubleSF.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleSF.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesSF) Then
                     cbox_NumLinesSF.Text = Comp.ArLinesSF
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesSF.SelectedIndex = -1
                 End If
 
@@ -389,18 +389,18 @@ Partial Public Class frm_Worker
 
                 If FormType = "AR" AndAlso Comp.ArLinesFin = "Normal" Then
                     rbtn_NormalFin.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_NormalFin.Checked = False
                 End If
                 If FormType = "AR" AndAlso Comp.ArLinesFin = "Double" Then
                     rbtn_DoubleFin.Checked = True
-                Else
+                ElseIf FormType = "AR" Then
                     rbtn_DoubleFin.Checked = False
                 End If
 
                 If FormType = "AR" AndAlso IsNumeric(Comp.ArLinesFin) Then
                     cbox_NumLinesFin.Text = Comp.ArLinesFin
-                Else
+                ElseIf FormType = "AR" Then
                     cbox_NumLinesFin.SelectedIndex = -1
                 End If
 
