@@ -1350,6 +1350,7 @@ Public Class frm_TimeArena
                         If Not Comp.StartTimeManuallyUpdated(s, h) Then
                             Comp.HeatStartTime(s, h) = Comp.DefaultStartTime
                             Form14.dtp2_StartDateTime(s, h).Value = Comp.DefaultStartTime
+                            mPrevDate2(s, h) = Comp.DefaultStartTime
                         End If
                     Next
                 Next
@@ -1999,6 +2000,7 @@ Public Class frm_TimeArena
                     Form14.dtp2_StartDateTime(s, h).Value = dtp_DefaultStartTime.Value
 
                     Comp.HeatStartTime(s, h) = dtp_DefaultStartTime.Value
+                    mPrevDate2(s, h) = dtp_DefaultStartTime.Value
 
                 Next
             Next
