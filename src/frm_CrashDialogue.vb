@@ -247,9 +247,9 @@ Public Class frm_CrashDialogue
             ' uploaded file is never empty.
             If String.IsNullOrEmpty(filecontent) = True Then filecontent = "No User Activity logged so far......"
             Dim bytesToSend() As Byte = System.Text.Encoding.ASCII.GetBytes(filecontent)
-            Dim FileUpStream As IO.Stream = request3.GetRequestStream
-            FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
-            FileUpStream.Close()
+            Using FileUpStream As IO.Stream = request3.GetRequestStream
+                FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
+            End Using
         Catch ex As Exception
             If tpAutoTest = True Then
                 MsgBox("Could not upload User Activity", MsgBoxStyle.OkOnly, Nothing)
@@ -281,9 +281,9 @@ Public Class frm_CrashDialogue
                 request3.Credentials = New Net.NetworkCredential(GlobVar.FtpSite, spFtpPwdEncrypted)
                 request3.Method = WebRequestMethods.Ftp.UploadFile
                 Dim bytesToSend() As Byte = MakeCompAnonymous(spCompFolder + File2Upload)
-                Dim FileUpStream As IO.Stream = request3.GetRequestStream
-                FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
-                FileUpStream.Close()
+                Using FileUpStream As IO.Stream = request3.GetRequestStream
+                    FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
+                End Using
             Catch ex As Exception
                 If tpAutoTest = True Then
                     MsgBox("Could not upload Competition File", MsgBoxStyle.OkOnly, Nothing)
