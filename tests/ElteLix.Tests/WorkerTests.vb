@@ -259,6 +259,24 @@ Public Class WorkerTests
     End Sub
 
     <Fact>
+    Public Sub HeatStartTimeStepsFromItsStoredAndPushedTimes()
+        CreateDrawnTeamComp(8)
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi_M14.PerformClick())
+            ' A step up from the stored midnight is rounded up to the next five minutes.
+            Program.Run(Sub() frm_TimeArena.Form14.dtp2_StartDateTime(1, 1).Value = Date.Today.AddMinutes(1))
+            Program.Run(Sub() Assert.Equal(New TimeSpan(0, 5, 0), Comp.HeatStartTime(1, 1).TimeOfDay))
+            ' A step down from a pushed default is rounded down.
+            Program.Answer(Sub(f As Form) CType(f, frm_gpMsgBox).btn_No.PerformClick())
+            Program.Run(Sub() Field(Of DateTimePicker)(M11.Frm(1, 14), "dtp_DefaultStartTime").Value = Date.Today.AddHours(9.5))
+            Program.Run(Sub() frm_TimeArena.Form14.dtp2_StartDateTime(1, 2).Value = Date.Today.AddHours(9.5).AddMinutes(-1))
+            Program.Run(Sub() Assert.Equal(New TimeSpan(9, 25, 0), Comp.HeatStartTime(1, 2).TimeOfDay))
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub StartTimesWeekdayTimeAndArenaPrintedAndWeekdaysReset()
         CreateDrawnTeamComp(8)
         Try
