@@ -2827,8 +2827,9 @@ Public Class frm_TimeArena
                 myPointArray(3) = New Point(PX(4), PY(4))
                 myPointArray(4) = New Point(PX(1), PY(1))
 
-                Dim eggs As New Pen(Color.Black, CSng(2))
-                e.Graphics.DrawLines(eggs, myPointArray)
+                Using eggs As New Pen(Color.Black, CSng(2))
+                    e.Graphics.DrawLines(eggs, myPointArray)
+                End Using
 
             Catch ex As Exception
 
