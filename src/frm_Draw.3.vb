@@ -472,7 +472,7 @@ Partial Public Class frm_Draw
         ' Heat move arrows appear only when session 1 has more than one heat, and then only for
         ' heats with at least one filled line.
         If Comp.NumHeats(1) > 1 Then
-            For Session = 1 To Comp.NumSessions
+            For Session = 1 To EndSession
                 For Heat = 1 To Comp.NumHeats(Session)
 
                     If NumHeats(Session, Heat) = True Then
