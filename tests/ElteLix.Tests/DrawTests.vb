@@ -258,6 +258,35 @@ Public Class DrawTests
     End Sub
 
     <Fact>
+    Public Sub EmptiedDrawNumberIsRefusedAndPutBack()
+        OpenDrawOfEightTeams()
+        Try
+            Program.Run(Sub()
+                            Dim r = DrawForm().rbtn_DrawModeIMGADraw
+                            r.PerformClick()
+                            GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(r, {New MouseEventArgs(MouseButtons.Left, 1, 1, 1, 0)})
+                        End Sub)
+            DrawAllSessions()
+            Dim n = 0
+            ' The user empties the number box of session 1, heat 1, line 1 with Backspace and leaves it.
+            Program.Answer(Sub(f As Form) f.Close())
+            Program.Run(Sub()
+                            n = Comp.DrawNumber(1, 1, 1)
+                            Dim box = Ctl(Of Dictionary(Of String, TextBox))(DrawForm(), "tbox2_DrawNumber")("1.1.1")
+                            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ChrW(8))})
+                            box.Text = ""
+                            GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+                        End Sub)
+            Program.Run(Sub()
+                            Assert.Equal(n, Comp.DrawNumber(1, 1, 1))
+                            Assert.Equal(CStr(n), Ctl(Of Dictionary(Of String, TextBox))(DrawForm(), "tbox2_DrawNumber")("1.1.1").Text)
+                        End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub MovingALineOrAHeatRearrangesOnlyThatSession()
         OpenDrawOfEightTeams()
         Try
