@@ -72,6 +72,36 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
+    ' Score Sheet Corrections -> Participants: the last line of a heat, moved to another heat,
+    ' leaves no copy behind, so a line added afterwards to the first heat is empty.
+    <Fact>
+    Public Sub LastLineMovedToAnotherHeatLeavesNoCopy()
+        Dim oss = ScoreSheetTests.OpenScoreSheets()
+        Try
+            Dim moved = "", newLine = "x", movedTo = ""
+            Expect(Of frm_ChOss0)(Sub(f) f.BeginInvoke(Sub() f.btn_ChangeTPI.PerformClick()))
+            Expect(Of frm_ChOss1)(Sub(f) f.BeginInvoke(Sub()
+                                                          Ctl(Of Button())(f, "btn_Session")(2).PerformClick()
+                                                          moved = ChOss.Draw(2, 1, 4)
+                                                          Ctl(Of Button())(f, "btn_MoveTPItoHeat")(4).PerformClick()
+                                                          Ctl(Of ComboBox())(f, "cbox_NewHeatNum")(4).SelectedItem = 2
+                                                          f.btn_AddLine.PerformClick()
+                                                          movedTo = ChOss.Draw(2, 2, 5)
+                                                          newLine = ChOss.Draw(2, 1, 4)
+                                                          f.btn_Close.PerformClick()
+                                                      End Sub))
+            Press("Yes - OK")   ' the confirmation of the move
+            Press("Yes - OK")   ' the confirmation of the new line
+            Press("No")         ' session 2 now has more lines than session 1: close without saving
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
+            Assert.NotEqual("", moved)
+            Assert.Equal(moved, movedTo)
+            Assert.Equal("", newLine)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
     ' Job 37 rule: a race that is still open cannot be corrected: the box tells why, and closing
     ' the corrections without changes leaves the score sheets as they were.
     <Fact>
