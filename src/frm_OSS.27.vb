@@ -550,6 +550,9 @@ Partial Public Class frm_OSS
             HasPendingUpload = False
             AutoUploadCurrentHeat(PendingUploadS, PendingUploadH)
         End If
+        If e.Error Is Nothing AndAlso Not e.Cancelled AndAlso e.Result IsNot Nothing Then
+            MsgBox(e.Result, MsgBoxStyle.Information, "Last race upload status...")
+        End If
     End Sub
 
     '*****************************************************************************************************
