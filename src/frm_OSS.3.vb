@@ -449,7 +449,7 @@ Partial Public Class frm_OSS
         If Comp.NumSemiFinals = 1 Then
             NH = Comp.NumHeats(Comp.FirstSemiFinal)
             For H = 1 To NH
-                If Comp.OsxNumRaces(Comp.FirstSemiFinal, H) = 0 Then
+                If Comp.OsxNumRaces(Comp.FirstSemiFinal, H) = 0 AndAlso Comp.OsxNumRaces(Comp.FirstSemiFinal, 1) > 0 Then
                     AddedNew = True
                     Comp.OsxNumRaces(Comp.FirstSemiFinal, H) = Comp.OsxNumRaces(Comp.FirstSemiFinal, 1)
                     NR = Comp.OsxNumRaces(Comp.FirstSemiFinal, H)
