@@ -430,7 +430,7 @@ Partial Public Class frm_OSS
 
     ''' <summary>
     ''' Writes participant names in column 2, one per row from X to X + L - 1. Borders, column width
-    ''' and row heights are applied only for two or more participants. With L of zero nothing is
+    ''' and row heights are applied for one or more participants. With L of zero nothing is
     ''' written.
     ''' </summary>
     Private Sub Print_All_Partisipants(xlWS As ExcelWorksheet, S As Integer, H As Integer, X As Integer, L As Integer)
@@ -442,7 +442,7 @@ Partial Public Class frm_OSS
 
         Xf = X + L - 1
         xlR = xlWS.Cells(X, 2, Xf, 2)
-        If L > 1 Then
+        If L >= 1 Then
             'We will set the line COLORS LINES and Text
             xlR.Style.Border.Left.Style = ExcelBorderStyle.Thin
             xlR.Style.Border.Right.Style = ExcelBorderStyle.Thin
@@ -525,7 +525,7 @@ Partial Public Class frm_OSS
         'If we enter data in one of them we have to use the FIRST of them
         'For the range of merged cells we will change the background to make the color beautiful yellowww
 
-        If L > 1 Then
+        If L >= 1 Then
             xlR = xlWS.Cells(X + 1, cR + 1, X + L + 0, cR + 2)
             'We will set the Border beautiful
             xlR.Style.Border.Left.Style = ExcelBorderStyle.Thin
