@@ -32,7 +32,7 @@ Public Class ScoreSheetTests
     End Function
 
     ''' <summary>Creates the competition, its races, teams, draw and (with final) its A and B finals, and opens the score sheets.</summary>
-    Friend Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing, Optional final As Boolean = False, Optional semi As Boolean = False) As frm_OSS
+    Friend Shared Function OpenScoreSheets(Optional switches As Action(Of Form) = Nothing, Optional final As Boolean = False, Optional semi As Boolean = False, Optional heats2 As Integer = 2) As frm_OSS
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
@@ -65,11 +65,12 @@ Public Class ScoreSheetTests
         Program.Run(Sub()
                         Dim ids = Comp.AllUnitIDs.ToList()
                         For s = 1 To 2
-                            Comp.NumHeats(s) = 2
-                            For h = 1 To 2
-                                Comp.NumLines(s, h) = 4
-                                For l = 1 To 4
-                                    Comp.Draw(s, h, l) = ids(((h - 1) * 4 + l - 1 + (s - 1) * 4) Mod 8)
+                            Dim nh = If(s = 2, heats2, 2), nl = 8 \ nh
+                            Comp.NumHeats(s) = nh
+                            For h = 1 To nh
+                                Comp.NumLines(s, h) = nl
+                                For l = 1 To nl
+                                    Comp.Draw(s, h, l) = ids(((h - 1) * nl + l - 1 + (s - 1) * 4) Mod 8)
                                 Next
                             Next
                         Next
@@ -285,6 +286,24 @@ Public Class ScoreSheetTests
                             Assert.Equal({"u1", "u5", "u6", "u7"}, Units(f, 1))
                             Assert.Equal({"u2", "u3", "u4", "u8"}, Units(f, 2))
                         End Sub)
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    ' A heat of session 2 stays closed while a heat of session 1 is still open, also when session 2
+    ' has fewer heats (one heat of eight lines) than session 1.
+    <Fact>
+    Public Sub SessionTwoHeatWaitsForEveryHeatOfSessionOne()
+        Dim oss = OpenScoreSheets(heats2:=1)
+        Try
+            RunHeat(oss, 1, 1)
+            Program.Run(Sub()
+                            Ctl(Of Button(,))(oss, "btn_Heat")(2, 1).PerformClick()
+                            Ctl(Of Button)(oss, "btn_OpenHeat").PerformClick()
+                        End Sub)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Opening of a Heat Failed (2,1)"))
+            Program.Run(Sub() Assert.Equal(M14.HeatStatus.NotOpenedYet, Comp.OssHS(2, 1)))
         Finally
             CloseComp()
         End Try
