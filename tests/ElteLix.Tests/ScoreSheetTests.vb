@@ -156,7 +156,7 @@ Public Class ScoreSheetTests
             Dim pdf = PrintFolder() & "Results Session 1.pdf"
             Assert.True(File.Exists(pdf), pdf)
             Dim text = Program.PdfText(pdf)
-            Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
+            Dim at = Function(s As String) text.IndexOf(s, text.IndexOf("Total", StringComparison.Ordinal), StringComparison.Ordinal)
             Assert.True(at("29") > 0 AndAlso at("29") < at("23") AndAlso at("23") < at("17") AndAlso at("17") < at("11"), text)
             Assert.Contains("Team 1", text)
         Finally
