@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 
 ''' <summary>The competition file: what SaveComp460x writes, ReadComp460x reads back.</summary>
 Public Class CompFileTests
-    ' Issue 6: teams, draw and score-sheet points saved by SaveComp460x read back by ReadComp460x.
+    ' Teams, draw and score-sheet points saved by SaveComp460x read back by ReadComp460x.
     <Fact>
     Public Sub TeamsDrawAndScoresSurviveSaveAndRead()
         Dim oss = ScoreSheetTests.OpenScoreSheets()

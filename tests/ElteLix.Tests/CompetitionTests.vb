@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Jobs 1-3: create a competition on frm_Comp, close it, open it again through File → Open
+''' Creates a competition on frm_Comp, close it, open it again through File → Open
 ''' Competition and through its recent-competition item; old-format files; the language file.
 ''' </summary>
 Public Class CompetitionTests

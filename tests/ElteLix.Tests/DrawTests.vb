@@ -1,6 +1,6 @@
 Imports System.Windows.Forms
 
-''' <summary>The Draw screen (jobs 31-33) and the (semi-)finals configuration (job 35), driven through the real forms.</summary>
+''' <summary>The Draw screen and the (semi-)finals configuration, driven through the real forms.</summary>
 Public Class DrawTests
     Private Shared Function Ctl(Of T)(owner As Object, name As String) As T
         Const flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance

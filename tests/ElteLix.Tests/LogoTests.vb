@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Job 12: File → Configure Logos → Default Logos | This Competition Only, through frm_LogoAdmin1,
+''' File → Configure Logos → Default Logos | This Competition Only, through frm_LogoAdmin1,
 ''' the logo picker frm_LogoAdmin2 and the import window frm_LogoAdmin3.
 ''' </summary>
 Public Class LogoTests

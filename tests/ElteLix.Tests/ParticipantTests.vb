@@ -157,7 +157,7 @@ Public Class ParticipantTests
         Return Program.PdfText(PdfFile(title))
     End Function
 
-    ' ---- Job 27: manage participants ----
+    ' ---- Managing participants ----
 
     <Fact>
     Public Sub AddedParticipantIsSavedAndADuplicateNameIsRefused()
@@ -367,7 +367,7 @@ Public Class ParticipantTests
         End Try
     End Sub
 
-    ' ---- Job 28: registration forms from a folder ----
+    ' ---- Registration forms from a folder ----
 
     <Fact>
     Public Sub IndividualFormsInXlsxAndXlsAreReadFromAFolder()
@@ -447,7 +447,7 @@ Public Class ParticipantTests
         End Try
     End Sub
 
-    ' ---- Job 29: bulk read of one sheet ----
+    ' ---- Bulk read of one sheet ----
 
     <Fact>
     Public Sub BulkReadTakesTheMappedColumnsAndKeepsTheMapping()
@@ -503,7 +503,7 @@ Public Class ParticipantTests
         End Try
     End Sub
 
-    ' ---- Job 30: participant lists to PDF ----
+    ' ---- Participant lists to PDF ----
 
     <Fact>
     Public Sub ParticipantListsArePrintedWithTheNames()

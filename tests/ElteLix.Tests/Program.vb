@@ -49,12 +49,12 @@ Public NotInheritable Class Program
         _thread.IsBackground = True
         _thread.Start()
         ready.WaitOne()
-        ' The test host's folder holds no SyveVel.ini, so start-up has just said so; that box is not a job's.
+        ' The test host's folder holds no SyveVel.ini, so start-up has just said so; that box is not a test's.
         Messages.Clear()
     End Sub
 
     ''' <summary>
-    ''' Runs a step of a job on the UI thread and waits for it. Finalizers run first, while the UI thread
+    ''' Runs a step of a test on the UI thread and waits for it. Finalizers run first, while the UI thread
     ''' waits, as libgdiplus frees fonts unsafely when they run beside its work. A step that fails or
     ''' hangs drops the answers still queued and has its dialogs closed, so the next test starts clean.
     ''' </summary>
@@ -131,7 +131,7 @@ Public NotInheritable Class Program
             Dim boxText = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
             Messages.Add(f.Text & ": " & If(boxText IsNot Nothing, CStr(boxText.GetValue(f)) & " ", "") & String.Join(" ", f.Controls.Cast(Of Control).Select(Function(c) c.Text)))
             Dim action As Action(Of Form) = Nothing
-            ' Start-up's own boxes don't take the answers queued for a job.
+            ' Start-up's own boxes don't take the answers queued for a test.
             SyncLock _answers
                 If _loaded AndAlso _answers.Count > 0 Then action = _answers.Dequeue()
             End SyncLock

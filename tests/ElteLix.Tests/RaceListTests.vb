@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports System.Reflection
 
 ''' <summary>
-''' Jobs 20-24: the Races screen (frm_Race) builds the race list, generates a random one, stores
+''' The Races screen (frm_Race) builds the race list, generates a random one, stores
 ''' and reloads named lists, and prints the race list and the equipment layout to PDF.
 ''' </summary>
 Public Class RaceListTests

@@ -53,7 +53,7 @@ Public Class ScoreSheetCorrectionTests
         Program.Run(Sub() Ctl(Of Button)(oss, "btn_ScoreSheetCorrections").PerformClick())
     End Sub
 
-    ' Job 37: after the heat is closed, a race point is changed through Score Sheet Corrections ->
+    ' After the heat is closed, a race point is changed through Score Sheet Corrections ->
     ' Points; once saved, the score sheets hold the new point and the heat's totals and positions
     ' are worked out again.
     <Fact>
@@ -102,7 +102,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Job 37 rule: a race that is still open cannot be corrected: the box tells why, and closing
+    ' A race that is still open cannot be corrected: the box tells why, and closing
     ' the corrections without changes leaves the score sheets as they were.
     <Fact>
     Public Sub OpenRaceCannotBeCorrected()
@@ -128,7 +128,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 12 / job 36: the switches offered on first opening are changed in frm_OSSswitches, take
+    ' The switches offered on first opening are changed in frm_OSSswitches, take
     ' effect on the score sheets and are kept in the competition file.
     <Fact>
     Public Sub SwitchesAreChangedAndKeptInTheCompetitionFile()
@@ -160,7 +160,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 17 item 3: in Totals Only mode a heat whose totals are entered and closed with Close All
+    ' In Totals Only mode a heat whose totals are entered and closed with Close All
     ' Races closes with its totals and positions, and Totals Only can then no longer be switched off.
     <Fact>
     Public Sub TotalsOnlyHeatClosesWithItsTotals()
@@ -200,7 +200,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 18 item 8: hat colours saved in frm_ConfHatCols are in the competition file at once.
+    ' Hat colours saved in frm_ConfHatCols are in the competition file at once.
     <Fact>
     Public Sub HatColoursAreWrittenToTheCompetitionFileWhenSaved()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
@@ -221,7 +221,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 12 / job 36: after race 1 is closed, the announcer view (frm_Pres) shows that race's
+    ' After race 1 is closed, the announcer view (frm_Pres) shows that race's
     ' scores and the totals of every line.
     <Fact>
     Public Sub AnnouncerViewShowsTheClosedRace()
@@ -248,7 +248,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Job 39: after the last session, the paper score sheets of all sessions are still empty forms,
+    ' After the last session, the paper score sheets of all sessions are still empty forms,
     ' while "All results to PDF" fills the same sheets with the entered points.
     <Fact>
     Public Sub PaperScoreSheetsAreEmptyAndRaceResultsHoldThePoints()
@@ -279,7 +279,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Job 40: the additional heat info lists every heat of the sessions with its teams.
+    ' The additional heat info lists every heat of the sessions with its teams.
     <Fact>
     Public Sub HeatInfoListsEveryHeatWithItsTeams()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
@@ -294,7 +294,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Job 42: after the last session, the individual end results rank the teams by their points.
+    ' After the last session, the individual end results rank the teams by their points.
     <Fact>
     Public Sub IndividualEndResultsRankByPoints()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
@@ -313,7 +313,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Job 37 (races): a race is deleted from session 2, which has no points yet, through Score Sheet
+    ' A race is deleted from session 2, which has no points yet, through Score Sheet
     ' Corrections -> Races; session 1, which has points, keeps its races.
     <Fact>
     Public Sub RaceIsDeletedFromASessionWithoutPoints()
@@ -340,7 +340,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 17 item 4 (races): a race of a session with points is moved through Score Sheet
+    ' A race of a session with points is moved through Score Sheet
     ' Corrections -> Races and, answering Yes to "Also move Points", takes its points to the new
     ' position in every heat of the session.
     <Fact>
@@ -370,7 +370,7 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' Issue 22 item 3: in a run in which the Races screen was not opened (its race list is empty as
+    ' In a run in which the Races screen was not opened (its race list is empty as
     ' at start-up), Score Sheet Corrections -> Races -> Add Race offers the competition's catalogue.
     <Fact>
     Public Sub AddRaceOffersTheCatalogueWithoutTheRacesScreen()

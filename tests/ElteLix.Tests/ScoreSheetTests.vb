@@ -137,7 +137,7 @@ Public Class ScoreSheetTests
         Program.CloseCompetition()
     End Sub
 
-    ' Job 36 and 38: a whole session entered on the score sheets, its heats closed, and its summary
+    ' A whole session entered on the score sheets, its heats closed, and its summary
     ' PDF holding the entered points in ranking order.
     <Fact>
     Public Sub WholeSessionIsEnteredClosedAndPrintedToItsSummaryPdf()
@@ -169,7 +169,7 @@ Public Class ScoreSheetTests
         Return Enumerable.Range(1, 4).Select(Function(l) Comp.Draw(s, h, l)).OrderBy(Function(u) u).ToArray()
     End Function
 
-    ' Issue 17, items 1 and 2: a heat closed empty opens again; closing the last session heat ranks
+    ' A heat closed empty opens again; closing the last session heat ranks
     ' the teams into the A and B finals, which are opened from the screen, scored, closed and printed.
     <Fact>
     Public Sub SessionsRankTheTeamsIntoFinalsThatAreOpenedScoredAndPrinted()
@@ -213,7 +213,7 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
-    ' Issue 17, item 1 with one semi-final (the competition file's NumSemiFinals, which the
+    ' With one semi-final (the competition file's NumSemiFinals, which the
     ' competition screen does not offer): the sessions fill the semi-final, and its results the final.
     <Fact>
     Public Sub SemiFinalRanksTheTeamsIntoTheFinal()
@@ -242,8 +242,8 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
-    ' Issue 17, item 1: a tie across the A and B finals leaves its places open on the tie-break
-    ' panel, and the places set there fill the finals. Issue 22, item 2: the group closed empty is
+    ' A tie across the A and B finals leaves its places open on the tie-break
+    ' panel, and the places set there fill the finals. The group closed empty is
     ' refused, and the places picked after the refusal close it.
     <Fact>
     Public Sub TieAcrossTheFinalsIsSettledOnTheTieBreakPanel()
@@ -309,7 +309,7 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
-    ' Job 36 rules: a race cannot close with a point missing, and a heat cannot close while a race
+    ' A race cannot close with a point missing, and a heat cannot close while a race
     ' is still open; the data stays as it was.
     <Fact>
     Public Sub RaceWithMissingPointsAndHeatWithOpenRacesStayOpen()
@@ -328,7 +328,7 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
-    ' Issue 22, item 1: reopened, the score sheets show the switches the competition file holds,
+    ' Reopened, the score sheets show the switches the competition file holds,
     ' and Count Back can then be turned off in the switches dialog.
     <Fact>
     Public Sub ReopenedScoreSheetsShowTheSavedSwitchesAndCountBackTurnsOff()
@@ -357,7 +357,7 @@ Public Class ScoreSheetTests
         End Try
     End Sub
 
-    ' Job 41: after the last session, all results go to Race Results.xlsx with the entered points.
+    ' After the last session, all results go to Race Results.xlsx with the entered points.
     <Fact>
     Public Sub AllResultsAreExportedToRaceResultsXlsx()
         Dim oss = OpenScoreSheets()

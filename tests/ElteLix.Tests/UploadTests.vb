@@ -2,8 +2,8 @@ Imports System.ComponentModel
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Info-Centre uploads of the draw (job 34), the summary results (job 43) and the live updates of
-''' the score sheets (job 44) against the FTP stand-in stubs/infocentre_ftp.py, reached through
+''' Info-Centre uploads of the draw, the summary results and the live updates of
+''' the score sheets against the FTP stand-in stubs/infocentre_ftp.py, reached through
 ''' GlobVar.FtpPublicPath on a free port.
 ''' </summary>
 Public Class UploadTests
@@ -59,7 +59,7 @@ Public Class UploadTests
         Return draw
     End Function
 
-    ' Job 34: the draw is printed and its PDF, the draw text and the competition info go to Country/CompID.
+    ' The draw is printed and its PDF, the draw text and the competition info go to Country/CompID.
     <Fact>
     Public Sub DrawUploadPutsCompInfoDrawTextAndPdfIntoTheCompetitionFolder()
         Dim server = InfoCentreTests.StartServer()
@@ -86,7 +86,7 @@ Public Class UploadTests
         End Try
     End Sub
 
-    ' Job 34 rule: a draw whose heats differ by more than one line is refused before anything is sent.
+    ' A draw whose heats differ by more than one line is refused before anything is sent.
     <Fact>
     Public Sub UnevenDrawIsNotUploaded()
         Dim server = InfoCentreTests.StartServer()
@@ -120,7 +120,7 @@ Public Class UploadTests
         Return oss
     End Function
 
-    ' Job 43: with session 1 closed, the summary results are printed and go to Country/CompID with
+    ' With session 1 closed, the summary results are printed and go to Country/CompID with
     ' the competition info; the live updates stay off while the auto-upload switch is off.
     <Fact>
     Public Sub SummaryResultsUploadPutsSumResTextAndPdfIntoTheCompetitionFolder()
@@ -152,7 +152,7 @@ Public Class UploadTests
         End Try
     End Sub
 
-    ' Issue 17 item 5: with live stream on, the wide screen hears that a heat is in progress when
+    ' With live stream on, the wide screen hears that a heat is in progress when
     ' its first race closes, and that none is when the heat closes.
     <Fact>
     Public Sub WideScreenStatusFollowsTheHeatWhenLiveStreamIsOn()
@@ -171,7 +171,7 @@ Public Class UploadTests
         End Try
     End Sub
 
-    ' Job 44: with auto upload and live stream switched on, opening the score sheets sends the
+    ' With auto upload and live stream switched on, opening the score sheets sends the
     ' layout, each closed race the last heat, closing the heat the detailed results, and
     ' btn_TestUpload the detailed results of the heat shown.
     <Fact>

@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 
 ''' <summary>
-''' Jobs 45-48: paddock/stable signs (frm_Label), the Equipment Arena Party and Assistant Referees
+''' Paddock/stable signs (frm_Label), the Equipment Arena Party and Assistant Referees
 ''' lists (frm_Worker) and the start times and arenas (frm_TimeArena), each on a Team competition
 ''' with one session, made and drawn through the program's own screens.
 ''' </summary>
@@ -233,7 +233,7 @@ Public Class WorkerTests
     Public Sub ArenaPartyDoubleLinesAndFinalsPrinted()
         CreateDrawnTeamComp(8, True)
         Try
-            ' The Finals screen belongs to another job: its saved heats are set here directly.
+            ' The Finals screen is tested elsewhere: its saved heats are set here directly.
             Program.Run(Sub()
                             Comp.NumHeats(2) = 2 : Comp.NumLines(2, 1) = 4 : Comp.NumLines(2, 2) = 4
                             Comp.FormIsSaved(5) = True
