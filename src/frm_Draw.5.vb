@@ -16,22 +16,22 @@ Partial Public Class frm_Draw
 
         Dim Reply As System.Windows.Forms.DialogResult = DialogResult.None
         Dim ChangesMade As Boolean = False
-        Dim ProcessForm1 As Boolean = False
-        Dim ProcessForm2 As Boolean = False
-        Dim ProcessForm3 As Boolean = False
-        Dim ProcessForm4 As Boolean = False
-        Dim ProcessForm5 As Boolean = False
-        Dim ProcessForm6 As Boolean = False
-        Dim ProcessForm7 As Boolean = False
-        Dim ProcessForm8 As Boolean = False
-        Dim ProcessForm9 As Boolean = False
-        Dim ProcessForm10 As Boolean = False
-        Dim ProcessForm11 As Boolean = False
-        Dim ProcessForm12 As Boolean = False
-        Dim ProcessForm13 As Boolean = False
-        Dim ProcessForm14 As Boolean = False
-        Dim ProcessForm15 As Boolean = False
-        Dim ProcessForm16 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim PromptUser2(sp_TotNumFormsInSlot) As String
         Dim mHstryUserInput As String = "Move a Line in the Draw"
 
@@ -68,23 +68,23 @@ Partial Public Class frm_Draw
 
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ' A saved form 6 flags forms 5 and 13. Flag 13 is what raises the confirmation below,
-            ' with the message at PromptUser2(6). A saved form 14 flags form 8, which affects only
+            ' A saved form 6 sets closeOss and dropOss. dropOss is what raises the confirmation below,
+            ' with the message at PromptUser2(6). A saved form 14 sets closeTimeArena, which affects only
             ' the release step and asks nothing.
             If Comp.FormIsSaved(6) = True Then
-                ProcessForm5 = True
-                ProcessForm13 = True
+                closeOss = True
+                dropOss = True
                 PromptUser2(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If Comp.FormIsSaved(14) = True Then
-                ProcessForm8 = True
+                closeTimeArena = True
             End If
 
-            ' Forms 9 to 12 are never flagged in this handler, so only flag 13 opens the
+            ' dropRace to dropFinals are never set in this handler, so only dropOss opens the
             ' confirmation, and a Cancel there stops the move.
-            If ProcessForm9 = True Or ProcessForm10 = True _
-            Or ProcessForm11 = True Or ProcessForm12 = True Or ProcessForm13 = True Then
-                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, PromptUser2)
+            If dropRace = True Or dropTpi = True _
+            Or dropDraw = True Or dropFinals = True Or dropOss = True Then
+                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, PromptUser2)
                 Reply = frm_SaveConfirm1a1.ShowDialog()
                 frm_SaveConfirm1a1.Dispose()
             End If
@@ -102,8 +102,8 @@ Partial Public Class frm_Draw
         '=============================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ReleaseOpenForms1(Me.Name, 1, ProcessForm1, ProcessForm2, ProcessForm3, ProcessForm4, ProcessForm5, ProcessForm6, ProcessForm7, ProcessForm8)
-            ReleaseOpenForms2(Me.Name, 1, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, ProcessForm14, ProcessForm15, ProcessForm16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
 
@@ -329,22 +329,22 @@ Partial Public Class frm_Draw
 
         Dim Reply As System.Windows.Forms.DialogResult = DialogResult.None
         Dim ChangesMade As Boolean = False
-        Dim ProcessForm1 As Boolean = False
-        Dim ProcessForm2 As Boolean = False
-        Dim ProcessForm3 As Boolean = False
-        Dim ProcessForm4 As Boolean = False
-        Dim ProcessForm5 As Boolean = False
-        Dim ProcessForm6 As Boolean = False
-        Dim ProcessForm7 As Boolean = False
-        Dim ProcessForm8 As Boolean = False
-        Dim ProcessForm9 As Boolean = False
-        Dim ProcessForm10 As Boolean = False
-        Dim ProcessForm11 As Boolean = False
-        Dim ProcessForm12 As Boolean = False
-        Dim ProcessForm13 As Boolean = False
-        Dim ProcessForm14 As Boolean = False
-        Dim ProcessForm15 As Boolean = False
-        Dim ProcessForm16 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim PromptUser2(sp_TotNumFormsInSlot) As String
         Dim mHstryUserInput As String = "Move a Heat in the Draw"
 
@@ -372,17 +372,17 @@ Partial Public Class frm_Draw
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
             If Comp.FormIsSaved(6) = True Then
-                ProcessForm5 = True
-                ProcessForm13 = True
+                closeOss = True
+                dropOss = True
                 PromptUser2(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If Comp.FormIsSaved(14) = True Then
-                ProcessForm8 = True
+                closeTimeArena = True
             End If
 
-            If ProcessForm9 = True Or ProcessForm10 = True _
-            Or ProcessForm11 = True Or ProcessForm12 = True Or ProcessForm13 = True Then
-                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, PromptUser2)
+            If dropRace = True Or dropTpi = True _
+            Or dropDraw = True Or dropFinals = True Or dropOss = True Then
+                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, PromptUser2)
                 Reply = frm_SaveConfirm1a1.ShowDialog()
                 frm_SaveConfirm1a1.Dispose()
             End If
@@ -399,8 +399,8 @@ Partial Public Class frm_Draw
         '=============================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ReleaseOpenForms1(Me.Name, 1, ProcessForm1, ProcessForm2, ProcessForm3, ProcessForm4, ProcessForm5, ProcessForm6, ProcessForm7, ProcessForm8)
-            ReleaseOpenForms2(Me.Name, 1, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, ProcessForm14, ProcessForm15, ProcessForm16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
 
@@ -556,22 +556,22 @@ Partial Public Class frm_Draw
 
         Dim Reply As System.Windows.Forms.DialogResult = DialogResult.None
         Dim ChangesMade As Boolean = False
-        Dim ProcessForm1 As Boolean = False
-        Dim ProcessForm2 As Boolean = False
-        Dim ProcessForm3 As Boolean = False
-        Dim ProcessForm4 As Boolean = False
-        Dim ProcessForm5 As Boolean = False
-        Dim ProcessForm6 As Boolean = False
-        Dim ProcessForm7 As Boolean = False
-        Dim ProcessForm8 As Boolean = False
-        Dim ProcessForm9 As Boolean = False
-        Dim ProcessForm10 As Boolean = False
-        Dim ProcessForm11 As Boolean = False
-        Dim ProcessForm12 As Boolean = False
-        Dim ProcessForm13 As Boolean = False
-        Dim ProcessForm14 As Boolean = False
-        Dim ProcessForm15 As Boolean = False
-        Dim ProcessForm16 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim PromptUser2(sp_TotNumFormsInSlot) As String
         Dim mHstryUserInput As String = "Delete the Draw"
 
@@ -591,25 +591,25 @@ Partial Public Class frm_Draw
         '================================================================================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ' Deleting the draw affects forms 5 and 6. Flags 12 and 13 raise the confirmation with
+            ' Deleting the draw affects forms 5 and 6. dropFinals and dropOss raise the confirmation with
             ' the messages at PromptUser2(5) and (6).
             If Comp.FormIsSaved(5) = True Then
-                ProcessForm4 = True
-                ProcessForm12 = True
+                closeFinals = True
+                dropFinals = True
                 PromptUser2(5) = "When the Draw is Deleted then the (Semi-)Final Configuration must also be Deleted"
             End If
             If Comp.FormIsSaved(6) = True Then
-                ProcessForm5 = True
-                ProcessForm13 = True
+                closeOss = True
+                dropOss = True
                 PromptUser2(6) = "When the Draw is Deleted then the Online Score Sheets must also be Deleted"
             End If
             If Comp.FormIsSaved(14) = True Then
-                ProcessForm8 = True
+                closeTimeArena = True
             End If
 
-            If ProcessForm9 = True Or ProcessForm10 = True _
-            Or ProcessForm11 = True Or ProcessForm12 = True Or ProcessForm13 = True Then
-                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, PromptUser2)
+            If dropRace = True Or dropTpi = True _
+            Or dropDraw = True Or dropFinals = True Or dropOss = True Then
+                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, PromptUser2)
                 Reply = frm_SaveConfirm1a1.ShowDialog()
                 frm_SaveConfirm1a1.Dispose()
             End If
@@ -638,8 +638,8 @@ Partial Public Class frm_Draw
         '=============================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ReleaseOpenForms1(Me.Name, 1, ProcessForm1, ProcessForm2, ProcessForm3, ProcessForm4, ProcessForm5, ProcessForm6, ProcessForm7, ProcessForm8)
-            ReleaseOpenForms2(Me.Name, 1, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, ProcessForm14, ProcessForm15, ProcessForm16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
 
@@ -721,22 +721,22 @@ Partial Public Class frm_Draw
         'Set Flags for Form Processing
         Dim Reply As System.Windows.Forms.DialogResult = DialogResult.None
         Dim ChangesMade As Boolean = False
-        Dim ProcessForm1 As Boolean = False
-        Dim ProcessForm2 As Boolean = False
-        Dim ProcessForm3 As Boolean = False
-        Dim ProcessForm4 As Boolean = False
-        Dim ProcessForm5 As Boolean = False
-        Dim ProcessForm6 As Boolean = False
-        Dim ProcessForm7 As Boolean = False
-        Dim ProcessForm8 As Boolean = False
-        Dim ProcessForm9 As Boolean = False
-        Dim ProcessForm10 As Boolean = False
-        Dim ProcessForm11 As Boolean = False
-        Dim ProcessForm12 As Boolean = False
-        Dim ProcessForm13 As Boolean = False
-        Dim ProcessForm14 As Boolean = False
-        Dim ProcessForm15 As Boolean = False
-        Dim ProcessForm16 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim PromptUser2(sp_TotNumFormsInSlot) As String
         Dim mHstryUserInput As String = "Choosing a High Quality Draw"
 
@@ -759,22 +759,22 @@ Partial Public Class frm_Draw
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
 
             If Comp.FormIsSaved(5) = True Then
-                ProcessForm4 = True
-                ProcessForm12 = True
+                closeFinals = True
+                dropFinals = True
                 PromptUser2(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported"
             End If
             If Comp.FormIsSaved(6) = True Then
-                ProcessForm5 = True
-                ProcessForm13 = True
+                closeOss = True
+                dropOss = True
                 PromptUser2(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If Comp.FormIsSaved(14) = True Then
-                ProcessForm8 = True
+                closeTimeArena = True
             End If
 
-            If ProcessForm9 = True Or ProcessForm10 = True _
-            Or ProcessForm11 = True Or ProcessForm12 = True Or ProcessForm13 = True Then
-                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, PromptUser2)
+            If dropRace = True Or dropTpi = True _
+            Or dropDraw = True Or dropFinals = True Or dropOss = True Then
+                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, PromptUser2)
                 Reply = frm_SaveConfirm1a1.ShowDialog()
                 frm_SaveConfirm1a1.Dispose()
             End If
@@ -851,8 +851,8 @@ Partial Public Class frm_Draw
         '=============================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ReleaseOpenForms1(Me.Name, 1, ProcessForm1, ProcessForm2, ProcessForm3, ProcessForm4, ProcessForm5, ProcessForm6, ProcessForm7, ProcessForm8)
-            ReleaseOpenForms2(Me.Name, 1, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, ProcessForm14, ProcessForm15, ProcessForm16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
 
@@ -897,22 +897,22 @@ Partial Public Class frm_Draw
         'Set Flags for Form Processing
         Dim Reply As System.Windows.Forms.DialogResult = DialogResult.None
         Dim ChangesMade As Boolean = False
-        Dim ProcessForm1 As Boolean = False
-        Dim ProcessForm2 As Boolean = False
-        Dim ProcessForm3 As Boolean = False
-        Dim ProcessForm4 As Boolean = False
-        Dim ProcessForm5 As Boolean = False
-        Dim ProcessForm6 As Boolean = False
-        Dim ProcessForm7 As Boolean = False
-        Dim ProcessForm8 As Boolean = False
-        Dim ProcessForm9 As Boolean = False
-        Dim ProcessForm10 As Boolean = False
-        Dim ProcessForm11 As Boolean = False
-        Dim ProcessForm12 As Boolean = False
-        Dim ProcessForm13 As Boolean = False
-        Dim ProcessForm14 As Boolean = False
-        Dim ProcessForm15 As Boolean = False
-        Dim ProcessForm16 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim PromptUser2(sp_TotNumFormsInSlot) As String
         Dim mHstryUserInput As String = "Create a new Draw for Seeding"
 
@@ -935,22 +935,22 @@ Partial Public Class frm_Draw
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
 
             If Comp.FormIsSaved(5) = True Then
-                ProcessForm4 = True
-                ProcessForm12 = True
+                closeFinals = True
+                dropFinals = True
                 PromptUser2(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported"
             End If
             If Comp.FormIsSaved(6) = True Then
-                ProcessForm5 = True
-                ProcessForm13 = True
+                closeOss = True
+                dropOss = True
                 PromptUser2(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If Comp.FormIsSaved(14) = True Then
-                ProcessForm8 = True
+                closeTimeArena = True
             End If
 
-            If ProcessForm9 = True Or ProcessForm10 = True _
-            Or ProcessForm11 = True Or ProcessForm12 = True Or ProcessForm13 = True Then
-                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, PromptUser2)
+            If dropRace = True Or dropTpi = True _
+            Or dropDraw = True Or dropFinals = True Or dropOss = True Then
+                Dim frm_SaveConfirm1a1 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, PromptUser2)
                 Reply = frm_SaveConfirm1a1.ShowDialog()
                 frm_SaveConfirm1a1.Dispose()
             End If
@@ -1022,8 +1022,8 @@ Partial Public Class frm_Draw
         '=============================================
 
         If (Reply <> Windows.Forms.DialogResult.Cancel) Then
-            ReleaseOpenForms1(Me.Name, 1, ProcessForm1, ProcessForm2, ProcessForm3, ProcessForm4, ProcessForm5, ProcessForm6, ProcessForm7, ProcessForm8)
-            ReleaseOpenForms2(Me.Name, 1, ProcessForm9, ProcessForm10, ProcessForm11, ProcessForm12, ProcessForm13, ProcessForm14, ProcessForm15, ProcessForm16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
 
