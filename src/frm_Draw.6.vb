@@ -25,23 +25,23 @@ Partial Public Class frm_Draw
         'Mixing the Teams
 
         Dim UserDialogResult As New DialogResult
-        Dim SaveDesion1 As Boolean = False
-        Dim SaveDesion2 As Boolean = False
-        Dim SaveDesion3 As Boolean = False
-        Dim SaveDesion4 As Boolean = False
-        Dim SaveDesion5 As Boolean = False
-        Dim SaveDesion6 As Boolean = False
-        Dim SaveDesion7 As Boolean = False
-        Dim SaveDesion8 As Boolean = False
-        Dim SaveDesion9 As Boolean = False
-        Dim SaveDesion10 As Boolean = False
-        Dim SaveDesion11 As Boolean = False
-        Dim SaveDesion12 As Boolean = False
-        Dim SaveDesion13 As Boolean = False
-        Dim SaveDesion14 As Boolean = False
-        Dim SaveDesion15 As Boolean = False
-        Dim SaveDesion16 As Boolean = False
-        Dim SaveDesion17 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
+        Dim bringForwardToOss As Boolean = False
         Dim AllText As String() = New String(sp_TotNumFormsInSlot) {}
         Dim FormHeading As String = "Mixing the " & DisplayTypePlural(False)
 
@@ -65,22 +65,22 @@ Partial Public Class frm_Draw
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            ' A saved form 6 sets flags 5 and 13 and supplies the text at index 6; flag 13 is what
+            ' A saved form 6 sets closeOss and dropOss and supplies the text at index 6; dropOss is what
             ' opens the confirm dialog below.
             If FormIsSaved(6) Then ' Online Score Sheet for Real Games
-                SaveDesion5 = True
-                SaveDesion13 = True
+                closeOss = True
+                dropOss = True
                 AllText(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If FormIsSaved(14) Then ' Online Score Sheet for Eliminator
-                SaveDesion8 = True
+                closeTimeArena = True
             End If
 
-            ' Flags 9 to 12 stay False here, so only flag 13 opens this dialog. Its result
+            ' dropRace to dropFinals stay False here, so only dropOss opens this dialog. Its result
             ' replaces UserDialogResult, so cancelling there stops every later step.
-            If SaveDesion9 Or SaveDesion10 Or SaveDesion11 Or SaveDesion12 Or SaveDesion13 Then
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
                 Dim SaveConfirmX As frm_SaveConfirm1a
-                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, AllText) 'Open SaveAll Form
+                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, AllText) 'Open SaveAll Form
                 UserDialogResult = SaveConfirmX.ShowDialog()
                 SaveConfirmX.Dispose()
             End If
@@ -147,12 +147,12 @@ Partial Public Class frm_Draw
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, SaveDesion1, SaveDesion2, SaveDesion3, SaveDesion4, SaveDesion5, SaveDesion6, SaveDesion7, SaveDesion8)
-            ReleaseOpenForms2(Me.Name, 1, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, SaveDesion14, SaveDesion15, SaveDesion16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            If SaveDesion17 Then
+            If bringForwardToOss Then
                 BringForewardChangesToOSS()
             End If
         End If
@@ -402,23 +402,23 @@ Partial Public Class frm_Draw
     Private Sub btn_AllocateNames_Click(sender As Object, e As EventArgs) Handles btn_AllocateNames.Click
 
         Dim UserDialogResult As New DialogResult
-        Dim SaveDesion1 As Boolean = False
-        Dim SaveDesion2 As Boolean = False
-        Dim SaveDesion3 As Boolean = False
-        Dim SaveDesion4 As Boolean = False
-        Dim SaveDesion5 As Boolean = False
-        Dim SaveDesion6 As Boolean = False
-        Dim SaveDesion7 As Boolean = False
-        Dim SaveDesion8 As Boolean = False
-        Dim SaveDesion9 As Boolean = False
-        Dim SaveDesion10 As Boolean = False
-        Dim SaveDesion11 As Boolean = False
-        Dim SaveDesion12 As Boolean = False
-        Dim SaveDesion13 As Boolean = False
-        Dim SaveDesion14 As Boolean = False
-        Dim SaveDesion15 As Boolean = False
-        Dim SaveDesion16 As Boolean = False
-        Dim SaveDesion17 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
+        Dim bringForwardToOss As Boolean = False
         Dim AllText As String() = New String(sp_TotNumFormsInSlot) {}
         Dim FormHeading As String = "Allocate Names to the Numbers (IMGA Draw)"
 
@@ -429,17 +429,17 @@ Partial Public Class frm_Draw
 
         If UserDialogResult <> DialogResult.Cancel Then
             If FormIsSaved(6) Then ' Online Score Sheet for Real Games
-                SaveDesion5 = True
-                SaveDesion13 = True
+                closeOss = True
+                dropOss = True
                 AllText(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If FormIsSaved(14) Then ' Online Score Sheet for Eliminator
-                SaveDesion8 = True
+                closeTimeArena = True
             End If
 
-            If SaveDesion9 Or SaveDesion10 Or SaveDesion11 Or SaveDesion12 Or SaveDesion13 Then
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
                 Dim SaveConfirmX As frm_SaveConfirm1a
-                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, AllText) 'Open SaveAll Form
+                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, AllText) 'Open SaveAll Form
                 UserDialogResult = SaveConfirmX.ShowDialog()
                 SaveConfirmX.Dispose()
             End If
@@ -489,12 +489,12 @@ Partial Public Class frm_Draw
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, SaveDesion1, SaveDesion2, SaveDesion3, SaveDesion4, SaveDesion5, SaveDesion6, SaveDesion7, SaveDesion8)
-            ReleaseOpenForms2(Me.Name, 1, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, SaveDesion14, SaveDesion15, SaveDesion16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            If SaveDesion17 Then
+            If bringForwardToOss Then
                 BringForewardChangesToOSS()
             End If
         End If
@@ -596,23 +596,23 @@ Partial Public Class frm_Draw
         End If
 
         Dim UserDialogResult As New DialogResult
-        Dim SaveDesion1 As Boolean = False
-        Dim SaveDesion2 As Boolean = False
-        Dim SaveDesion3 As Boolean = False
-        Dim SaveDesion4 As Boolean = False
-        Dim SaveDesion5 As Boolean = False
-        Dim SaveDesion6 As Boolean = False
-        Dim SaveDesion7 As Boolean = False
-        Dim SaveDesion8 As Boolean = False
-        Dim SaveDesion9 As Boolean = False
-        Dim SaveDesion10 As Boolean = False
-        Dim SaveDesion11 As Boolean = False
-        Dim SaveDesion12 As Boolean = False
-        Dim SaveDesion13 As Boolean = False
-        Dim SaveDesion14 As Boolean = False
-        Dim SaveDesion15 As Boolean = False
-        Dim SaveDesion16 As Boolean = False
-        Dim SaveDesion17 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
+        Dim bringForwardToOss As Boolean = False
         Dim AllText As String() = New String(sp_TotNumFormsInSlot) {}
         Dim FormHeading As String = "Updating the Draw Mode"
 
@@ -632,17 +632,17 @@ Partial Public Class frm_Draw
 
         If UserDialogResult <> DialogResult.Cancel Then
             If FormIsSaved(6) Then ' Online Score Sheet for Real Games
-                SaveDesion5 = True
-                SaveDesion13 = True
+                closeOss = True
+                dropOss = True
                 AllText(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
             If FormIsSaved(14) Then ' Online Score Sheet for Eliminator
-                SaveDesion8 = True
+                closeTimeArena = True
             End If
 
-            If SaveDesion9 Or SaveDesion10 Or SaveDesion11 Or SaveDesion12 Or SaveDesion13 Then
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
                 Dim SaveConfirmX As frm_SaveConfirm1a
-                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, AllText) 'Open SaveAll Form
+                SaveConfirmX = New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, AllText) 'Open SaveAll Form
                 UserDialogResult = SaveConfirmX.ShowDialog()
                 SaveConfirmX.Dispose()
             End If
@@ -686,12 +686,12 @@ Partial Public Class frm_Draw
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, SaveDesion1, SaveDesion2, SaveDesion3, SaveDesion4, SaveDesion5, SaveDesion6, SaveDesion7, SaveDesion8)
-            ReleaseOpenForms2(Me.Name, 1, SaveDesion9, SaveDesion10, SaveDesion11, SaveDesion12, SaveDesion13, SaveDesion14, SaveDesion15, SaveDesion16)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If UserDialogResult <> DialogResult.Cancel Then
-            If SaveDesion17 Then
+            If bringForwardToOss Then
                 BringForewardChangesToOSS()
             End If
         End If
