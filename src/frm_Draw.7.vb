@@ -108,22 +108,22 @@ Partial Public Class frm_Draw
 
         Dim userinput As String
         Dim ans As DialogResult = DialogResult.None
-        Dim DoSetShortcutDictDraw As Boolean
-        Dim DoDeleteParticipantInSlot6 As Boolean
-        Dim DoSetNumSemiFinalsInSlot14 As Boolean
-        Dim DoUpdateParamPertainingToDrawnGroup As Boolean
-        Dim DoDeleteOrAdddInitialGroupsInSlot5 As Boolean
-        Dim DoReorganizeInitialGroups As Boolean
-        Dim DoDeleteOrAddFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizeFinalGroups As Boolean
-        Dim DoUpdateQualRankingParameters As Boolean
-        Dim DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 As Boolean
-        Dim DoDeleteOrAddPreFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizePreFinalGroups As Boolean
-        Dim DoDeleteOrAddIntermedGroupsInSlot5 As Boolean
-        Dim DoReorganizeIntermedGroups As Boolean
-        Dim DoDeleteOrAddNonTeamsInSlot6 As Boolean
-        Dim DoUpdateOSRPWPforSlot14 As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropDraw As Boolean
+        Dim dropFinals As Boolean
+        Dim dropOss As Boolean
+        Dim dropSigns As Boolean
+        Dim dropWorkers As Boolean
+        Dim dropTimeArena As Boolean
         Dim DoBringForewardChangesToOSS As Boolean
 
         Dim HeatsPreFormsSlot(M12.sp_TotNumFormsInSlot) As String
@@ -284,31 +284,31 @@ Partial Public Class frm_Draw
             ' Online Score Sheets
             If FormIsSaved(6) Then
 
-                DoDeleteOrAdddInitialGroupsInSlot5 = True
-                DoDeleteOrAddIntermedGroupsInSlot5 = True
+                closeOss = True
+                dropOss = True
                 HeatsPreFormsSlot(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
 
             End If
 
             If FormIsSaved(14) Then
 
-                DoReorganizeFinalGroups = True
+                closeTimeArena = True
             End If
 
             ' The confirmation dialog appears only for these five flags. A saved form 14 alone
-            ' sets DoReorganizeFinalGroups, which is not among them, so no dialog is shown for it.
-            If DoUpdateQualRankingParameters Or
-                    DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 Or
-                    DoDeleteOrAddPreFinalGroupsInSlot5 Or
-                    DoReorganizePreFinalGroups Or
-                    DoDeleteOrAddIntermedGroupsInSlot5 Then
+            ' sets closeTimeArena, which is not among them, so no dialog is shown for it.
+            If dropRace Or
+                    dropTpi Or
+                    dropDraw Or
+                    dropFinals Or
+                    dropOss Then
 
                 Dim save1 As New frm_SaveConfirm1a(Me.Name,
-                                             DoUpdateQualRankingParameters,
-                                             DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                                             DoDeleteOrAddPreFinalGroupsInSlot5,
-                                             DoReorganizePreFinalGroups,
-                                             DoDeleteOrAddIntermedGroupsInSlot5,
+                                             dropRace,
+                                             dropTpi,
+                                             dropDraw,
+                                             dropFinals,
+                                             dropOss,
                                              HeatsPreFormsSlot)
 
                 ' The dialog result replaces ans, so Cancel there aborts the write and restores
@@ -349,27 +349,27 @@ Partial Public Class frm_Draw
             ' Call the common procedure
             ReleaseOpenForms1(Me.Name,
                              1,
-                             DoSetShortcutDictDraw,
-                             DoDeleteParticipantInSlot6,
-                             DoSetNumSemiFinalsInSlot14,
-                             DoUpdateParamPertainingToDrawnGroup,
-                             DoDeleteOrAdddInitialGroupsInSlot5,
-                             DoReorganizeInitialGroups,
-                             DoDeleteOrAddFinalGroupsInSlot5,
-                             DoReorganizeFinalGroups)
+                             closeRace,
+                             closeTpi,
+                             closeDraw,
+                             closeFinals,
+                             closeOss,
+                             closeSigns,
+                             closeWorkers,
+                             closeTimeArena)
 
             ' Both release calls receive the flags decided above. ReleaseOpenForms1 runs before
             ' ReleaseOpenForms2.
             ReleaseOpenForms2(Me.Name,
                              1,
-                             DoUpdateQualRankingParameters,
-                             DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                             DoDeleteOrAddPreFinalGroupsInSlot5,
-                             DoReorganizePreFinalGroups,
-                             DoDeleteOrAddIntermedGroupsInSlot5,
-                             DoReorganizeIntermedGroups,
-                             DoDeleteOrAddNonTeamsInSlot6,
-                             DoUpdateOSRPWPforSlot14)
+                             dropRace,
+                             dropTpi,
+                             dropDraw,
+                             dropFinals,
+                             dropOss,
+                             dropSigns,
+                             dropWorkers,
+                             dropTimeArena)
 
         End If
 
@@ -471,22 +471,22 @@ Partial Public Class frm_Draw
     Private Sub ProcessUserInputNumHeats(ByVal newValue As String)
         Dim ans As DialogResult = DialogResult.None
 
-        Dim DoSetShortcutDictDraw As Boolean
-        Dim DoDeleteParticipantInSlot6 As Boolean
-        Dim DoSetNumSemiFinalsInSlot14 As Boolean
-        Dim DoUpdateParamPertainingToDrawnGroup As Boolean
-        Dim DoDeleteOrAdddInitialGroupsInSlot5 As Boolean
-        Dim DoReorganizeInitialGroups As Boolean
-        Dim DoDeleteOrAddFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizeFinalGroups As Boolean
-        Dim DoUpdateQualRankingParameters As Boolean
-        Dim DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 As Boolean
-        Dim DoDeleteOrAddPreFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizePreFinalGroups As Boolean
-        Dim DoDeleteOrAddIntermedGroupsInSlot5 As Boolean
-        Dim DoReorganizeIntermedGroups As Boolean
-        Dim DoDeleteOrAddNonTeamsInSlot6 As Boolean
-        Dim DoUpdateOSRPWPforSlot14 As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropDraw As Boolean
+        Dim dropFinals As Boolean
+        Dim dropOss As Boolean
+        Dim dropSigns As Boolean
+        Dim dropWorkers As Boolean
+        Dim dropTimeArena As Boolean
         Dim DoBringForewardChangesToOSS As Boolean
 
         Dim HeatsPreFormsSlot(M12.sp_TotNumFormsInSlot) As String
@@ -538,44 +538,43 @@ Partial Public Class frm_Draw
             ' (Semi-)Final Configuration
             If FormIsSaved(5) Then
 
-                DoUpdateParamPertainingToDrawnGroup = True
-                DoReorganizePreFinalGroups = True
+                closeFinals = True
+                dropFinals = True
                 HeatsPreFormsSlot(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported"
             End If
 
             ' Online Score Sheets
             If FormIsSaved(6) Then
 
-                DoDeleteOrAddIntermedGroupsInSlot5 = True
+                dropOss = True
                 HeatsPreFormsSlot(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
 
             If FormIsSaved(14) Then
-                DoReorganizeFinalGroups = True
+                closeTimeArena = True
             End If
 
-            ' Changing intermediate groups in slot 5 also requires the initial groups there to be
-            ' deleted or added.
-            If DoDeleteOrAddIntermedGroupsInSlot5 Then
-                DoDeleteOrAdddInitialGroupsInSlot5 = True
+            ' An OSS slot that is dropped is closed first as well.
+            If dropOss Then
+                closeOss = True
             End If
 
             If FormIsSaved(14) Then
-                DoReorganizeFinalGroups = True
+                closeTimeArena = True
             End If
 
-            If DoUpdateQualRankingParameters Or
-                    DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 Or
-                    DoDeleteOrAddPreFinalGroupsInSlot5 Or
-                    DoReorganizePreFinalGroups Or
-                    DoDeleteOrAddIntermedGroupsInSlot5 Then
+            If dropRace Or
+                    dropTpi Or
+                    dropDraw Or
+                    dropFinals Or
+                    dropOss Then
 
                 Dim save1 As New frm_SaveConfirm1a(Me.Name,
-                                              DoUpdateQualRankingParameters,
-                                              DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                                              DoDeleteOrAddPreFinalGroupsInSlot5,
-                                              DoReorganizePreFinalGroups,
-                                              DoDeleteOrAddIntermedGroupsInSlot5,
+                                              dropRace,
+                                              dropTpi,
+                                              dropDraw,
+                                              dropFinals,
+                                              dropOss,
                                               HeatsPreFormsSlot)
                 ans = save1.ShowDialog()
                 save1.Dispose()
@@ -617,25 +616,25 @@ Partial Public Class frm_Draw
         If ans <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name,
                              1,
-                             DoSetShortcutDictDraw,
-                             DoDeleteParticipantInSlot6,
-                             DoSetNumSemiFinalsInSlot14,
-                             DoUpdateParamPertainingToDrawnGroup,
-                             DoDeleteOrAdddInitialGroupsInSlot5,
-                             DoReorganizeInitialGroups,
-                             DoDeleteOrAddFinalGroupsInSlot5,
-                             DoReorganizeFinalGroups)
+                             closeRace,
+                             closeTpi,
+                             closeDraw,
+                             closeFinals,
+                             closeOss,
+                             closeSigns,
+                             closeWorkers,
+                             closeTimeArena)
 
             ReleaseOpenForms2(Me.Name,
                              1,
-                             DoUpdateQualRankingParameters,
-                             DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                             DoDeleteOrAddPreFinalGroupsInSlot5,
-                             DoReorganizePreFinalGroups,
-                             DoDeleteOrAddIntermedGroupsInSlot5,
-                             DoReorganizeIntermedGroups,
-                             DoDeleteOrAddNonTeamsInSlot6,
-                             DoUpdateOSRPWPforSlot14)
+                             dropRace,
+                             dropTpi,
+                             dropDraw,
+                             dropFinals,
+                             dropOss,
+                             dropSigns,
+                             dropWorkers,
+                             dropTimeArena)
 
         End If
 
@@ -668,22 +667,22 @@ Partial Public Class frm_Draw
     Private Sub ProcessUserInputNumLines(ByVal newValue As String)
         Dim ans As DialogResult = DialogResult.None
 
-        Dim DoSetShortcutDictDraw As Boolean
-        Dim DoDeleteParticipantInSlot6 As Boolean
-        Dim DoSetNumSemiFinalsInSlot14 As Boolean
-        Dim DoUpdateParamPertainingToDrawnGroup As Boolean
-        Dim DoDeleteOrAdddInitialGroupsInSlot5 As Boolean
-        Dim DoReorganizeInitialGroups As Boolean
-        Dim DoDeleteOrAddFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizeFinalGroups As Boolean
-        Dim DoUpdateQualRankingParameters As Boolean
-        Dim DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 As Boolean
-        Dim DoDeleteOrAddPreFinalGroupsInSlot5 As Boolean
-        Dim DoReorganizePreFinalGroups As Boolean
-        Dim DoDeleteOrAddIntermedGroupsInSlot5 As Boolean
-        Dim DoReorganizeIntermedGroups As Boolean
-        Dim DoDeleteOrAddNonTeamsInSlot6 As Boolean
-        Dim DoUpdateOSRPWPforSlot14 As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropDraw As Boolean
+        Dim dropFinals As Boolean
+        Dim dropOss As Boolean
+        Dim dropSigns As Boolean
+        Dim dropWorkers As Boolean
+        Dim dropTimeArena As Boolean
         Dim DoBringForewardChangesToOSS As Boolean
 
         Dim HeatsPreFormsSlot(M12.sp_TotNumFormsInSlot) As String
@@ -715,42 +714,42 @@ Partial Public Class frm_Draw
             ' (Semi-)Final Configuration
             If FormIsSaved(5) Then
 
-                DoUpdateParamPertainingToDrawnGroup = True
-                DoReorganizePreFinalGroups = True
+                closeFinals = True
+                dropFinals = True
                 HeatsPreFormsSlot(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported"
             End If
 
             ' Online Score Sheets
             If FormIsSaved(6) Then
 
-                DoDeleteOrAddIntermedGroupsInSlot5 = True
+                dropOss = True
                 HeatsPreFormsSlot(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
 
             If FormIsSaved(14) Then
-                DoReorganizeFinalGroups = True
+                closeTimeArena = True
             End If
 
-            If DoDeleteOrAddIntermedGroupsInSlot5 Then
-                DoDeleteOrAdddInitialGroupsInSlot5 = True
+            If dropOss Then
+                closeOss = True
             End If
 
             If FormIsSaved(14) Then
-                DoReorganizeFinalGroups = True
+                closeTimeArena = True
             End If
 
-            If DoUpdateQualRankingParameters Or
-                    DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6 Or
-                    DoDeleteOrAddPreFinalGroupsInSlot5 Or
-                    DoReorganizePreFinalGroups Or
-                    DoDeleteOrAddIntermedGroupsInSlot5 Then
+            If dropRace Or
+                    dropTpi Or
+                    dropDraw Or
+                    dropFinals Or
+                    dropOss Then
 
                 Dim save1 As New frm_SaveConfirm1a(Me.Name,
-                                              DoUpdateQualRankingParameters,
-                                              DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                                              DoDeleteOrAddPreFinalGroupsInSlot5,
-                                              DoReorganizePreFinalGroups,
-                                              DoDeleteOrAddIntermedGroupsInSlot5,
+                                              dropRace,
+                                              dropTpi,
+                                              dropDraw,
+                                              dropFinals,
+                                              dropOss,
                                               HeatsPreFormsSlot)
 
                 ans = save1.ShowDialog()
@@ -791,25 +790,25 @@ Partial Public Class frm_Draw
         If ans <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name,
                              1,
-                             DoSetShortcutDictDraw,
-                             DoDeleteParticipantInSlot6,
-                             DoSetNumSemiFinalsInSlot14,
-                             DoUpdateParamPertainingToDrawnGroup,
-                             DoDeleteOrAdddInitialGroupsInSlot5,
-                             DoReorganizeInitialGroups,
-                             DoDeleteOrAddFinalGroupsInSlot5,
-                             DoReorganizeFinalGroups)
+                             closeRace,
+                             closeTpi,
+                             closeDraw,
+                             closeFinals,
+                             closeOss,
+                             closeSigns,
+                             closeWorkers,
+                             closeTimeArena)
 
             ReleaseOpenForms2(Me.Name,
                              1,
-                             DoUpdateQualRankingParameters,
-                             DoClearOldAndGenerateDictionaryStructureForOnlyOneElementInSlot6,
-                             DoDeleteOrAddPreFinalGroupsInSlot5,
-                             DoReorganizePreFinalGroups,
-                             DoDeleteOrAddIntermedGroupsInSlot5,
-                             DoReorganizeIntermedGroups,
-                             DoDeleteOrAddNonTeamsInSlot6,
-                             DoUpdateOSRPWPforSlot14)
+                             dropRace,
+                             dropTpi,
+                             dropDraw,
+                             dropFinals,
+                             dropOss,
+                             dropSigns,
+                             dropWorkers,
+                             dropTimeArena)
 
         End If
 
