@@ -713,22 +713,22 @@ Public Class frm_Finals
     Private Sub hdlr_btn_Default_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Use Default Configuration"
 
@@ -740,17 +740,17 @@ Public Class frm_Finals
         End If
 
         If Response <> DialogResult.Cancel Then
-            ' Saved score sheets (FormIsSaved(14)) are passed to ReleaseOpenForms1 through
-            ' CloseScoreSheets.
+            ' A saved form 14 (FormIsSaved(14)) is passed to ReleaseOpenForms1 through
+            ' closeTimeArena.
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
 
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-               CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                                    CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                                    CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+               dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                                    dropDraw, dropFinals,
+                                                    dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -868,7 +868,7 @@ Public Class frm_Finals
                 ' Fills empty heats with race data copied from the heat before; it does nothing
                 ' until FormIsSaved(6).
                 Call InitRaces4()
-                CloseFinals = True
+                closeOss = True
 
             End If
 
@@ -882,11 +882,11 @@ Public Class frm_Finals
         '==========================================================================================================
 
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
 
         '==========================================================================================================
@@ -959,22 +959,22 @@ Public Class frm_Finals
         End If
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Use Lower Finals Configuration"
 
@@ -985,13 +985,13 @@ Public Class frm_Finals
 
         If Response <> DialogResult.Cancel Then
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or
-                CloseFireqQualifiserResults Or CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or
+                dropDraw Or dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1075,7 +1075,7 @@ Public Class frm_Finals
                 NumLowerFinals = wrkNumHeatsF - NumUpperFinals - 1
                 B_FinalNum = 2
                 Call InitRaces4()
-                CloseFinals = True
+                closeOss = True
             End If
 
             Call PositionDataControls()
@@ -1084,11 +1084,11 @@ Public Class frm_Finals
         End If
 
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
 
         If Response <> DialogResult.Cancel Then
@@ -1125,22 +1125,22 @@ Public Class frm_Finals
     Private Sub UseLowerFinalsLayout()
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
 
         If PreFormsClosed(1) Then
@@ -1150,13 +1150,13 @@ Public Class frm_Finals
         If Response <> DialogResult.Cancel Then
 
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or
-                CloseFireqQualifiserResults Or CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or
+                dropDraw Or dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1240,7 +1240,7 @@ Public Class frm_Finals
                 Next
             End If
 
-            CloseFinals = True
+            closeOss = True
             SfAndOrFinalConfigHaveBeenUpdated = True
 
             Me.DialogResult = DialogResult.OK
@@ -1250,13 +1250,13 @@ Public Class frm_Finals
         End If
 
         If Response <> DialogResult.Cancel Then
-            If CloseFirePool Or CloseFirePoolScores Or CloseRunningOrder Or
-            CloseWaterQualifiser Or CloseFinals Then
-                Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                    CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-                Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                    CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                    ThisFormIsClosed)
+            If closeRace Or closeTpi Or closeDraw Or
+            closeFinals Or closeOss Then
+                Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                    closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                    dropFinals, dropOss, dropSigns, dropWorkers,
+                    dropTimeArena)
             End If
         End If
 
@@ -1386,22 +1386,22 @@ Public Class frm_Finals
     Private Sub hdlr_btn_AddSF_Click(ByVal Sender As Object, ByVal e As EventArgs)
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Add a new Semi-Final"
 
@@ -1426,13 +1426,13 @@ Public Class frm_Finals
         End If
         If Response <> DialogResult.Cancel Then
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-            CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+            dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1458,7 +1458,7 @@ Public Class frm_Finals
                 For s = 1 To wrkNumHeatsSF
                     NumLines(FirstSemiFinal, s) = wrkNumLinesSF(s)
                 Next s
-                CloseFinals = True
+                closeOss = True
                 Call InitRaces4()
             End If
             Call PositionDataControls()
@@ -1466,11 +1466,11 @@ Public Class frm_Finals
             DisableLineUpdates = False
         End If
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
         If Response <> DialogResult.Cancel Then
             FinalCheckForTieBreaks = True
@@ -1496,22 +1496,22 @@ Public Class frm_Finals
     Private Sub hdlr_btn_DelSF_Click(ByVal Sender As Object, ByVal e As EventArgs)
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Delete a Semi-Final"
 
@@ -1542,13 +1542,13 @@ Public Class frm_Finals
 
         If Response <> DialogResult.Cancel Then
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-            CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+            dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1570,7 +1570,7 @@ Public Class frm_Finals
                 For s = 1 To wrkNumHeatsSF
                     NumLines(FirstSemiFinal, s) = wrkNumLinesSF(s)
                 Next s
-                CloseFinals = True
+                closeOss = True
                 Call InitRaces4()
             End If
             Call PositionDataControls()
@@ -1579,11 +1579,11 @@ Public Class frm_Finals
         End If
 
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
 
         If Response <> DialogResult.Cancel Then
@@ -1648,22 +1648,22 @@ Public Class frm_Finals
     Private Sub hdlr_btn_AddFinal_Click(ByVal Sender As Object, ByVal e As EventArgs)
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Add a new Final"
 
@@ -1686,13 +1686,13 @@ Public Class frm_Finals
 
         If Response <> DialogResult.Cancel Then
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-            CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+            dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1721,7 +1721,7 @@ Public Class frm_Finals
                         NumLines(LastFinal, s) = wrkNumLinesF(s)
                     End If
                 Next s
-                CloseFinals = True
+                closeOss = True
                 Call InitRaces4()
             End If
             Call PositionDataControls()
@@ -1729,11 +1729,11 @@ Public Class frm_Finals
             DisableLineUpdates = False
         End If
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
         If Response <> DialogResult.Cancel Then
             FinalCheckForTieBreaks = True
@@ -1761,22 +1761,22 @@ Public Class frm_Finals
     Private Sub hdlr_btn_DelFinal_Click(ByVal Sender As Object, ByVal e As EventArgs)
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Delete a Final"
 
@@ -1807,13 +1807,13 @@ Public Class frm_Finals
 
         If Response <> DialogResult.Cancel Then
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-            CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+            dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -1840,18 +1840,18 @@ Public Class frm_Finals
                         NumLines(LastFinal, s) = wrkNumLinesF(s)
                     End If
                 Next s
-                CloseFinals = True
+                closeOss = True
             End If
             Call PositionDataControls()
             pnl_FormData.AutoScrollPosition = New Point(0, Math.Abs(CurrentScrollPosition))
             DisableLineUpdates = False
         End If
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
         If Response <> DialogResult.Cancel Then
             FinalCheckForTieBreaks = True
@@ -1923,22 +1923,22 @@ Public Class frm_Finals
         If DisableLineUpdates Then Exit Sub
 
         Dim Response As DialogResult = DialogResult.None
-        Dim CloseFirePool As Boolean = False
-        Dim CloseFirePoolScores As Boolean = False
-        Dim CloseRunningOrder As Boolean = False
-        Dim CloseWaterQualifiser As Boolean = False
-        Dim CloseFinals As Boolean = False
-        Dim CloseMenu As Boolean = False
-        Dim CloseQualifiser As Boolean = False
-        Dim CloseScoreSheets As Boolean = False
-        Dim CloseTeamList As Boolean = False
-        Dim CloseSeedingList As Boolean = False
-        Dim CloseFireqQualifiserResults As Boolean = False
-        Dim CloseWaterQualifiserResults As Boolean = False
-        Dim CloseSemiFinal As Boolean = False
-        Dim CloseQuarterFinals As Boolean = False
-        Dim CloseWorldRecordHeatRaces As Boolean = False
-        Dim ThisFormIsClosed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim CloseForm(sp_TotNumFormsInSlot) As String
         Dim UserActivityName As String = "Adding or Deleting a Line"
 
@@ -1949,13 +1949,13 @@ Public Class frm_Finals
         If Response <> DialogResult.Cancel Then
 
             If FormIsSaved(14) Then
-                CloseScoreSheets = True
+                closeTimeArena = True
             End If
-            If CloseTeamList Or CloseSeedingList Or CloseFireqQualifiserResults Or
-            CloseWaterQualifiserResults Or CloseSemiFinal Then
-                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, CloseTeamList, CloseSeedingList,
-                                            CloseFireqQualifiserResults, CloseWaterQualifiserResults,
-                                            CloseSemiFinal, CloseForm)
+            If dropRace Or dropTpi Or dropDraw Or
+            dropFinals Or dropOss Then
+                Dim frm_SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi,
+                                            dropDraw, dropFinals,
+                                            dropOss, CloseForm)
                 Response = frm_SaveConfirm.ShowDialog()
                 frm_SaveConfirm.Dispose()
             End If
@@ -2051,7 +2051,7 @@ Public Class frm_Finals
                     End If
                 Next s
 
-                CloseFinals = True
+                closeOss = True
                 Call InitRaces4()
 
             End If
@@ -2059,18 +2059,18 @@ Public Class frm_Finals
 
             ' Set again outside the check, so ReleaseOpenForms1 gets CloseFinals on every change
             ' that was not cancelled, whether or not the check passed.
-            CloseFinals = True
+            closeOss = True
 
             Me.pnl_FormData.AutoScrollPosition = New Point(0, Math.Abs(CurrentScrollPosition))
 
         End If
 
         If Response <> DialogResult.Cancel Then
-            Call ReleaseOpenForms1(Me.Name, 1, CloseFirePool, CloseFirePoolScores, CloseRunningOrder,
-                CloseWaterQualifiser, CloseFinals, CloseMenu, CloseQualifiser, CloseScoreSheets)
-            Call ReleaseOpenForms2(Me.Name, 1, CloseTeamList, CloseSeedingList, CloseFireqQualifiserResults,
-                CloseWaterQualifiserResults, CloseSemiFinal, CloseQuarterFinals, CloseWorldRecordHeatRaces,
-                ThisFormIsClosed)
+            Call ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            Call ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                dropFinals, dropOss, dropSigns, dropWorkers,
+                dropTimeArena)
         End If
 
         ' The file is written even when the check failed; it then still holds the heats and lines
