@@ -747,15 +747,15 @@ Partial Public Class frm_OSS
 
             ' Reached only after an OK, Yes or Retry result. The dialog's changes are copied back
             ' first, then open forms are released with the flag values below.
-            Dim hftbt As Boolean = True
-            Dim hfpf As Boolean = True
-            Dim hfft As Boolean = True
-            Dim hfll As Boolean = True
-            Dim createNew As Boolean = False
-            Dim createAfter As Boolean = False
-            Dim noPrompt As Boolean = False
-            Dim isTbf As Boolean = False
-            ReleaseOpenForms1(Me.Name, 1, hftbt, hfpf, hfft, hfll, createNew, createAfter, noPrompt, isTbf)
+            Dim closeRace As Boolean = True
+            Dim closeTpi As Boolean = True
+            Dim closeDraw As Boolean = True
+            Dim closeFinals As Boolean = True
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
         End If
 
     End Sub
