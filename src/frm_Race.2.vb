@@ -275,22 +275,22 @@ Partial Public Class frm_Race
         ' and saves the competition file.
         Dim DialogResult As DialogResult = DialogResult.None
 
-        Dim Form1Open As Boolean = False
-        Dim Form2Open As Boolean = False
-        Dim Form3Open As Boolean = False
-        Dim Form4Open As Boolean = False
-        Dim Form5Open As Boolean = False
-        Dim Form6Open As Boolean = False
-        Dim Form7Open As Boolean = False
-        Dim Form8Open As Boolean = False
-        Dim Form9Open As Boolean = False
-        Dim Form10Open As Boolean = False
-        Dim Form11Open As Boolean = False
-        Dim Form12Open As Boolean = False
-        Dim Form13Open As Boolean = False
-        Dim Form14Open As Boolean = False
-        Dim Form15Open As Boolean = False
-        Dim Form16Open As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
 
         Dim FormSavedMsg(sp_TotNumFormsInSlot) As String
 
@@ -317,23 +317,23 @@ Partial Public Class frm_Race
 
         If DialogResult <> DialogResult.Cancel Then
 
-            ' Form 5 and form 13 are flagged only when form 6 has been saved. That also sets the
+            ' closeOss and dropOss are set only when form 6 has been saved. That also sets the
             ' note shown in the confirmation dialog.
             If FormIsSaved(6) Then
-                Form5Open = True
-                Form13Open = True
+                closeOss = True
+                dropOss = True
                 FormSavedMsg(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
 
             If FormIsSaved(14) Then
-                Form8Open = True
+                closeTimeArena = True
             End If
 
-            ' The confirmation dialog opens only if one of forms 9 to 13 is flagged. Its result
+            ' The confirmation dialog opens only if one of dropRace to dropOss is set. Its result
             ' can still cancel the update.
-            If (Form9Open = True) Or (Form10Open = True) Or (Form11Open = True) Or (Form12Open = True) Or (Form13Open = True) Then
+            If (dropRace = True) Or (dropTpi = True) Or (dropDraw = True) Or (dropFinals = True) Or (dropOss = True) Then
 
-                Dim MyForm As New frm_SaveConfirm1a(Me.Name, Form9Open, Form10Open, Form11Open, Form12Open, Form13Open, FormSavedMsg)
+                Dim MyForm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, FormSavedMsg)
                 DialogResult = MyForm.ShowDialog()
                 MyForm.Dispose()
 
@@ -361,12 +361,12 @@ Partial Public Class frm_Race
         If DialogResult <> DialogResult.Cancel Then
 
             ReleaseOpenForms1(Me.Name, 1, _
-                              Form1Open, Form2Open, Form3Open, Form4Open, _
-                              Form5Open, Form6Open, Form7Open, Form8Open)
+                              closeRace, closeTpi, closeDraw, closeFinals, _
+                              closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, 1, _
-                              Form9Open, Form10Open, Form11Open, Form12Open, _
-                              Form13Open, Form14Open, Form15Open, Form16Open)
+                              dropRace, dropTpi, dropDraw, dropFinals, _
+                              dropOss, dropSigns, dropWorkers, dropTimeArena)
 
         End If
 
@@ -393,23 +393,23 @@ Partial Public Class frm_Race
 
         Dim DialogResult As DialogResult = DialogResult.None
 
-        Dim Form1IsOpen As Boolean
-        Dim Form2IsOpen As Boolean
-        Dim Form3IsOpen As Boolean
-        Dim Form4IsOpen As Boolean
-        Dim Form5IsOpen As Boolean
-        Dim Form6IsOpen As Boolean
-        Dim Form7IsOpen As Boolean
-        Dim Form8IsOpen As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
 
-        Dim Form9IsOpen As Boolean
-        Dim Form10IsOpen As Boolean
-        Dim Form11IsOpen As Boolean
-        Dim Form12IsOpen As Boolean
-        Dim Form13IsOpen As Boolean
-        Dim Form14IsOpen As Boolean
-        Dim Form15IsOpen As Boolean
-        Dim Form16IsOpen As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropDraw As Boolean
+        Dim dropFinals As Boolean
+        Dim dropOss As Boolean
+        Dim dropSigns As Boolean
+        Dim dropWorkers As Boolean
+        Dim dropTimeArena As Boolean
         Dim Form17IsOpen As Boolean
 
         Dim r, c As Integer
@@ -417,24 +417,24 @@ Partial Public Class frm_Race
         Dim FormSavedMsg(sp_TotNumFormsInSlot) As String
         Dim Msg1 As String = "Delete all Races in Race List"
 
-        Form1IsOpen = False
-        Form2IsOpen = False
-        Form3IsOpen = False
-        Form4IsOpen = False
-        Form5IsOpen = False
-        Form6IsOpen = False
-        Form7IsOpen = False
-        Form8IsOpen = False
+        closeRace = False
+        closeTpi = False
+        closeDraw = False
+        closeFinals = False
+        closeOss = False
+        closeSigns = False
+        closeWorkers = False
+        closeTimeArena = False
 
-        Form9IsOpen = False
-        Form10IsOpen = False
-        Form11IsOpen = False
-        Form12IsOpen = False
-        Form13IsOpen = False
-        Form14IsOpen = False
+        dropRace = False
+        dropTpi = False
+        dropDraw = False
+        dropFinals = False
+        dropOss = False
+        dropSigns = False
 
-        Form15IsOpen = False
-        Form16IsOpen = False
+        dropWorkers = False
+        dropTimeArena = False
         Form17IsOpen = False
 
         If PreFormsClosed(1) Then
@@ -459,21 +459,21 @@ Partial Public Class frm_Race
         If DialogResult <> DialogResult.Cancel Then
 
             If FormIsSaved(6) Then
-                Form13IsOpen = True
+                dropOss = True
                 FormSavedMsg(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
 
-            If Form17IsOpen Or Form13IsOpen Then
-                Form5IsOpen = True
+            If Form17IsOpen Or dropOss Then
+                closeOss = True
             End If
 
             If FormIsSaved(14) Then
-                Form8IsOpen = True
+                closeTimeArena = True
             End If
 
-            If (Form9IsOpen = True) Or (Form10IsOpen = True) Or (Form11IsOpen = True) Or (Form12IsOpen = True) Or (Form13IsOpen = True) Then
+            If (dropRace = True) Or (dropTpi = True) Or (dropDraw = True) Or (dropFinals = True) Or (dropOss = True) Then
 
-                Dim MyForm As New frm_SaveConfirm1a(Me.Name, Form9IsOpen, Form10IsOpen, Form11IsOpen, Form12IsOpen, Form13IsOpen, FormSavedMsg)
+                Dim MyForm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, FormSavedMsg)
                 DialogResult = MyForm.ShowDialog()
                 MyForm.Dispose()
 
@@ -523,12 +523,12 @@ Partial Public Class frm_Race
         If DialogResult <> DialogResult.Cancel Then
 
             ReleaseOpenForms1(Me.Name, 1, _
-                              Form1IsOpen, Form2IsOpen, Form3IsOpen, Form4IsOpen, _
-                              Form5IsOpen, Form6IsOpen, Form7IsOpen, Form8IsOpen)
+                              closeRace, closeTpi, closeDraw, closeFinals, _
+                              closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, 1, _
-                              Form9IsOpen, Form10IsOpen, Form11IsOpen, Form12IsOpen, _
-                              Form13IsOpen, Form14IsOpen, Form15IsOpen, Form16IsOpen)
+                              dropRace, dropTpi, dropDraw, dropFinals, _
+                              dropOss, dropSigns, dropWorkers, dropTimeArena)
 
         End If
 
@@ -626,22 +626,22 @@ Partial Public Class frm_Race
 
         Dim DialogResult As DialogResult = DialogResult.None
 
-        Dim Form1Open As Boolean = False
-        Dim Form2Open As Boolean = False
-        Dim Form3Open As Boolean = False
-        Dim Form4Open As Boolean = False
-        Dim Form5Open As Boolean = False
-        Dim Form6Open As Boolean = False
-        Dim Form7Open As Boolean = False
-        Dim Form8Open As Boolean = False
-        Dim Form9Open As Boolean = False
-        Dim Form10Open As Boolean = False
-        Dim Form11Open As Boolean = False
-        Dim Form12Open As Boolean = False
-        Dim Form13Open As Boolean = False
-        Dim Form14Open As Boolean = False
-        Dim Form15Open As Boolean = False
-        Dim Form16Open As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
 
         Dim FormSavedMsg(sp_TotNumFormsInSlot) As String
 
@@ -653,12 +653,12 @@ Partial Public Class frm_Race
         If DialogResult <> DialogResult.Cancel Then
 
             If FormIsSaved(14) Then
-                Form8Open = True
+                closeTimeArena = True
             End If
 
-            If (Form9Open = True) Or (Form10Open = True) Or (Form11Open = True) Or (Form12Open = True) Or (Form13Open = True) Then
+            If (dropRace = True) Or (dropTpi = True) Or (dropDraw = True) Or (dropFinals = True) Or (dropOss = True) Then
 
-                Dim MyForm As New frm_SaveConfirm1a(Me.Name, Form9Open, Form10Open, Form11Open, Form12Open, Form13Open, FormSavedMsg)
+                Dim MyForm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, FormSavedMsg)
                 DialogResult = MyForm.ShowDialog()
                 MyForm.Dispose()
 
@@ -695,12 +695,12 @@ Partial Public Class frm_Race
         If DialogResult <> DialogResult.Cancel Then
 
             ReleaseOpenForms1(Me.Name, 1, _
-                              Form1Open, Form2Open, Form3Open, Form4Open, _
-                              Form5Open, Form6Open, Form7Open, Form8Open)
+                              closeRace, closeTpi, closeDraw, closeFinals, _
+                              closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, 1, _
-                              Form9Open, Form10Open, Form11Open, Form12Open, _
-                              Form13Open, Form14Open, Form15Open, Form16Open)
+                              dropRace, dropTpi, dropDraw, dropFinals, _
+                              dropOss, dropSigns, dropWorkers, dropTimeArena)
 
         End If
 
