@@ -45,23 +45,23 @@ Partial Public Class frm_Race
         '----------------------
         Dim UserResponce As DialogResult = DialogResult.None
         '----------------------
-        Dim VerifyDataIsOK_Run1 As Boolean = False
-        Dim NewCompEvent_Run1 As Boolean = False
-        Dim SaveOptions_Run1 As Boolean = False
-        Dim UpdateMainMenuItems9_Run1 As Boolean = False
-        Dim ResetTree1 As Boolean = False
-        Dim UpdateRaceAndEventForms_Run1 As Boolean = False
-        Dim UpdateStartListForm_Run1 As Boolean = False
-        Dim UpdateFinalRankingAndScoreSheets_Run1 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
         '----------------------
-        Dim VerifyDataIsOK_Run2 As Boolean = False
-        Dim NewCompEvent_Run2 As Boolean = False
-        Dim SaveOptions_Run2 As Boolean = False
-        Dim UpdateMainMenuItems9_Run2 As Boolean = False
-        Dim VerifyData_Run2 As Boolean = False
-        Dim ReDefinePhase1_Run2 As Boolean = False
-        Dim ReDefinePhase2_Run2 As Boolean = False
-        Dim ResetTree2_Run2 As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         '----------------------
         Dim ResetTree2 As Boolean = False
         '----------------------
@@ -93,18 +93,18 @@ Partial Public Class frm_Race
         'Need to modify any changes to Online Score Sheets (if any)
         If UserResponce <> DialogResult.Cancel Then
             If Comp.FormIsSaved(6) Then
-                VerifyData_Run2 = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
+                dropOss = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
-            ' ResetTree2 stays False in this method, so ResetTree1 is set only when
-            ' Comp.FormIsSaved(6) has set VerifyData_Run2.
-            If ResetTree2 OrElse VerifyData_Run2 Then ResetTree1 = True
+            ' ResetTree2 stays False in this method, so closeOss is set only when
+            ' Comp.FormIsSaved(6) has set dropOss.
+            If ResetTree2 OrElse dropOss Then closeOss = True
             '-------------
             If Comp.FormIsSaved(14) Then
-                UpdateFinalRankingAndScoreSheets_Run1 = True
+                closeTimeArena = True
             End If
             '-------------
-            If VerifyDataIsOK_Run2 OrElse NewCompEvent_Run2 OrElse SaveOptions_Run2 OrElse UpdateMainMenuItems9_Run2 OrElse VerifyData_Run2 Then
-                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, UnSavedForms)
+            If dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
+                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, UnSavedForms)
                 UserResponce = NewfrmN1a.ShowDialog() : NewfrmN1a.Dispose()
             End If
         End If
@@ -153,8 +153,8 @@ ExitThisSub:
         If UserResponce <> DialogResult.Cancel Then
             '--------------
             'Ok, finally release any forms for editing which are waiting to be updated
-            ReleaseOpenForms1(Me.Name, 1, VerifyDataIsOK_Run1, NewCompEvent_Run1, SaveOptions_Run1, UpdateMainMenuItems9_Run1, ResetTree1, UpdateRaceAndEventForms_Run1, UpdateStartListForm_Run1, UpdateFinalRankingAndScoreSheets_Run1)
-            ReleaseOpenForms2(Me.Name, 1, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, ReDefinePhase1_Run2, ReDefinePhase2_Run2, ResetTree2_Run2)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         ' VerifyData runs before WriteCompFile so that the file is written from verified data.
@@ -364,23 +364,23 @@ ExitThisSub:
         '----------------------
         Dim UserResponce As DialogResult = DialogResult.None
         '----------------------
-        Dim VerifyDataIsOK_Run1 As Boolean = False
-        Dim NewCompEvent_Run1 As Boolean = False
-        Dim SaveOptions_Run1 As Boolean = False
-        Dim UpdateMainMenuItems9_Run1 As Boolean = False
-        Dim ResetTree1 As Boolean = False
-        Dim UpdateRaceAndEventForms_Run1 As Boolean = False
-        Dim UpdateStartListForm_Run1 As Boolean = False
-        Dim UpdateFinalRankingAndScoreSheets_Run1 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
         '----------------------
-        Dim VerifyDataIsOK_Run2 As Boolean = False
-        Dim NewCompEvent_Run2 As Boolean = False
-        Dim SaveOptions_Run2 As Boolean = False
-        Dim UpdateMainMenuItems9_Run2 As Boolean = False
-        Dim VerifyData_Run2 As Boolean = False
-        Dim ReDefinePhase1_Run2 As Boolean = False
-        Dim ReDefinePhase2_Run2 As Boolean = False
-        Dim ResetTree2_Run2 As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         '----------------------
         Dim ResetTree2 As Boolean = False
         '----------------------
@@ -397,25 +397,25 @@ ExitThisSub:
         If UserResponce <> DialogResult.Cancel Then
             'Need to modify any changes to Online Score Sheets (if any)
             If Comp.FormIsSaved(6) Then
-                VerifyData_Run2 = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
+                dropOss = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
-            If ResetTree2 OrElse VerifyData_Run2 Then ResetTree1 = True
+            If ResetTree2 OrElse dropOss Then closeOss = True
             '-------------
             If Comp.FormIsSaved(14) Then
-                UpdateFinalRankingAndScoreSheets_Run1 = True
+                closeTimeArena = True
             End If
         End If
 
         If UserResponce = DialogResult.None Then
             ' When chbox_UseSwapRacesInEvenHeats_ExecuteCode2 is True the change is made by code.
-            ' No dialog is shown, OK is assumed and the tree and verify flags are cleared. The
+            ' No dialog is shown, OK is assumed and the OSS flags are cleared. The
             ' save at the end is skipped in this case too.
             If chbox_UseSwapRacesInEvenHeats_ExecuteCode2 = True Then
                 UserResponce = DialogResult.OK
-                ResetTree1 = False : VerifyData_Run2 = False : ResetTree2 = False
-            ElseIf VerifyDataIsOK_Run2 OrElse NewCompEvent_Run2 OrElse SaveOptions_Run2 OrElse UpdateMainMenuItems9_Run2 OrElse VerifyData_Run2 Then
+                closeOss = False : dropOss = False : ResetTree2 = False
+            ElseIf dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
                 'Call to open form-closure
-                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, UnSavedForms)
+                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, UnSavedForms)
                 UserResponce = NewfrmN1a.ShowDialog() : NewfrmN1a.Dispose()
             ElseIf spDisSaveMsg1 Then
                 UserResponce = DialogResult.OK
@@ -431,17 +431,17 @@ ExitThisSub:
         End If
 
         If UserResponce = DialogResult.OK Then
-            If VerifyDataIsOK_Run1 OrElse
-               NewCompEvent_Run1 OrElse
-               SaveOptions_Run1 OrElse
-               UpdateMainMenuItems9_Run1 OrElse
-               ResetTree1 Then
+            If closeRace OrElse
+               closeTpi OrElse
+               closeDraw OrElse
+               closeFinals OrElse
+               closeOss Then
                 '--------------
                 'We arrive here when the "OK-name" is pressed by the used
                 'aka: That there is at least one unSaved/Changed activity (which is associated to this form)
                 '--------------
-                ReleaseOpenForms1(Me.Name, 1, VerifyDataIsOK_Run1, NewCompEvent_Run1, SaveOptions_Run1, UpdateMainMenuItems9_Run1, ResetTree1, UpdateRaceAndEventForms_Run1, UpdateStartListForm_Run1, UpdateFinalRankingAndScoreSheets_Run1)
-                ReleaseOpenForms2(Me.Name, 1, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, ReDefinePhase1_Run2, ReDefinePhase2_Run2, ResetTree2_Run2)
+                ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
         End If
 
@@ -516,23 +516,23 @@ ExitThisSub:
         '----------------------
         Dim UserResponce As DialogResult = DialogResult.None
         '----------------------
-        Dim VerifyDataIsOK_Run1 As Boolean = False
-        Dim NewCompEvent_Run1 As Boolean = False
-        Dim SaveOptions_Run1 As Boolean = False
-        Dim UpdateMainMenuItems9_Run1 As Boolean = False
-        Dim ResetTree1 As Boolean = False
-        Dim UpdateRaceAndEventForms_Run1 As Boolean = False
-        Dim UpdateStartListForm_Run1 As Boolean = False
-        Dim UpdateFinalRankingAndScoreSheets_Run1 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
         '----------------------
-        Dim VerifyDataIsOK_Run2 As Boolean = False
-        Dim NewCompEvent_Run2 As Boolean = False
-        Dim SaveOptions_Run2 As Boolean = False
-        Dim UpdateMainMenuItems9_Run2 As Boolean = False
-        Dim VerifyData_Run2 As Boolean = False
-        Dim ReDefinePhase1_Run2 As Boolean = False
-        Dim ReDefinePhase2_Run2 As Boolean = False
-        Dim ResetTree2_Run2 As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         '----------------------
         Dim ResetTree2 As Boolean = False
         '----------------------
@@ -549,21 +549,21 @@ ExitThisSub:
         If UserResponce <> DialogResult.Cancel Then
             'Need to modify any changes to Online Score Sheets (if any)
             If Comp.FormIsSaved(6) Then
-                VerifyData_Run2 = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
+                dropOss = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
-            If ResetTree2 OrElse VerifyData_Run2 Then ResetTree1 = True
+            If ResetTree2 OrElse dropOss Then closeOss = True
             '-------------
             If Comp.FormIsSaved(14) Then
-                UpdateFinalRankingAndScoreSheets_Run1 = True
+                closeTimeArena = True
             End If
             '-------------------------------
             If chbox_UseSwapRacesInEvenHeats_ExecuteCode2 = True Then
                 UserResponce = DialogResult.OK
-                ResetTree1 = False : VerifyData_Run2 = False : ResetTree2 = False
-            ElseIf VerifyDataIsOK_Run2 OrElse NewCompEvent_Run2 OrElse SaveOptions_Run2 OrElse UpdateMainMenuItems9_Run2 OrElse VerifyData_Run2 Then
+                closeOss = False : dropOss = False : ResetTree2 = False
+            ElseIf dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
                 'There is at least one <UnSaved-Activity> that will be lost
                 'Call to open form-closure
-                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, UnSavedForms)
+                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, UnSavedForms)
                 UserResponce = NewfrmN1a.ShowDialog() : NewfrmN1a.Dispose()
             End If
         End If
@@ -610,9 +610,9 @@ ExitThisSub:
 
         If UserResponce <> DialogResult.Cancel Then
             ' Unlike ProcessUserInputSwap, the forms are released whenever the response is not
-            ' Cancel, without checking the Run1 flags first.
-            ReleaseOpenForms1(Me.Name, 1, VerifyDataIsOK_Run1, NewCompEvent_Run1, SaveOptions_Run1, UpdateMainMenuItems9_Run1, ResetTree1, UpdateRaceAndEventForms_Run1, UpdateStartListForm_Run1, UpdateFinalRankingAndScoreSheets_Run1)
-            ReleaseOpenForms2(Me.Name, 1, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, ReDefinePhase1_Run2, ReDefinePhase2_Run2, ResetTree2_Run2)
+            ' Cancel, without checking the close flags first.
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If UserResponce <> DialogResult.Cancel Then
@@ -652,23 +652,23 @@ ExitThisSub:
         '----------------------
         Dim UserResponce As DialogResult = DialogResult.None
         '----------------------
-        Dim VerifyDataIsOK_Run1 As Boolean = False
-        Dim NewCompEvent_Run1 As Boolean = False
-        Dim SaveOptions_Run1 As Boolean = False
-        Dim UpdateMainMenuItems9_Run1 As Boolean = False
-        Dim ResetTree1 As Boolean = False
-        Dim UpdateRaceAndEventForms_Run1 As Boolean = False
-        Dim UpdateStartListForm_Run1 As Boolean = False
-        Dim UpdateFinalRankingAndScoreSheets_Run1 As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
         '----------------------
-        Dim VerifyDataIsOK_Run2 As Boolean = False
-        Dim NewCompEvent_Run2 As Boolean = False
-        Dim SaveOptions_Run2 As Boolean = False
-        Dim UpdateMainMenuItems9_Run2 As Boolean = False
-        Dim VerifyData_Run2 As Boolean = False
-        Dim ReDefinePhase1_Run2 As Boolean = False
-        Dim ReDefinePhase2_Run2 As Boolean = False
-        Dim ResetTree2_Run2 As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         '----------------------
         Dim ResetTree2 As Boolean = False
         '----------------------
@@ -684,18 +684,18 @@ ExitThisSub:
 
         If UserResponce <> DialogResult.Cancel Then
             If Comp.FormIsSaved(6) Then
-                VerifyData_Run2 = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
+                dropOss = True : UnSavedForms(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
-            If ResetTree2 OrElse VerifyData_Run2 Then ResetTree1 = True
+            If ResetTree2 OrElse dropOss Then closeOss = True
             '-------------
-            If Comp.FormIsSaved(14) Then UpdateFinalRankingAndScoreSheets_Run1 = True
+            If Comp.FormIsSaved(14) Then closeTimeArena = True
         End If
 
         If UserResponce = DialogResult.OK Or UserResponce = DialogResult.None Then
-            If VerifyDataIsOK_Run2 OrElse NewCompEvent_Run2 OrElse SaveOptions_Run2 OrElse UpdateMainMenuItems9_Run2 OrElse VerifyData_Run2 Then
+            If dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
                 'There is at least one <UnSaved-Activity> that will be lost
                 'Call to open form-closure
-                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, UnSavedForms)
+                Dim NewfrmN1a As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, UnSavedForms)
                 UserResponce = NewfrmN1a.ShowDialog() : NewfrmN1a.Dispose()
             ElseIf spDisSaveMsg1 Then
                 UserResponce = DialogResult.OK
@@ -709,13 +709,13 @@ ExitThisSub:
         End If
 
         If UserResponce = DialogResult.OK Then
-            If VerifyDataIsOK_Run1 OrElse
-               NewCompEvent_Run1 OrElse
-               SaveOptions_Run1 OrElse
-               UpdateMainMenuItems9_Run1 OrElse
-               ResetTree1 Then
-                ReleaseOpenForms1(Me.Name, 1, VerifyDataIsOK_Run1, NewCompEvent_Run1, SaveOptions_Run1, UpdateMainMenuItems9_Run1, ResetTree1, UpdateRaceAndEventForms_Run1, UpdateStartListForm_Run1, UpdateFinalRankingAndScoreSheets_Run1)
-                ReleaseOpenForms2(Me.Name, 1, VerifyDataIsOK_Run2, NewCompEvent_Run2, SaveOptions_Run2, UpdateMainMenuItems9_Run2, VerifyData_Run2, ReDefinePhase1_Run2, ReDefinePhase2_Run2, ResetTree2_Run2)
+            If closeRace OrElse
+               closeTpi OrElse
+               closeDraw OrElse
+               closeFinals OrElse
+               closeOss Then
+                ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
         End If
 
