@@ -34,25 +34,24 @@ Partial Public Class frm_Race
         ' cR is Race index, this can vary with each AfinalOnly checkbox.
         Dim DoThis As DialogResult = Windows.Forms.DialogResult.None
 
-        ' All flags start False. Only SaveInScoreBoard, SaveInOOOpenOverAllScoreSheet and
-        ' SaveInRRFravailable can change below, and the rest reach the dialog and the release
-        ' calls as False.
-        Dim SaveCompetitionRequired As Boolean = False
-        Dim SaveInOOForm As Boolean = False
-        Dim SaveInOOStartNum As Boolean = False
-        Dim SaveInOODrawNum As Boolean = False
-        Dim SaveInOOOpenOverAllScoreSheet As Boolean = False
-        Dim BringForewardChangesNeeded As Boolean = False
-        Dim SaveInOOTimeKeeping As Boolean = False
-        Dim SaveInRRFravailable As Boolean = False
-        Dim SaveInRRFHasIDs As Boolean = False
-        Dim SaveInRRFCheckedAgainstDraw As Boolean = False
-        Dim BringForewardChangesNeeded_IDs As Boolean = False
-        Dim BringForewardChangesNeeded_CheckedAgainstDraw As Boolean = False
-        Dim SaveInScoreBoard As Boolean = False
-        Dim SaveInTeamResults As Boolean = False
-        Dim SaveInDrawForm As Boolean = False
-        Dim BringForewardChangesNeeded_FlightData As Boolean = False
+        ' All flags start False. Only dropOss, closeOss and closeTimeArena can change below, and
+        ' the rest reach the dialog and the release calls as False.
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim BringForewardChangesNeeded_DrawData As Boolean = False
 
         '----------------------------------------------------------------------------------------------------------------------------
@@ -74,25 +73,25 @@ Partial Public Class frm_Race
         ' See if Cancel or OK is warrented based on certain conditions within affected forms
         '----------------------------------------------------------------------------------------------------------------------------
         If DoThis <> Windows.Forms.DialogResult.Cancel Then
-            ' A saved form 6 means the score board is affected. The text in slot 6 is handed to
+            ' A saved form 6 means the OSS slot is dropped. The text in slot 6 is handed to
             ' the confirm dialog as the reason shown for that entry.
             If Comp.FormIsSaved(6) Then
-                SaveInScoreBoard = True
+                dropOss = True
                 FormChangeRequested(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
-            ' The overall score sheet is flagged whenever the score board is, and it is passed on
+            ' The OSS form is closed whenever its slot is dropped; closeOss is passed on
             ' to ReleaseOpenForms1.
-            If BringForewardChangesNeeded_DrawData Or SaveInScoreBoard Then
-                SaveInOOOpenOverAllScoreSheet = True
+            If BringForewardChangesNeeded_DrawData Or dropOss Then
+                closeOss = True
             End If
             If Comp.FormIsSaved(14) Then
-                SaveInRRFravailable = True
+                closeTimeArena = True
             End If
             ' The confirm dialog appears only when at least one of these flags is set, and in this
             ' method that happens only when form 6 is saved. Its result replaces DoThis, so
             ' choosing Cancel there undoes the checkbox change below.
-            If SaveInRRFHasIDs Or SaveInRRFCheckedAgainstDraw Or BringForewardChangesNeeded_IDs Or BringForewardChangesNeeded_CheckedAgainstDraw Or SaveInScoreBoard Then
-                Dim SaveConfirm As New frm_SaveConfirm1a(Me.Name, SaveInRRFHasIDs, SaveInRRFCheckedAgainstDraw, BringForewardChangesNeeded_IDs, BringForewardChangesNeeded_CheckedAgainstDraw, SaveInScoreBoard, FormChangeRequested)
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
+                Dim SaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, FormChangeRequested)
                 DoThis = SaveConfirm.ShowDialog()
                 ' A form shown with ShowDialog is not disposed when it closes, so it is disposed
                 ' here after its result has been read.
@@ -119,8 +118,8 @@ Partial Public Class frm_Race
         If DoThis <> Windows.Forms.DialogResult.Cancel Then
             ' Open forms are released only after the change is accepted. On Cancel nothing is
             ' released, verified or written.
-            M4x.ReleaseOpenForms1(Me.Name, 1, SaveCompetitionRequired, SaveInOOForm, SaveInOOStartNum, SaveInOODrawNum, SaveInOOOpenOverAllScoreSheet, BringForewardChangesNeeded, SaveInOOTimeKeeping, SaveInRRFravailable)
-            M4x.ReleaseOpenForms2(Me.Name, 1, SaveInRRFHasIDs, SaveInRRFCheckedAgainstDraw, BringForewardChangesNeeded_IDs, BringForewardChangesNeeded_CheckedAgainstDraw, SaveInScoreBoard, SaveInTeamResults, SaveInDrawForm, BringForewardChangesNeeded_FlightData)
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If DoThis <> Windows.Forms.DialogResult.Cancel Then
