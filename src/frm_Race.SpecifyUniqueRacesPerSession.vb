@@ -26,17 +26,17 @@ Partial Public Class frm_Race
         Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
         Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
         Dim frm_SaveConfirm6Loaded As Boolean = False
-        Dim frm_SaveConfirm1aExecuted As Boolean = False
-        Dim frm_SaveConfirm2Executed As Boolean = False
-        Dim frm_SaveConfirm1bExecuted As Boolean = False
-        Dim frm_SaveConfirm1cExecuted As Boolean = False
-        Dim OLSSs_provisionalExecuted As Boolean = False
-        Dim frm_SaveConfirm4Executed As Boolean = False
-        Dim frm_SaveConfirm5Executed As Boolean = False
-        Dim frm_SaveConfirm3aExecuted As Boolean = False
-        Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-        Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-        Dim frm_SaveConfirm6Executed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
         ' VB sizes an array by its upper bound, so the array has sp_TotNumFormsInSlot + 1 entries,
         ' from 0 to sp_TotNumFormsInSlot. Index 6 is used for the Online Score Sheets note,
         ' matching FormIsSaved(6).
@@ -117,11 +117,11 @@ Partial Public Class frm_Race
 #End Region
 #Region "Release Unneeded Oject Files"
         If UserConfirmsChanges <> DialogResult.Cancel Then
-            ' All Executed flags are still False in this method when they are passed here.
-            M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+            ' All close and drop flags are still False in this method when they are passed here.
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             'Datamodule 2 & 3 Related
-            M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+            M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
         End If
 #End Region
@@ -183,17 +183,17 @@ Partial Public Class frm_Race
         Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
         Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
         Dim frm_SaveConfirm6Loaded As Boolean = False
-        Dim frm_SaveConfirm1aExecuted As Boolean = False
-        Dim frm_SaveConfirm2Executed As Boolean = False
-        Dim frm_SaveConfirm1bExecuted As Boolean = False
-        Dim frm_SaveConfirm1cExecuted As Boolean = False
-        Dim OLSSs_provisionalExecuted As Boolean = False
-        Dim frm_SaveConfirm4Executed As Boolean = False
-        Dim frm_SaveConfirm5Executed As Boolean = False
-        Dim frm_SaveConfirm3aExecuted As Boolean = False
-        Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-        Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-        Dim frm_SaveConfirm6Executed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
         Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
         Dim SimpleActivityStr As String = "Updating a Tie-Break Race"
 
@@ -251,10 +251,10 @@ Partial Public Class frm_Race
 #End Region
 #Region "Release Unneeded Oject Files"
         If UserConfirmsChanges <> DialogResult.Cancel Then
-            M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             'Datamodule 2 & 3 Related
-            M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+            M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
         End If
 #End Region
@@ -368,17 +368,17 @@ Partial Public Class frm_Race
         Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
         Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
         Dim frm_SaveConfirm6Loaded As Boolean = False
-        Dim frm_SaveConfirm1aExecuted As Boolean = False
-        Dim frm_SaveConfirm2Executed As Boolean = False
-        Dim frm_SaveConfirm1bExecuted As Boolean = False
-        Dim frm_SaveConfirm1cExecuted As Boolean = False
-        Dim OLSSs_provisionalExecuted As Boolean = False
-        Dim frm_SaveConfirm4Executed As Boolean = False
-        Dim frm_SaveConfirm5Executed As Boolean = False
-        Dim frm_SaveConfirm3aExecuted As Boolean = False
-        Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-        Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-        Dim frm_SaveConfirm6Executed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
         Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
         Dim SimpleActivityStr As String = "Updating the number of Races in the Race List"
 
@@ -484,10 +484,10 @@ Partial Public Class frm_Race
 #End Region
 #Region "Release Unneeded Oject Files"
         If UserConfirmsChanges <> DialogResult.Cancel Then
-            M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             'Datamodule 2 & 3 Related
-            M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+            M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
         End If
 #End Region
@@ -542,17 +542,17 @@ Partial Public Class frm_Race
             Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
             Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
             Dim frm_SaveConfirm6Loaded As Boolean = False
-            Dim frm_SaveConfirm1aExecuted As Boolean = False
-            Dim frm_SaveConfirm2Executed As Boolean = False
-            Dim frm_SaveConfirm1bExecuted As Boolean = False
-            Dim frm_SaveConfirm1cExecuted As Boolean = False
-            Dim OLSSs_provisionalExecuted As Boolean = False
-            Dim frm_SaveConfirm4Executed As Boolean = False
-            Dim frm_SaveConfirm5Executed As Boolean = False
-            Dim frm_SaveConfirm3aExecuted As Boolean = False
-            Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-            Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-            Dim frm_SaveConfirm6Executed As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeDraw As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
             Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
             Dim SimpleActivityStr As String = "Specify Individual Number of Races per Session On/Off"
 
@@ -708,10 +708,10 @@ Partial Public Class frm_Race
             End If 'cancel
 
             If UserConfirmsChanges <> DialogResult.Cancel Then
-                M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+                M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
                 'Datamodule 2 & 3 Related
-                M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+                M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
             End If
 
@@ -772,17 +772,17 @@ Partial Public Class frm_Race
             Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
             Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
             Dim frm_SaveConfirm6Loaded As Boolean = False
-            Dim frm_SaveConfirm1aExecuted As Boolean = False
-            Dim frm_SaveConfirm2Executed As Boolean = False
-            Dim frm_SaveConfirm1bExecuted As Boolean = False
-            Dim frm_SaveConfirm1cExecuted As Boolean = False
-            Dim OLSSs_provisionalExecuted As Boolean = False
-            Dim frm_SaveConfirm4Executed As Boolean = False
-            Dim frm_SaveConfirm5Executed As Boolean = False
-            Dim frm_SaveConfirm3aExecuted As Boolean = False
-            Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-            Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-            Dim frm_SaveConfirm6Executed As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeDraw As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
             Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
             Dim SimpleActivityStr As String = "Specify Individual Number of Races in a Session"
 
@@ -852,10 +852,10 @@ Partial Public Class frm_Race
             End If 'cancel
 
             If UserConfirmsChanges <> DialogResult.Cancel Then
-                M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+                M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
                 'Datamodule 2 & 3 Related
-                M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+                M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
             End If
 
@@ -916,17 +916,17 @@ Partial Public Class frm_Race
             Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
             Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
             Dim frm_SaveConfirm6Loaded As Boolean = False
-            Dim frm_SaveConfirm1aExecuted As Boolean = False
-            Dim frm_SaveConfirm2Executed As Boolean = False
-            Dim frm_SaveConfirm1bExecuted As Boolean = False
-            Dim frm_SaveConfirm1cExecuted As Boolean = False
-            Dim OLSSs_provisionalExecuted As Boolean = False
-            Dim frm_SaveConfirm4Executed As Boolean = False
-            Dim frm_SaveConfirm5Executed As Boolean = False
-            Dim frm_SaveConfirm3aExecuted As Boolean = False
-            Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-            Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-            Dim frm_SaveConfirm6Executed As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeDraw As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
             Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
             Dim SimpleActivityStr As String = "Swap or Reverse Races On/Off"
 
@@ -1035,10 +1035,10 @@ Partial Public Class frm_Race
 #End Region
 #Region "Release Unneeded Oject Files"
             If UserConfirmsChanges <> DialogResult.Cancel Then
-                M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+                M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
                 'Datamodule 2 & 3 Related
-                M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+                M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
 
             End If
 #End Region
@@ -1101,17 +1101,17 @@ Partial Public Class frm_Race
             Dim frm_SaveConfirm_Time1_2Loaded As Boolean = False
             Dim frm_SaveConfirm_Odds3ALoaded As Boolean = False
             Dim frm_SaveConfirm6Loaded As Boolean = False
-            Dim frm_SaveConfirm1aExecuted As Boolean = False
-            Dim frm_SaveConfirm2Executed As Boolean = False
-            Dim frm_SaveConfirm1bExecuted As Boolean = False
-            Dim frm_SaveConfirm1cExecuted As Boolean = False
-            Dim OLSSs_provisionalExecuted As Boolean = False
-            Dim frm_SaveConfirm4Executed As Boolean = False
-            Dim frm_SaveConfirm5Executed As Boolean = False
-            Dim frm_SaveConfirm3aExecuted As Boolean = False
-            Dim frm_SaveConfirm_Time1_2Executed As Boolean = False
-            Dim frm_SaveConfirm_Odds3AExecuted As Boolean = False
-            Dim frm_SaveConfirm6Executed As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeDraw As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
             Dim InputErrorNotes(M12.sp_TotNumFormsInSlot) As String
             Dim SimpleActivityStr As String = "Swap or Reverse Races On/Off"
 
@@ -1194,9 +1194,9 @@ Partial Public Class frm_Race
 #End Region
 #Region "Release Unneeded Oject Files"
             If UserConfirmsChanges <> DialogResult.Cancel Then
-                M4x.ReleaseOpenForms1(Me.Name, 1, frm_SaveConfirm1aExecuted, frm_SaveConfirm2Executed, frm_SaveConfirm1bExecuted, frm_SaveConfirm1cExecuted, OLSSs_provisionalExecuted, frm_SaveConfirm4Executed, frm_SaveConfirm5Executed, frm_SaveConfirm3aExecuted)
+                M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
                 'Datamodule 2 & 3 Related
-                M4x.ReleaseOpenForms2(Me.Name, 1, frm_SaveConfirm_Time1_2Executed, frm_SaveConfirm_Odds3AExecuted, frm_SaveConfirm6Executed, False, False, False, False, False)
+                M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, False, False, False, False, False)
             End If
 #End Region
 #Region "Verify and Update compeition information file"
