@@ -19,23 +19,23 @@ Partial Public Class frm_TPI
 
         Const THIS_FORM_ID As Integer = 1
 
-        Dim InitialUserOnlySelects As Boolean
-        Dim ReleaseVerifyDataShort As Boolean
-        Dim ReleaseVerifyDataMedium As Boolean
-        Dim ReleaseVerifyDataLong As Boolean
-        Dim ReleaseLoadUnitStartListsShort As Boolean
-        Dim ReleaseLoadUnitStartListsLong As Boolean
-        Dim ReleaseUpdateUnitsOrderFromStartList_S As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
 
-        Dim PreSaveRequired_1a As Boolean
-        Dim PreSaveRequired_2 As Boolean
-        Dim PreSaveRequired_OrderStuff As Boolean
-        Dim PreSaveRequired_5 As Boolean
-        Dim PreSaveRequired_4 As Boolean
-        Dim PreSaveRequired_6 As Boolean
-        Dim PreSaveRequired_Excluded As Boolean
-        Dim PreSaveRequired_14 As Boolean
-        Dim PreSaveRequired_Other As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropSigns As Boolean
+        Dim dropFinals As Boolean
+        Dim dropDraw As Boolean
+        Dim dropOss As Boolean
+        Dim dropWorkers As Boolean
+        Dim closeTimeArena As Boolean
+        Dim dropTimeArena As Boolean
         ' Indexed by form number, so it must have a slot for the highest form number that stores a
         ' message.
         Dim SaveMsgsApproved(sp_TotNumFormsInSlot) As String
@@ -52,21 +52,21 @@ Partial Public Class frm_TPI
 
         If UserOption <> DialogResult.Cancel Then
             If Comp.FormIsSaved(14) Then
-                PreSaveRequired_14 = True
+                closeTimeArena = True
             End If
         End If
         'Save confirmation....saving....excluded items....etc.
         If UserOption <> DialogResult.Cancel Then
-            ' PreSaveRequired_14 is not part of this test; it only reaches ReleaseOpenForms1.
-            If PreSaveRequired_1a Or PreSaveRequired_2 Or PreSaveRequired_4 Or PreSaveRequired_5 Or PreSaveRequired_6 Then
+            ' closeTimeArena is not part of this test; it only reaches ReleaseOpenForms1.
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
 
                 Dim FormSaveConfirm As New frm_SaveConfirm1a( _
                  Me.Name, _
-                 PreSaveRequired_1a, _
-                 PreSaveRequired_2, _
-                 PreSaveRequired_4, _
-                 PreSaveRequired_5, _
-                 PreSaveRequired_6, _
+                 dropRace, _
+                 dropTpi, _
+                 dropDraw, _
+                 dropFinals, _
+                 dropOss, _
                  SaveMsgsApproved)
 
                 UserOption = FormSaveConfirm.ShowDialog()
@@ -273,25 +273,25 @@ Partial Public Class frm_TPI
         If UserOption <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name, _
              THIS_FORM_ID, _
-             InitialUserOnlySelects, _
-             ReleaseVerifyDataShort, _
-             ReleaseVerifyDataMedium, _
-             ReleaseVerifyDataLong, _
-             ReleaseLoadUnitStartListsShort, _
-             ReleaseLoadUnitStartListsLong, _
-             ReleaseUpdateUnitsOrderFromStartList_S, _
-             PreSaveRequired_14)
+             closeRace, _
+             closeTpi, _
+             closeDraw, _
+             closeFinals, _
+             closeOss, _
+             closeSigns, _
+             closeWorkers, _
+             closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, _
              THIS_FORM_ID, _
-             PreSaveRequired_1a, _
-             PreSaveRequired_2, _
-             PreSaveRequired_4, _
-             PreSaveRequired_5, _
-             PreSaveRequired_6, _
-             PreSaveRequired_OrderStuff, _
-             PreSaveRequired_Excluded, _
-             PreSaveRequired_Other)
+             dropRace, _
+             dropTpi, _
+             dropDraw, _
+             dropFinals, _
+             dropOss, _
+             dropSigns, _
+             dropWorkers, _
+             dropTimeArena)
         End If
 
 
@@ -330,23 +330,23 @@ Partial Public Class frm_TPI
         Dim UserOption As DialogResult = DialogResult.None
         Const THIS_FORM_ID As Integer = 1
 
-        Dim InitialUserOnlySelects As Boolean
-        Dim ReleaseVerifyDataShort As Boolean
-        Dim ReleaseVerifyDataMedium As Boolean
-        Dim ReleaseVerifyDataLong As Boolean
-        Dim ReleaseLoadUnitStartListsShort As Boolean
-        Dim ReleaseLoadUnitStartListsLong As Boolean
-        Dim ReleaseUpdateUnitsOrderFromStartList_S As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
+        Dim closeDraw As Boolean
+        Dim closeFinals As Boolean
+        Dim closeOss As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
 
-        Dim PreSaveRequired_1a As Boolean
-        Dim PreSaveRequired_2 As Boolean
-        Dim PreSaveRequired_OrderStuff As Boolean
-        Dim PreSaveRequired_5 As Boolean
-        Dim PreSaveRequired_4 As Boolean
-        Dim PreSaveRequired_6 As Boolean
-        Dim PreSaveRequired_Excluded As Boolean
-        Dim PreSaveRequired_14 As Boolean
-        Dim PreSaveRequired_Other As Boolean
+        Dim dropRace As Boolean
+        Dim dropTpi As Boolean
+        Dim dropSigns As Boolean
+        Dim dropFinals As Boolean
+        Dim dropDraw As Boolean
+        Dim dropOss As Boolean
+        Dim dropWorkers As Boolean
+        Dim closeTimeArena As Boolean
+        Dim dropTimeArena As Boolean
         Dim SaveMsgsApproved(sp_TotNumFormsInSlot) As String
 
 
@@ -358,44 +358,44 @@ Partial Public Class frm_TPI
         End If
 
 
-        ' Each later form that is already saved sets three things at once. It sets a pre-save flag
-        ' and a release flag, and stores a message under the same form number in SaveMsgsApproved
+        ' Each later form that is already saved sets three things at once. It sets a drop flag
+        ' and a close flag, and stores a message under the same form number in SaveMsgsApproved
         ' for the confirmation dialog.
         If UserOption <> DialogResult.Cancel Then
             If Comp.FormIsSaved(4) Then
-                PreSaveRequired_4 = True
-                ReleaseVerifyDataMedium = True
+                dropDraw = True
+                closeDraw = True
                 SaveMsgsApproved(4) = "Bringing forward bulk reading of participants to the Draw is currently not supported."
 
             End If
             If Comp.FormIsSaved(5) Then
-                PreSaveRequired_5 = True
-                ReleaseVerifyDataLong = True
+                dropFinals = True
+                closeFinals = True
                 SaveMsgsApproved(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported."
 
             End If
             If Comp.FormIsSaved(6) Then
-                PreSaveRequired_6 = True
-                ReleaseLoadUnitStartListsShort = True
+                dropOss = True
+                closeOss = True
                 SaveMsgsApproved(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
 
             End If
             If Comp.FormIsSaved(14) Then
-                PreSaveRequired_14 = True
+                closeTimeArena = True
             End If
         End If
 
         'Save confirmation....saving....excluded items....etc.
         If UserOption <> DialogResult.Cancel Then
-            If PreSaveRequired_1a Or PreSaveRequired_2 Or PreSaveRequired_4 Or PreSaveRequired_5 Or PreSaveRequired_6 Then
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
 
                 Dim FormSaveConfirm As New frm_SaveConfirm1a( _
                  Me.Name, _
-                 PreSaveRequired_1a, _
-                 PreSaveRequired_2, _
-                 PreSaveRequired_4, _
-                 PreSaveRequired_5, _
-                 PreSaveRequired_6, _
+                 dropRace, _
+                 dropTpi, _
+                 dropDraw, _
+                 dropFinals, _
+                 dropOss, _
                  SaveMsgsApproved)
 
                 ' Cancel from the confirmation dialog stops the import before any folder is
@@ -524,25 +524,25 @@ Partial Public Class frm_TPI
         If UserOption <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name, _
              THIS_FORM_ID, _
-             InitialUserOnlySelects, _
-             ReleaseVerifyDataShort, _
-             ReleaseVerifyDataMedium, _
-             ReleaseVerifyDataLong, _
-             ReleaseLoadUnitStartListsShort, _
-             ReleaseLoadUnitStartListsLong, _
-             ReleaseUpdateUnitsOrderFromStartList_S, _
-             PreSaveRequired_14)
+             closeRace, _
+             closeTpi, _
+             closeDraw, _
+             closeFinals, _
+             closeOss, _
+             closeSigns, _
+             closeWorkers, _
+             closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, _
              THIS_FORM_ID, _
-             PreSaveRequired_1a, _
-             PreSaveRequired_2, _
-             PreSaveRequired_4, _
-             PreSaveRequired_5, _
-             PreSaveRequired_6, _
-             PreSaveRequired_OrderStuff, _
-             PreSaveRequired_Excluded, _
-             PreSaveRequired_Other)
+             dropRace, _
+             dropTpi, _
+             dropDraw, _
+             dropFinals, _
+             dropOss, _
+             dropSigns, _
+             dropWorkers, _
+             dropTimeArena)
         End If
 
         If UserOption <> DialogResult.Cancel Then
