@@ -17,7 +17,7 @@ Partial Public Class frm_TPI
      ByVal e As System.EventArgs) _
      Handles btn_ReconfigureInputPanels.Click
 
-        Const THIS_FORM_ID As Integer = 1
+        Const FORM_ROW As Integer = 1
 
         Dim closeRace As Boolean
         Dim closeTpi As Boolean
@@ -44,7 +44,7 @@ Partial Public Class frm_TPI
         Dim UserOption As DialogResult = DialogResult.None
 
 
-        If PreFormsClosed(THIS_FORM_ID) Then
+        If PreFormsClosed(FORM_ROW) Then
             PreFormsClosedMsg()
             UserOption = DialogResult.Cancel
         End If
@@ -272,7 +272,7 @@ Partial Public Class frm_TPI
 
         If UserOption <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name, _
-             THIS_FORM_ID, _
+             FORM_ROW, _
              closeRace, _
              closeTpi, _
              closeDraw, _
@@ -283,7 +283,7 @@ Partial Public Class frm_TPI
              closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, _
-             THIS_FORM_ID, _
+             FORM_ROW, _
              dropRace, _
              dropTpi, _
              dropDraw, _
@@ -328,7 +328,7 @@ Partial Public Class frm_TPI
 
         Dim ActivityDescription As String = "Read RegForms"
         Dim UserOption As DialogResult = DialogResult.None
-        Const THIS_FORM_ID As Integer = 1
+        Const FORM_ROW As Integer = 1
 
         Dim closeRace As Boolean
         Dim closeTpi As Boolean
@@ -523,7 +523,7 @@ Partial Public Class frm_TPI
 
         If UserOption <> DialogResult.Cancel Then
             ReleaseOpenForms1(Me.Name, _
-             THIS_FORM_ID, _
+             FORM_ROW, _
              closeRace, _
              closeTpi, _
              closeDraw, _
@@ -534,7 +534,7 @@ Partial Public Class frm_TPI
              closeTimeArena)
 
             ReleaseOpenForms2(Me.Name, _
-             THIS_FORM_ID, _
+             FORM_ROW, _
              dropRace, _
              dropTpi, _
              dropDraw, _
