@@ -25,23 +25,23 @@ Partial Public Class frm_TPI
         Dim RowNumber As Integer
         Dim ResponseFromSaveConfirmBox As DialogResult = Windows.Forms.DialogResult.None
 
-        Dim frm4Changed As Boolean = False
-        Dim frm5Changed As Boolean = False
-        Dim frm6Changed As Boolean = False
-        Dim frm7Changed As Boolean = False
-        Dim frm8Changed As Boolean = False
-        Dim frm9Changed As Boolean = False
-        Dim frm10Changed As Boolean = False
-        Dim frm11Changed As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
 
-        Dim frm16Changed As Boolean = False
-        Dim frm17Changed As Boolean = False
-        Dim frm18Changed As Boolean = False
-        Dim frm19Changed As Boolean = False
-        Dim frm20Changed As Boolean = False
-        Dim frm21Changed As Boolean = False
-        Dim frm22Changed As Boolean = False
-        Dim frm23Changed As Boolean = False
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
 
         Dim NumNewEntries As Integer
         Dim NumNewEntriesLastPage As Integer
@@ -74,30 +74,30 @@ Partial Public Class frm_TPI
 
         If ResponseFromSaveConfirmBox <> Windows.Forms.DialogResult.Cancel Then
 
-            ' A saved form 4 marks forms 6 and 18 as changed, so they are released below and the
+            ' A saved form 4 sets closeDraw and dropDraw, so the Draw is released below and the
             ' user is warned first.
             If Comp.FormIsSaved(4) Then
-                frm18Changed = True
-                frm6Changed = True
+                dropDraw = True
+                closeDraw = True
                 ChangeOrder(4) = "Bringing forward bulk reading of participants to the Draw is currently not supported."
             End If
 
             If Comp.FormIsSaved(5) Then
-                frm7Changed = True
-                frm19Changed = True
+                closeFinals = True
+                dropFinals = True
                 ChangeOrder(5) = "Bringing forward updates to the (Semi-)Final Configuration is currently not supported."
             End If
 
             If Comp.FormIsSaved(6) Then
-                frm8Changed = True
-                frm20Changed = True
+                closeOss = True
+                dropOss = True
                 ChangeOrder(6) = "Bringing forward updates to the Online Score Sheets is currently not supported."
             End If
 
-            ' The confirm box only appears when one of the 16–20 flags is set. Choosing Cancel
+            ' The confirm box only appears when one of dropRace to dropOss is set. Choosing Cancel
             ' there stops the import.
-            If frm16Changed Or frm17Changed Or frm18Changed Or frm19Changed Or frm20Changed Then
-                Dim FormSaveConfirm As New frm_SaveConfirm1a(Me.Name, frm16Changed, frm17Changed, frm18Changed, frm19Changed, frm20Changed, ChangeOrder)
+            If dropRace Or dropTpi Or dropDraw Or dropFinals Or dropOss Then
+                Dim FormSaveConfirm As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, ChangeOrder)
                 ResponseFromSaveConfirmBox = FormSaveConfirm.ShowDialog
                 FormSaveConfirm.Dispose()
             End If
@@ -423,10 +423,10 @@ Partial Public Class frm_TPI
         If ResponseFromSaveConfirmBox <> Windows.Forms.DialogResult.Cancel Then
             ' Only the flags set above from forms 4 to 6 can be true here. The rest are passed as
             ' false.
-            ReleaseOpenForms1(Me.Name, 1, frm4Changed, frm5Changed, frm6Changed, _
-                              frm7Changed, frm8Changed, frm9Changed, frm10Changed, frm11Changed)
-            ReleaseOpenForms2(Me.Name, 1, frm16Changed, frm17Changed, frm18Changed, _
-                              frm19Changed, frm20Changed, frm21Changed, frm22Changed, frm23Changed)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
         End If
 
         If ResponseFromSaveConfirmBox <> Windows.Forms.DialogResult.Cancel Then
