@@ -81,22 +81,22 @@ Partial Public Class frm_TPI
         ' each form name in 'FormCode' MUST be spelled the SAME on EVERY form (i.e. "ClassesCodeUsed") !!!
 
         Dim ResultFromSaveConfDialog As DialogResult = DialogResult.None
-        Dim FormCode_01Saved As Boolean = False                         'SAVED flag
-        Dim FormCode_02Saved As Boolean = False
-        Dim FormCode_04Saved As Boolean = False
-        Dim FormCode_05Saved As Boolean = False
-        Dim FormCode_06Saved As Boolean = False
-        Dim FormCode_11Saved As Boolean = False
-        Dim FormCode_13Saved As Boolean = False
-        Dim FormCode_14Saved As Boolean = False
-        Dim ModifyFormCode_01 As Boolean = False                         'modifiable flag
-        Dim ModifyFormCode_02 As Boolean = False
-        Dim ModifyFormCode_04 As Boolean = False
-        Dim ModifyFormCode_05 As Boolean = False
-        Dim ModifyFormCode_06 As Boolean = False
-        Dim ModifyFormCode_11 As Boolean = False
-        Dim ModifyFormCode_12 As Boolean = False
-        Dim ModifyFormCode_13 As Boolean = False
+        Dim closeRace As Boolean = False                         'close flags (ReleaseOpenForms1)
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False                         'drop flags (ReleaseOpenForms2)
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
 
         ' SaveWarnings is indexed by form code. Codes 4, 5 and 6 are written, so
         ' sp_TotNumFormsInSlot must be at least 6.
@@ -122,43 +122,43 @@ Partial Public Class frm_TPI
 
 
         ' Forms 4, 5 and 6 get both flags and a warning, because deleting everyone invalidates
-        ' them. Form 14 only gets its saved flag, with no warning.
+        ' them. Form 14 only gets its close flag, with no warning.
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
             ' examine forms for SAVED flag and flag those not saved for messageBox
 
             'logic to set flag for each form not saved, so its default can be flipped
             If Comp.FormIsSaved(4) Then
-                FormCode_04Saved = True
-                ModifyFormCode_04 = True
+                closeDraw = True
+                dropDraw = True
                 SaveWarnings(4) = "When all the participants are deleted the Draw must be deleted as well"
             End If
 
             If Comp.FormIsSaved(5) Then
-                FormCode_05Saved = True
-                ModifyFormCode_05 = True
+                closeFinals = True
+                dropFinals = True
                 SaveWarnings(5) = "When all the participants are deleted the " & _
                     "(Semi-)Final Configuration must be deleted as well"
             End If
 
             If Comp.FormIsSaved(6) Then                                  'check if form is saved
-                FormCode_06Saved = True                                 'if so set flag to TRUE
-                ModifyFormCode_06 = True
+                closeOss = True                                 'if so set flag to TRUE
+                dropOss = True
                 SaveWarnings(6) = "When all the participants are deleted the " & _
                      "Online Score Sheets must be deleted as well"
             End If
 
             If Comp.FormIsSaved(14) Then
-                FormCode_14Saved = True
+                closeTimeArena = True
             End If
 
             'call saveConfirmation dialog if necessary
-            If ModifyFormCode_01 Or ModifyFormCode_02 Or ModifyFormCode_04 Or _
-            ModifyFormCode_05 Or ModifyFormCode_06 Then
+            If dropRace Or dropTpi Or dropDraw Or _
+            dropFinals Or dropOss Then
 
-                ' The confirm dialog is shown only when a form is flagged as modifiable. Its
+                ' The confirm dialog is shown only when a drop flag is set. Its
                 ' result replaces the earlier one, so Cancel there stops the action.
-                Dim ft2 As New frm_SaveConfirm1a(Me.Name, ModifyFormCode_01, ModifyFormCode_02, _
-                                                  ModifyFormCode_04, ModifyFormCode_05, ModifyFormCode_06, SaveWarnings)
+                Dim ft2 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, _
+                                                  dropDraw, dropFinals, dropOss, SaveWarnings)
                 ResultFromSaveConfDialog = ft2.ShowDialog
                 ' A form shown with ShowDialog is not disposed when it closes, so it is disposed
                 ' here.
@@ -185,15 +185,14 @@ Partial Public Class frm_TPI
         End If     ' if block for dialogue box result
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
-            ' ReleaseOpenForms1 takes the saved flags and ReleaseOpenForms2 takes the modifiable
-            ' flags. The two lists differ: the saved flags include 14 but not 12, and the
-            ' modifiable flags include 12 but not 14. Argument positions must be kept.
-            ReleaseOpenForms1(Me.Name, 1, FormCode_01Saved, FormCode_02Saved, FormCode_04Saved, _
-                              FormCode_05Saved, FormCode_06Saved, FormCode_11Saved, _
-                              FormCode_13Saved, FormCode_14Saved)
-            ReleaseOpenForms2(Me.Name, 1, ModifyFormCode_01, ModifyFormCode_02, ModifyFormCode_04, _
-                              ModifyFormCode_05, ModifyFormCode_06, ModifyFormCode_11, _
-                              ModifyFormCode_12, ModifyFormCode_13)
+            ' ReleaseOpenForms1 takes the close flags and ReleaseOpenForms2 takes the drop flags,
+            ' each in slot order (Race, TPI, Draw, Finals, OSS, Signs, workers, TimeArena).
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, _
+                              closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, _
+                              dropWorkers, dropTimeArena)
         End If
 
 
@@ -220,22 +219,22 @@ Partial Public Class frm_TPI
         ' each form name in 'FormCode' MUST be spelled the SAME on EVERY form (i.e. "ClassesCodeUsed") !!!
 
         Dim ResultFromSaveConfDialog As DialogResult = DialogResult.None
-        Dim FormCode_01Saved As Boolean = False                         'SAVED flag
-        Dim FormCode_02Saved As Boolean = False
-        Dim FormCode_04Saved As Boolean = False
-        Dim FormCode_05Saved As Boolean = False
-        Dim FormCode_06Saved As Boolean = False
-        Dim FormCode_11Saved As Boolean = False
-        Dim FormCode_13Saved As Boolean = False
-        Dim FormCode_14Saved As Boolean = False
-        Dim ModifyFormCode_01 As Boolean = False                         'modifiable flag
-        Dim ModifyFormCode_02 As Boolean = False
-        Dim ModifyFormCode_04 As Boolean = False
-        Dim ModifyFormCode_05 As Boolean = False
-        Dim ModifyFormCode_06 As Boolean = False
-        Dim ModifyFormCode_11 As Boolean = False
-        Dim ModifyFormCode_12 As Boolean = False
-        Dim ModifyFormCode_13 As Boolean = False
+        Dim closeRace As Boolean = False                         'close flags (ReleaseOpenForms1)
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False                         'drop flags (ReleaseOpenForms2)
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim TPIaltered As Boolean = False                           'Change variables w/ same name on this form to local!
         Dim ReuseOfTPIdeleted As Boolean = False
         Dim OSSaltered As Boolean = False
@@ -356,49 +355,49 @@ Partial Public Class frm_TPI
                     FormName4 = DeletedTPI_ID
                     FormName5 = "N/A"
                 Else
-                    ModifyFormCode_04 = True
+                    dropDraw = True
                     SaveWarnings(4) = "Removing this " & Comp.DisplayTypeSingel(False) & " will leave one heat empty."
                 End If
             End If          ' end form_04
 
             If Comp.FormIsSaved(5) Then
-                FormCode_05Saved = True
-                ModifyFormCode_05 = True
+                closeFinals = True
+                dropFinals = True
                 SaveWarnings(5) = "Bringing forward updates to the " & _
                 "(Semi-)Final Configuration is currently not supported"
             End If
 
             If Comp.FormIsSaved(6) Then                                  'check if form is saved
-                ModifyFormCode_06 = True
+                dropOss = True
                 SaveWarnings(6) = "Bringing forward updates to the " & _
                      "Online Score Sheets is currently not supported."
             End If
 
 
-            ' Form 4 is passed to ReleaseOpenForms1 as saved whenever the Draw is either adjusted
-            ' or only flagged with a warning.
-            If TPIaltered Or ModifyFormCode_04 Then
-                FormCode_04Saved = True
+            ' The Draw is closed (closeDraw) whenever it is either adjusted or only flagged with a
+            ' warning.
+            If TPIaltered Or dropDraw Then
+                closeDraw = True
             End If
 
-            If ReuseOfTPIdeleted Or ModifyFormCode_05 Then
-                FormCode_05Saved = True
+            If ReuseOfTPIdeleted Or dropFinals Then
+                closeFinals = True
             End If
 
-            If OSSaltered Or ModifyFormCode_06 Then
-                FormCode_06Saved = True
+            If OSSaltered Or dropOss Then
+                closeOss = True
             End If
 
             If Comp.FormIsSaved(14) Then
-                FormCode_14Saved = True
+                closeTimeArena = True
             End If
 
             'call saveConfirmation dialog if necessary
-            If ModifyFormCode_01 Or ModifyFormCode_02 Or ModifyFormCode_04 Or _
-            ModifyFormCode_05 Or ModifyFormCode_06 Then
+            If dropRace Or dropTpi Or dropDraw Or _
+            dropFinals Or dropOss Then
 
-                Dim ft2 As New frm_SaveConfirm1a(Me.Name, ModifyFormCode_01, ModifyFormCode_02, _
-                                                  ModifyFormCode_04, ModifyFormCode_05, ModifyFormCode_06, SaveWarnings)
+                Dim ft2 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, _
+                                                  dropDraw, dropFinals, dropOss, SaveWarnings)
                 ResultFromSaveConfDialog = ft2.ShowDialog
                 ft2.Dispose()
             End If
@@ -420,12 +419,12 @@ Partial Public Class frm_TPI
         End If     ' if block for dialogue box result
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, FormCode_01Saved, FormCode_02Saved, FormCode_04Saved, _
-                              FormCode_05Saved, FormCode_06Saved, FormCode_11Saved, _
-                              FormCode_13Saved, FormCode_14Saved)
-            ReleaseOpenForms2(Me.Name, 1, ModifyFormCode_01, ModifyFormCode_02, ModifyFormCode_04, _
-                              ModifyFormCode_05, ModifyFormCode_06, ModifyFormCode_11, _
-                              ModifyFormCode_12, ModifyFormCode_13)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, _
+                              closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, _
+                              dropWorkers, dropTimeArena)
         End If
 
 
@@ -479,22 +478,22 @@ Partial Public Class frm_TPI
         ' each form name in 'FormCode' MUST be spelled the SAME on EVERY form (i.e. "ClassesCodeUsed") !!!
 
         Dim ResultFromSaveConfDialog As DialogResult = DialogResult.None
-        Dim FormCode_01Saved As Boolean = False                         'SAVED flag
-        Dim FormCode_02Saved As Boolean = False
-        Dim FormCode_04Saved As Boolean = False
-        Dim FormCode_05Saved As Boolean = False
-        Dim FormCode_06Saved As Boolean = False
-        Dim FormCode_11Saved As Boolean = False
-        Dim FormCode_13Saved As Boolean = False
-        Dim FormCode_14Saved As Boolean = False
-        Dim ModifyFormCode_01 As Boolean = False                         'modifiable flag
-        Dim ModifyFormCode_02 As Boolean = False
-        Dim ModifyFormCode_04 As Boolean = False
-        Dim ModifyFormCode_05 As Boolean = False
-        Dim ModifyFormCode_06 As Boolean = False
-        Dim ModifyFormCode_11 As Boolean = False
-        Dim ModifyFormCode_12 As Boolean = False
-        Dim ModifyFormCode_13 As Boolean = False
+        Dim closeRace As Boolean = False                         'close flags (ReleaseOpenForms1)
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False                         'drop flags (ReleaseOpenForms2)
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim TPIaltered As Boolean = False                           'Change variables w/ same name on this form to local!
         Dim ReuseOfTPIdeleted As Boolean = False                    'used to capture a scenario where the Compfile might need updating at the end
         Dim NewUnitChracteristic As Boolean = False                 'used to capture a scenario where the Compfile might need updating at the end
@@ -558,7 +557,7 @@ Partial Public Class frm_TPI
                 ' Draw, and a warning is shown instead.
                 MaxNumLines = Comp.NumHeats(1) * 8
                 If Comp.TotNumTPIs = MaxNumLines Then
-                    ModifyFormCode_04 = True
+                    dropDraw = True
                     SaveWarnings(4) = "All heats have already the maximum allowed number of lines."
                 Else
                     TPIaltered = True                                                   ' allow for a change of TPIname
@@ -572,41 +571,41 @@ Partial Public Class frm_TPI
             End If
 
             If Comp.FormIsSaved(5) Then
-                FormCode_05Saved = True
-                ModifyFormCode_05 = True
+                closeFinals = True
+                dropFinals = True
                 SaveWarnings(5) = "Bringing forward updates to the " & _
                 "(Semi-)Final Configuration is currently not supported"
             End If
 
             If Comp.FormIsSaved(6) Then                                  'check if form is saved
-                ModifyFormCode_06 = True
+                dropOss = True
                 SaveWarnings(6) = "Bringing forward updates to the " & _
                      "Online Score Sheets is currently not supported."
             End If
 
 
-            If TPIaltered Or ModifyFormCode_04 Then
-                FormCode_04Saved = True
+            If TPIaltered Or dropDraw Then
+                closeDraw = True
             End If
 
-            If ReuseOfTPIdeleted Or ModifyFormCode_05 Then
-                FormCode_05Saved = True
+            If ReuseOfTPIdeleted Or dropFinals Then
+                closeFinals = True
             End If
 
-            If NewUnitChracteristic Or ModifyFormCode_06 Then
-                FormCode_06Saved = True
+            If NewUnitChracteristic Or dropOss Then
+                closeOss = True
             End If
 
             If Comp.FormIsSaved(14) Then
-                FormCode_14Saved = True
+                closeTimeArena = True
             End If
 
             'call saveConfirmation dialog if necessary
-            If ModifyFormCode_01 Or ModifyFormCode_02 Or ModifyFormCode_04 Or _
-            ModifyFormCode_05 Or ModifyFormCode_06 Then
+            If dropRace Or dropTpi Or dropDraw Or _
+            dropFinals Or dropOss Then
 
-                Dim ft2 As New frm_SaveConfirm1a(Me.Name, ModifyFormCode_01, ModifyFormCode_02, _
-                                                  ModifyFormCode_04, ModifyFormCode_05, ModifyFormCode_06, SaveWarnings)
+                Dim ft2 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, _
+                                                  dropDraw, dropFinals, dropOss, SaveWarnings)
                 ResultFromSaveConfDialog = ft2.ShowDialog
                 ft2.Dispose()
             End If
@@ -642,12 +641,12 @@ Partial Public Class frm_TPI
 
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, FormCode_01Saved, FormCode_02Saved, FormCode_04Saved, _
-                              FormCode_05Saved, FormCode_06Saved, FormCode_11Saved, _
-                              FormCode_13Saved, FormCode_14Saved)
-            ReleaseOpenForms2(Me.Name, 1, ModifyFormCode_01, ModifyFormCode_02, ModifyFormCode_04, _
-                              ModifyFormCode_05, ModifyFormCode_06, ModifyFormCode_11, _
-                              ModifyFormCode_12, ModifyFormCode_13)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, _
+                              closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, _
+                              dropWorkers, dropTimeArena)
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
@@ -700,22 +699,22 @@ Partial Public Class frm_TPI
         If sp_FormIsLoading(3) Then Exit Sub
 
         Dim ResultFromSaveConfDialog As DialogResult = DialogResult.None
-        Dim FormCode_01Saved As Boolean = False                         'SAVED flag
-        Dim FormCode_02Saved As Boolean = False
-        Dim FormCode_04Saved As Boolean = False
-        Dim FormCode_05Saved As Boolean = False
-        Dim FormCode_06Saved As Boolean = False
-        Dim FormCode_11Saved As Boolean = False
-        Dim FormCode_13Saved As Boolean = False
-        Dim FormCode_14Saved As Boolean = False
-        Dim ModifyFormCode_01 As Boolean = False                         'modifiable flag
-        Dim ModifyFormCode_02 As Boolean = False
-        Dim ModifyFormCode_04 As Boolean = False
-        Dim ModifyFormCode_05 As Boolean = False
-        Dim ModifyFormCode_06 As Boolean = False
-        Dim ModifyFormCode_11 As Boolean = False
-        Dim ModifyFormCode_12 As Boolean = False
-        Dim ModifyFormCode_13 As Boolean = False
+        Dim closeRace As Boolean = False                         'close flags (ReleaseOpenForms1)
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False                         'drop flags (ReleaseOpenForms2)
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim SaveWarnings(sp_TotNumFormsInSlot) As String  ' array to hold warnings
         Dim sMsgHead As String = "Enable or Disable the use of Rider Start Numbers"
 
@@ -730,15 +729,15 @@ Partial Public Class frm_TPI
             ' examine forms for SAVED flag and flag those not saved for messageBox
 
             If Comp.FormIsSaved(14) Then                                  'check if form is saved, if so set flag to TRUE
-                FormCode_14Saved = True
+                closeTimeArena = True
             End If
 
 
             'call saveConfirmation dialog if necessary
-            If ModifyFormCode_01 Or ModifyFormCode_02 Or ModifyFormCode_04 Or _
-            ModifyFormCode_05 Or ModifyFormCode_06 Then
-                Dim ft2 As New frm_SaveConfirm1a(Me.Name, ModifyFormCode_01, ModifyFormCode_02, _
-                                                  ModifyFormCode_04, ModifyFormCode_05, ModifyFormCode_06, SaveWarnings)
+            If dropRace Or dropTpi Or dropDraw Or _
+            dropFinals Or dropOss Then
+                Dim ft2 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, _
+                                                  dropDraw, dropFinals, dropOss, SaveWarnings)
                 ResultFromSaveConfDialog = ft2.ShowDialog
                 ft2.Dispose()
             End If
@@ -804,12 +803,12 @@ Partial Public Class frm_TPI
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, FormCode_01Saved, FormCode_02Saved, FormCode_04Saved, _
-                              FormCode_05Saved, FormCode_06Saved, FormCode_11Saved, _
-                              FormCode_13Saved, FormCode_14Saved)
-            ReleaseOpenForms2(Me.Name, 1, ModifyFormCode_01, ModifyFormCode_02, ModifyFormCode_04, _
-                              ModifyFormCode_05, ModifyFormCode_06, ModifyFormCode_11, _
-                              ModifyFormCode_12, ModifyFormCode_13)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, _
+                              closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, _
+                              dropWorkers, dropTimeArena)
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
@@ -840,22 +839,22 @@ Partial Public Class frm_TPI
 
     Private Sub btn_ReconfigureStartNumbers_Click(sender As System.Object, e As System.EventArgs) Handles btn_ReconfigureStartNumbers.Click
         Dim ResultFromSaveConfDialog As DialogResult = DialogResult.None
-        Dim FormCode_01Saved As Boolean = False                         'SAVED flag
-        Dim FormCode_02Saved As Boolean = False
-        Dim FormCode_04Saved As Boolean = False
-        Dim FormCode_05Saved As Boolean = False
-        Dim FormCode_06Saved As Boolean = False
-        Dim FormCode_11Saved As Boolean = False
-        Dim FormCode_13Saved As Boolean = False
-        Dim FormCode_14Saved As Boolean = False
-        Dim ModifyFormCode_01 As Boolean = False                         'modifiable flag
-        Dim ModifyFormCode_02 As Boolean = False
-        Dim ModifyFormCode_04 As Boolean = False
-        Dim ModifyFormCode_05 As Boolean = False
-        Dim ModifyFormCode_06 As Boolean = False
-        Dim ModifyFormCode_11 As Boolean = False
-        Dim ModifyFormCode_12 As Boolean = False
-        Dim ModifyFormCode_13 As Boolean = False
+        Dim closeRace As Boolean = False                         'close flags (ReleaseOpenForms1)
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
+        Dim dropRace As Boolean = False                         'drop flags (ReleaseOpenForms2)
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
         Dim SaveWarnings(sp_TotNumFormsInSlot) As String  ' array to hold warnings
         Dim sMsgHead As String = "Reconfigure Start Numbers"
 
@@ -869,15 +868,15 @@ Partial Public Class frm_TPI
             ' examine forms for SAVED flag and flag those not saved for messageBox
 
             If Comp.FormIsSaved(14) Then                                  'check if form is saved, if so set flag to TRUE
-                FormCode_14Saved = True
+                closeTimeArena = True
             End If
 
             'call saveConfirmation dialog if necessary
-            If ModifyFormCode_01 Or ModifyFormCode_02 Or ModifyFormCode_04 Or _
-            ModifyFormCode_05 Or ModifyFormCode_06 Then
+            If dropRace Or dropTpi Or dropDraw Or _
+            dropFinals Or dropOss Then
 
-                Dim ft2 As New frm_SaveConfirm1a(Me.Name, ModifyFormCode_01, ModifyFormCode_02, _
-                                                  ModifyFormCode_04, ModifyFormCode_05, ModifyFormCode_06, SaveWarnings)
+                Dim ft2 As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, _
+                                                  dropDraw, dropFinals, dropOss, SaveWarnings)
                 ResultFromSaveConfDialog = ft2.ShowDialog
                 ft2.Dispose()
             End If
@@ -906,12 +905,12 @@ Partial Public Class frm_TPI
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, FormCode_01Saved, FormCode_02Saved, FormCode_04Saved, _
-                              FormCode_05Saved, FormCode_06Saved, FormCode_11Saved, _
-                              FormCode_13Saved, FormCode_14Saved)
-            ReleaseOpenForms2(Me.Name, 1, ModifyFormCode_01, ModifyFormCode_02, ModifyFormCode_04, _
-                              ModifyFormCode_05, ModifyFormCode_06, ModifyFormCode_11, _
-                              ModifyFormCode_12, ModifyFormCode_13)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, _
+                              closeFinals, closeOss, closeSigns, _
+                              closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, _
+                              dropFinals, dropOss, dropSigns, _
+                              dropWorkers, dropTimeArena)
         End If
 
         If ResultFromSaveConfDialog <> DialogResult.Cancel Then
