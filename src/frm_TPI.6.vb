@@ -752,33 +752,33 @@ Partial Public Class frm_TPI
         'UserResponce - The User's response to Save Warning Message:
         'SaveMsgSuppress - The user has suppressed the Save Warning Message
         'FormsClosed - True if the Sub has closed OR false if it has not been closed.
-        'PteFormClosed - Logic value indicating if the Sub has the potential to close one or more forms.
-        'FormsOpened - Logic value indicating if a Sub has opened one or more forms. If it has the FormsOpend = True. Otherwise if FormsOpened = False
+        'closeRace - passed to ReleaseOpenForms1: True closes the Race form.
+        'closeTpi - passed to ReleaseOpenForms1: True closes the TPI form.
         'GrandPrixSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
         'GrandPrixFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
-        'LadderSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
+        'closeFinals - passed to ReleaseOpenForms1: True closes the Finals form.
         'LadderFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
-        'SourceSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
+        'closeOss - passed to ReleaseOpenForms1: True closes the OSS form.
         'SourceFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
         'PreviousSlotNum - The pervious slot number before any save
-        'DrawDegFormOutOfDate - Logic value indicating if the form that displays the Draw has an out-of-date drawing
-        'SourceDefFormOutOfDate - Logic value indicating if the form that displays the Draws Source Defenitions has out-of-date data
-        'OssDegFormOutOfDate - Logic value indicating if the form that displays the draws Outcome Specification Sets has out-of-date data
+        'closeSigns - passed to ReleaseOpenForms1: True closes the Signs form.
+        'closeWorkers - passed to ReleaseOpenForms1: True closes the AP and AR worker forms.
+        'closeTimeArena - passed to ReleaseOpenForms1: True closes the TimeArena form.
 
 
         'DECLARE GENERAL PURPOSE VARAIBLES
         Dim UserResponce As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
-        Dim PteFormClosed As Boolean
-        Dim FormsOpened As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
         Dim GrandPrixSaveFlag As Boolean
         Dim GrandPrixFormOpen As Boolean
-        Dim LadderSaveFlag As Boolean
+        Dim closeFinals As Boolean
         Dim LadderFormOpen As Boolean
-        Dim SourceSaveFlag As Boolean
+        Dim closeOss As Boolean
         Dim SourceFormOpen As Boolean
-        Dim DrawDegFormOutOfDate As Boolean
-        Dim SourceDefFormOutOfDate As Boolean
-        Dim OssDegFormOutOfDate As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
         Dim PreviousSlotNum(M12.sp_TotNumFormsInSlot) As String
         Dim MsgText As String
         Dim Flag As String
@@ -904,7 +904,7 @@ Partial Public Class frm_TPI
             'FLAGS WERE CHANGED (NO NEED TO CHECK IF A FLAG ALREADY EXISTS)
 
             'RELEASE WINDOWS CLOSED BY this ROUTINE
-            M4x.ReleaseOpenForms1(Me.Name, 1, PteFormClosed, FormsOpened, GrandPrixSaveFlag, LadderSaveFlag, SourceSaveFlag, DrawDegFormOutOfDate, SourceDefFormOutOfDate, OssDegFormOutOfDate)
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, GrandPrixSaveFlag, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             'RELEASE WINDOWS THAT THIS ROUTINE OPENED
             '..no Forms to open
@@ -1014,33 +1014,33 @@ Partial Public Class frm_TPI
         'UserResponce - The User's response to Save Warning Message:
         'SaveMsgSuppress - The user has suppressed the Save Warning Message
         'FormsClosed - True if the Sub has closed OR false if it has not been closed.
-        'PteFormClosed - Logic value indicating if the Sub has the potential to close one or more forms.
-        'FormsOpened - Logic value indicating if a Sub has opened one or more forms. If it has the FormsOpend = True. Otherwise if FormsOpened = False
+        'closeRace - passed to ReleaseOpenForms1: True closes the Race form.
+        'closeTpi - passed to ReleaseOpenForms1: True closes the TPI form.
         'GrandPrixSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
         'GrandPrixFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
-        'LadderSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
+        'closeFinals - passed to ReleaseOpenForms1: True closes the Finals form.
         'LadderFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
-        'SourceSaveFlag - Logic value indicating if Grand Prix data has been changed requiring a save.
+        'closeOss - passed to ReleaseOpenForms1: True closes the OSS form.
         'SourceFormOpen - Logic value indicating if the Grand Prix Form is open waiting for a save.
         'PreviousSlotNum - The pervious slot number before any save
-        'DrawDegFormOutOfDate - Logic value indicating if the form that displays the Draw has an out-of-date drawing
-        'SourceDefFormOutOfDate - Logic value indicating if the form that displays the Draws Source Defenitions has out-of-date data
-        'OssDegFormOutOfDate - Logic value indicating if the form that displays the draws Outcome Specification Sets has out-of-date data
+        'closeSigns - passed to ReleaseOpenForms1: True closes the Signs form.
+        'closeWorkers - passed to ReleaseOpenForms1: True closes the AP and AR worker forms.
+        'closeTimeArena - passed to ReleaseOpenForms1: True closes the TimeArena form.
 
 
         'DECLARE GENERAL PURPOSE VARAIBLES
         Dim UserResponce As System.Windows.Forms.DialogResult = Windows.Forms.DialogResult.None
-        Dim PteFormClosed As Boolean
-        Dim FormsOpened As Boolean
+        Dim closeRace As Boolean
+        Dim closeTpi As Boolean
         Dim GrandPrixSaveFlag As Boolean
         Dim GrandPrixFormOpen As Boolean
-        Dim LadderSaveFlag As Boolean
+        Dim closeFinals As Boolean
         Dim LadderFormOpen As Boolean
-        Dim SourceSaveFlag As Boolean
+        Dim closeOss As Boolean
         Dim SourceFormOpen As Boolean
-        Dim DrawDegFormOutOfDate As Boolean
-        Dim SourceDefFormOutOfDate As Boolean
-        Dim OssDegFormOutOfDate As Boolean
+        Dim closeSigns As Boolean
+        Dim closeWorkers As Boolean
+        Dim closeTimeArena As Boolean
         Dim PreviousSlotNum(M12.sp_TotNumFormsInSlot) As String
         ' This text labels the user activity entry recorded at the end, whatever the outcome.
         Dim MsgText As String = "Move a " & Comp.DisplayTypeSingel(False)
@@ -1082,7 +1082,7 @@ Partial Public Class frm_TPI
         'BEFORE VERIFYING AND SAVING DATA, CHECK IF ANY OTHER APPLICAPLE FORMS NEED TO BE BOUGHT FORWARD
         If UserResponce <> Windows.Forms.DialogResult.Cancel Then
 
-            If PteFormClosed = False AndAlso FormsOpened = False Then
+            If closeRace = False AndAlso closeTpi = False Then
 
 
                 '------------------------------------------------------------------------------------------------
@@ -1126,7 +1126,7 @@ Partial Public Class frm_TPI
         If UserResponce <> Windows.Forms.DialogResult.Cancel Then
 
             'RELEASE WINDOWS CLOSED BY this ROUTINE
-            M4x.ReleaseOpenForms1(Me.Name, 1, PteFormClosed, FormsOpened, GrandPrixSaveFlag, LadderSaveFlag, SourceSaveFlag, DrawDegFormOutOfDate, SourceDefFormOutOfDate, OssDegFormOutOfDate)
+            M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, GrandPrixSaveFlag, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
 
             'RELEASE WINDOWS THAT THIS ROUTINE OPENED
             '..no Forms to open
