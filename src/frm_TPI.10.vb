@@ -6,24 +6,24 @@ Partial Public Class frm_TPI
         'PRE PROCESSING PHASE #1
 
         Dim ReturnValue As DialogResult = Windows.Forms.DialogResult.None
-        Dim CloseBaseModuleForm As Boolean = False
-        Dim OpenRiderModuleForm As Boolean = False
-        Dim OpenUnitModuleForm As Boolean = False
-        Dim CloseRiderModuleDetailForm As Boolean = False
-        Dim SubDataModuleResetNeedeOnClose As Boolean = False
-        Dim UnitModuleResetNeedeByNewUnitRiderAdded As Boolean = False
-        Dim CloseSubDataToolsharingPartnerForm As Boolean = False
-        Dim FormIsSavedFlag As Boolean = False
+        Dim closeRace As Boolean = False
+        Dim closeTpi As Boolean = False
+        Dim closeDraw As Boolean = False
+        Dim closeFinals As Boolean = False
+        Dim closeOss As Boolean = False
+        Dim closeSigns As Boolean = False
+        Dim closeWorkers As Boolean = False
+        Dim closeTimeArena As Boolean = False
 
-        'ProcessUserInputSubData Open Form Flags
-        Dim CloseSubDataSingleForm As Boolean = False
-        Dim CloseSubDataModuleForm As Boolean = False
-        Dim CloseSubDataSpareRiderForm As Boolean = False
-        Dim CloseSubDataToolsharingGroomForm As Boolean = False
-        Dim CloseSubDataHourseForm As Boolean = False
-        Dim OpenSubDataSingleForm As Boolean = False
-        Dim OpenSubDataModuleForm As Boolean = False
-        Dim OpenSubDataHourseForm As Boolean = False
+        'Slots to drop (ReleaseOpenForms2)
+        Dim dropRace As Boolean = False
+        Dim dropTpi As Boolean = False
+        Dim dropDraw As Boolean = False
+        Dim dropFinals As Boolean = False
+        Dim dropOss As Boolean = False
+        Dim dropSigns As Boolean = False
+        Dim dropWorkers As Boolean = False
+        Dim dropTimeArena As Boolean = False
 
         ' A VB array declared with upper bound sp_TotNumFormsInSlot holds sp_TotNumFormsInSlot + 1
         ' entries, from 0 to that bound.
@@ -45,13 +45,13 @@ Partial Public Class frm_TPI
         If ReturnValue <> Windows.Forms.DialogResult.Cancel Then
             ' The saved state is read before any field is changed and then passed to
             ' ReleaseOpenForms1.
-            If Comp.FormIsSaved(14) = True Then FormIsSavedFlag = True
+            If Comp.FormIsSaved(14) = True Then closeTimeArena = True
 
-            If CloseSubDataSingleForm = True Or CloseSubDataModuleForm = True Or CloseSubDataSpareRiderForm = True Or
-                CloseSubDataToolsharingGroomForm = True Or CloseSubDataHourseForm = True Then
+            If dropRace = True Or dropTpi = True Or dropDraw = True Or
+                dropFinals = True Or dropOss = True Then
                 Dim OverRideFormx As New frm_SaveConfirm1a(Me.Name,
-                    CloseSubDataSingleForm, CloseSubDataModuleForm, CloseSubDataSpareRiderForm,
-                    CloseSubDataToolsharingGroomForm, CloseSubDataHourseForm, RowSelected)
+                    dropRace, dropTpi, dropDraw,
+                    dropFinals, dropOss, RowSelected)
                 ReturnValue = OverRideFormx.ShowDialog()
                 OverRideFormx.Dispose()
             End If
@@ -134,12 +134,12 @@ Partial Public Class frm_TPI
         End If
 
         If ReturnValue <> Windows.Forms.DialogResult.Cancel Then
-            ReleaseOpenForms1(Me.Name, 1, CloseBaseModuleForm, OpenRiderModuleForm, OpenUnitModuleForm,
-                 CloseRiderModuleDetailForm, SubDataModuleResetNeedeOnClose, UnitModuleResetNeedeByNewUnitRiderAdded,
-                 CloseSubDataToolsharingPartnerForm, FormIsSavedFlag)
-            ReleaseOpenForms2(Me.Name, 1, CloseSubDataSingleForm, CloseSubDataModuleForm, CloseSubDataSpareRiderForm,
-                 CloseSubDataToolsharingGroomForm, CloseSubDataHourseForm, OpenSubDataSingleForm,
-                 OpenSubDataModuleForm, OpenSubDataHourseForm)
+            ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw,
+                 closeFinals, closeOss, closeSigns,
+                 closeWorkers, closeTimeArena)
+            ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw,
+                 dropFinals, dropOss, dropSigns,
+                 dropWorkers, dropTimeArena)
         End If
 
         If ReturnValue <> Windows.Forms.DialogResult.Cancel Then
