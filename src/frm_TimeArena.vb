@@ -1116,25 +1116,25 @@ Public Class frm_TimeArena
         If ThisFormIsLoading = False Then
 
             Dim UserResponse As DialogResult = Nothing
-            Dim BackupRequired As Boolean = False
-            Dim ArchiveRequired As Boolean = False
+            Dim dropTimeArena As Boolean = False
+            Dim dropWorkers As Boolean = False
 
-            Dim PrintHTMLReportRequired As Boolean = False
-            Dim PrintPdfReportRequired As Boolean = False
-            Dim ExportSsReportRequired As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeDraw As Boolean = False
 
-            Dim UpdateRequiredDrawPage As Boolean = False
-            Dim ExtractPointsPage As Boolean = False
-            Dim UpdateRequiredRndRbinPage As Boolean = False
-            Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinScorePg1OverviewPdf As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
 
-            Dim UpdateRequiredStartLocPage As Boolean = False
-            Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-            Dim UpdateRequiredScoreMultiDayPage As Boolean = False
-            Dim UpdateRequiredFinalPage As Boolean = False
-            Dim UpdateRequiredMedalsPage As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
+            Dim dropFinals As Boolean = False
+            Dim dropOss As Boolean = False
+            Dim dropSigns As Boolean = False
 
             Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
 
@@ -1187,9 +1187,9 @@ Public Class frm_TimeArena
 
             End If
 
-            If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                Call M4x.ReleaseOpenForms2(Me.Name, 1, UpdateRequiredRndRbinScorePg1OverviewPdf, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredScoreMultiDayPage, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, ArchiveRequired, BackupRequired)
+            If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
         End If
     End Sub
@@ -1225,26 +1225,26 @@ Public Class frm_TimeArena
         If ThisFormIsLoading = False Then
 
             Dim UserResponse As DialogResult = Nothing
-            Dim BackupRequired As Boolean = False
-            Dim ArchiveRequired As Boolean = False
+            Dim dropTimeArena As Boolean = False
+            Dim dropDraw As Boolean = False
 
-            Dim PrintHTMLReportRequired As Boolean = False
-            Dim PrintPdfReportRequired As Boolean = False
-            Dim ExportSsReportRequired As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeDraw As Boolean = False
 
-            Dim UpdateRequiredDrawPage As Boolean = False
-            Dim ExtractPointsPage As Boolean = False
-            Dim UpdateRequiredRndRbinPage As Boolean = False
-            Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
 
-            Dim UpdateRequiredStartLocPage As Boolean = False
-            Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-            Dim UpdateRequiredFinalPage As Boolean = False
-            Dim UpdateRequiredMedalsPage As Boolean = False
+            Dim dropFinals As Boolean = False
+            Dim dropOss As Boolean = False
+            Dim dropSigns As Boolean = False
+            Dim dropWorkers As Boolean = False
 
-            Dim PrevStartTimeFound As Boolean = False
-            Dim NextStartTimeFound As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropRace As Boolean = False
 
             Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
             Dim Msg As String = "Update Default Start Time"
@@ -1253,9 +1253,9 @@ Public Class frm_TimeArena
 
             If UserResponse <> DialogResult.Cancel Then
 
-                If NextStartTimeFound OrElse PrevStartTimeFound OrElse ArchiveRequired OrElse UpdateRequiredStartLocPage OrElse UpdateRequiredStartLocSheetsPdf Then
+                If dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
 
-                    Dim MyDialog As New frm_SaveConfirm1a(Me.Name, NextStartTimeFound, PrevStartTimeFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, ActionMsgArray)
+                    Dim MyDialog As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, ActionMsgArray)
 
                     UserResponse = MyDialog.ShowDialog()
 
@@ -1359,9 +1359,9 @@ Public Class frm_TimeArena
 
             End If
 
-            If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                Call M4x.ReleaseOpenForms2(Me.Name, 1, NextStartTimeFound, PrevStartTimeFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, BackupRequired)
+            If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
 
             ' The comp file is written on every committed value change.
@@ -1407,25 +1407,25 @@ Public Class frm_TimeArena
         If ThisFormIsLoading = False Then
 
             Dim UserResponse As DialogResult = Nothing
-            Dim BackupRequired As Boolean = False
-            Dim ArchiveRequired As Boolean = False
+            Dim dropTimeArena As Boolean = False
+            Dim dropWorkers As Boolean = False
 
-            Dim PrintHTMLReportRequired As Boolean = False
-            Dim PrintPdfReportRequired As Boolean = False
-            Dim ExportSsReportRequired As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeDraw As Boolean = False
 
-            Dim UpdateRequiredDrawPage As Boolean = False
-            Dim ExtractPointsPage As Boolean = False
-            Dim UpdateRequiredRndRbinPage As Boolean = False
-            Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinScorePg1OverviewPdf As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
+            Dim dropRace As Boolean = False
 
-            Dim UpdateRequiredStartLocPage As Boolean = False
-            Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-            Dim UpdateRequiredScoreMultiDayPage As Boolean = False
-            Dim UpdateRequiredFinalPage As Boolean = False
-            Dim UpdateRequiredMedalsPage As Boolean = False
+            Dim dropTpi As Boolean = False
+            Dim dropDraw As Boolean = False
+            Dim dropFinals As Boolean = False
+            Dim dropOss As Boolean = False
+            Dim dropSigns As Boolean = False
 
             Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
 
@@ -1478,9 +1478,9 @@ Public Class frm_TimeArena
 
             End If
 
-            If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                Call M4x.ReleaseOpenForms2(Me.Name, 1, UpdateRequiredRndRbinScorePg1OverviewPdf, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredScoreMultiDayPage, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, ArchiveRequired, BackupRequired)
+            If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
         End If
     End Sub
@@ -1516,26 +1516,26 @@ Public Class frm_TimeArena
             DoNotPaint = True
 
             Dim UserResponse As DialogResult = Nothing
-            Dim BackupRequired As Boolean = False
-            Dim ArchiveRequired As Boolean = False
+            Dim dropTimeArena As Boolean = False
+            Dim dropDraw As Boolean = False
 
-            Dim PrintHTMLReportRequired As Boolean = False
-            Dim PrintPdfReportRequired As Boolean = False
-            Dim ExportSsReportRequired As Boolean = False
+            Dim closeTpi As Boolean = False
+            Dim closeRace As Boolean = False
+            Dim closeDraw As Boolean = False
 
-            Dim UpdateRequiredDrawPage As Boolean = False
-            Dim ExtractPointsPage As Boolean = False
-            Dim UpdateRequiredRndRbinPage As Boolean = False
-            Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-            Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
+            Dim closeFinals As Boolean = False
+            Dim closeOss As Boolean = False
+            Dim closeSigns As Boolean = False
+            Dim closeWorkers As Boolean = False
+            Dim closeTimeArena As Boolean = False
 
-            Dim UpdateRequiredStartLocPage As Boolean = False
-            Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-            Dim UpdateRequiredFinalPage As Boolean = False
-            Dim UpdateRequiredMedalsPage As Boolean = False
+            Dim dropFinals As Boolean = False
+            Dim dropOss As Boolean = False
+            Dim dropSigns As Boolean = False
+            Dim dropWorkers As Boolean = False
 
-            Dim PrevArenaFound As Boolean = False
-            Dim NextArenaFound As Boolean = False
+            Dim dropRace As Boolean = False
+            Dim dropTpi As Boolean = False
 
             Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
             Dim Msg As String = "Enable or Disable the use of Specifying an Arena"
@@ -1544,9 +1544,9 @@ Public Class frm_TimeArena
 
             If UserResponse <> DialogResult.Cancel Then
 
-                If PrevArenaFound OrElse NextArenaFound OrElse ArchiveRequired OrElse UpdateRequiredStartLocPage OrElse UpdateRequiredStartLocSheetsPdf Then
+                If dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
 
-                    Dim MyDialog As New frm_SaveConfirm1a(Me.Name, PrevArenaFound, NextArenaFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, ActionMsgArray)
+                    Dim MyDialog As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, ActionMsgArray)
 
                     UserResponse = MyDialog.ShowDialog()
 
@@ -1573,9 +1573,9 @@ Public Class frm_TimeArena
                 End If
             End If
 
-            If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                Call M4x.ReleaseOpenForms2(Me.Name, 1, PrevArenaFound, NextArenaFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, BackupRequired)
+            If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
             End If
 
             If UserResponse <> DialogResult.Cancel Then
@@ -1644,25 +1644,25 @@ Public Class frm_TimeArena
             If GlobalUpdateInProgress = False Then
 
                 Dim UserResponse As DialogResult = Nothing
-                Dim BackupRequired As Boolean = False
-                Dim ArchiveRequired As Boolean = False
+                Dim dropTimeArena As Boolean = False
+                Dim dropWorkers As Boolean = False
 
-                Dim PrintHTMLReportRequired As Boolean = False
-                Dim PrintPdfReportRequired As Boolean = False
-                Dim ExportSsReportRequired As Boolean = False
+                Dim closeTpi As Boolean = False
+                Dim closeRace As Boolean = False
+                Dim closeDraw As Boolean = False
 
-                Dim UpdateRequiredDrawPage As Boolean = False
-                Dim ExtractPointsPage As Boolean = False
-                Dim UpdateRequiredRndRbinPage As Boolean = False
-                Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-                Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
-                Dim UpdateRequiredRndRbinScorePg1OverviewPdf As Boolean = False
+                Dim closeFinals As Boolean = False
+                Dim closeOss As Boolean = False
+                Dim closeSigns As Boolean = False
+                Dim closeWorkers As Boolean = False
+                Dim closeTimeArena As Boolean = False
+                Dim dropRace As Boolean = False
 
-                Dim UpdateRequiredStartLocPage As Boolean = False
-                Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-                Dim UpdateRequiredScoreMultiDayPage As Boolean = False
-                Dim UpdateRequiredFinalPage As Boolean = False
-                Dim UpdateRequiredMedalsPage As Boolean = False
+                Dim dropTpi As Boolean = False
+                Dim dropDraw As Boolean = False
+                Dim dropFinals As Boolean = False
+                Dim dropOss As Boolean = False
+                Dim dropSigns As Boolean = False
 
                 Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
                 Dim Msg As String = "Updating Default Start Weekday"
@@ -1679,9 +1679,9 @@ Public Class frm_TimeArena
 
                 End If
 
-                If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                    Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                    Call M4x.ReleaseOpenForms2(Me.Name, 1, UpdateRequiredRndRbinScorePg1OverviewPdf, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredScoreMultiDayPage, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, ArchiveRequired, BackupRequired)
+                If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                    Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                    Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
                 End If
 
                 If UserResponse <> DialogResult.Cancel Then
@@ -1717,26 +1717,26 @@ Public Class frm_TimeArena
                 If ThisFormIsLoading = False Then
 
                     Dim UserResponse As DialogResult = Nothing
-                    Dim BackupRequired As Boolean = False
-                    Dim ArchiveRequired As Boolean = False
+                    Dim dropTimeArena As Boolean = False
+                    Dim dropDraw As Boolean = False
 
-                    Dim PrintHTMLReportRequired As Boolean = False
-                    Dim PrintPdfReportRequired As Boolean = False
-                    Dim ExportSsReportRequired As Boolean = False
+                    Dim closeTpi As Boolean = False
+                    Dim closeRace As Boolean = False
+                    Dim closeDraw As Boolean = False
 
-                    Dim UpdateRequiredDrawPage As Boolean = False
-                    Dim ExtractPointsPage As Boolean = False
-                    Dim UpdateRequiredRndRbinPage As Boolean = False
-                    Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-                    Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
+                    Dim closeFinals As Boolean = False
+                    Dim closeOss As Boolean = False
+                    Dim closeSigns As Boolean = False
+                    Dim closeWorkers As Boolean = False
+                    Dim closeTimeArena As Boolean = False
 
-                    Dim UpdateRequiredStartLocPage As Boolean = False
-                    Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-                    Dim UpdateRequiredFinalPage As Boolean = False
-                    Dim UpdateRequiredMedalsPage As Boolean = False
+                    Dim dropFinals As Boolean = False
+                    Dim dropOss As Boolean = False
+                    Dim dropSigns As Boolean = False
+                    Dim dropWorkers As Boolean = False
 
-                    Dim PrevStartTimeFound As Boolean = False
-                    Dim NextStartTimeFound As Boolean = False
+                    Dim dropTpi As Boolean = False
+                    Dim dropRace As Boolean = False
 
                     Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
                     Dim Msg As String = "Update Default Start Time"
@@ -1745,9 +1745,9 @@ Public Class frm_TimeArena
 
                     If UserResponse <> DialogResult.Cancel Then
 
-                        If NextStartTimeFound OrElse PrevStartTimeFound OrElse ArchiveRequired OrElse UpdateRequiredStartLocPage OrElse UpdateRequiredStartLocSheetsPdf Then
+                        If dropRace OrElse dropTpi OrElse dropDraw OrElse dropFinals OrElse dropOss Then
 
-                            Dim MyDialog As New frm_SaveConfirm1a(Me.Name, NextStartTimeFound, PrevStartTimeFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, ActionMsgArray)
+                            Dim MyDialog As New frm_SaveConfirm1a(Me.Name, dropRace, dropTpi, dropDraw, dropFinals, dropOss, ActionMsgArray)
 
                             UserResponse = MyDialog.ShowDialog()
 
@@ -1794,9 +1794,9 @@ Public Class frm_TimeArena
 
                     End If
 
-                    If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                        Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                        Call M4x.ReleaseOpenForms2(Me.Name, 1, NextStartTimeFound, PrevStartTimeFound, ArchiveRequired, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, BackupRequired)
+                    If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                        Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                        Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
                     End If
 
                     If UserResponse <> DialogResult.Cancel Then
@@ -1854,25 +1854,25 @@ Public Class frm_TimeArena
             If GlobalUpdateInProgress = False Then
 
                 Dim UserResponse As DialogResult = Nothing
-                Dim BackupRequired As Boolean = False
-                Dim ArchiveRequired As Boolean = False
+                Dim dropTimeArena As Boolean = False
+                Dim dropWorkers As Boolean = False
 
-                Dim PrintHTMLReportRequired As Boolean = False
-                Dim PrintPdfReportRequired As Boolean = False
-                Dim ExportSsReportRequired As Boolean = False
+                Dim closeTpi As Boolean = False
+                Dim closeRace As Boolean = False
+                Dim closeDraw As Boolean = False
 
-                Dim UpdateRequiredDrawPage As Boolean = False
-                Dim ExtractPointsPage As Boolean = False
-                Dim UpdateRequiredRndRbinPage As Boolean = False
-                Dim UpdateRequiredRndRbinRbinResOverviewPdf As Boolean = False
-                Dim UpdateRequiredRndRbinRndResOverviewPdf As Boolean = False
-                Dim UpdateRequiredRndRbinScorePg1OverviewPdf As Boolean = False
+                Dim closeFinals As Boolean = False
+                Dim closeOss As Boolean = False
+                Dim closeSigns As Boolean = False
+                Dim closeWorkers As Boolean = False
+                Dim closeTimeArena As Boolean = False
+                Dim dropRace As Boolean = False
 
-                Dim UpdateRequiredStartLocPage As Boolean = False
-                Dim UpdateRequiredStartLocSheetsPdf As Boolean = False
-                Dim UpdateRequiredScoreMultiDayPage As Boolean = False
-                Dim UpdateRequiredFinalPage As Boolean = False
-                Dim UpdateRequiredMedalsPage As Boolean = False
+                Dim dropTpi As Boolean = False
+                Dim dropDraw As Boolean = False
+                Dim dropFinals As Boolean = False
+                Dim dropOss As Boolean = False
+                Dim dropSigns As Boolean = False
 
                 Dim ActionMsgArray(M12.sp_TotNumFormsInSlot) As String
                 Dim Msg As String = "Updating Individual Arena"
@@ -1887,9 +1887,9 @@ Public Class frm_TimeArena
 
                 End If
 
-                If UserResponse <> DialogResult.Cancel AndAlso (PrintPdfReportRequired Or PrintHTMLReportRequired Or ExportSsReportRequired Or ExtractPointsPage) Then
-                    Call M4x.ReleaseOpenForms1(Me.Name, 1, PrintPdfReportRequired, PrintHTMLReportRequired, ExportSsReportRequired, UpdateRequiredDrawPage, ExtractPointsPage, UpdateRequiredRndRbinPage, UpdateRequiredRndRbinRbinResOverviewPdf, UpdateRequiredRndRbinRndResOverviewPdf)
-                    Call M4x.ReleaseOpenForms2(Me.Name, 1, UpdateRequiredRndRbinScorePg1OverviewPdf, UpdateRequiredStartLocPage, UpdateRequiredStartLocSheetsPdf, UpdateRequiredScoreMultiDayPage, UpdateRequiredFinalPage, UpdateRequiredMedalsPage, ArchiveRequired, BackupRequired)
+                If UserResponse <> DialogResult.Cancel AndAlso (closeRace Or closeTpi Or closeDraw Or closeOss) Then
+                    Call M4x.ReleaseOpenForms1(Me.Name, 1, closeRace, closeTpi, closeDraw, closeFinals, closeOss, closeSigns, closeWorkers, closeTimeArena)
+                    Call M4x.ReleaseOpenForms2(Me.Name, 1, dropRace, dropTpi, dropDraw, dropFinals, dropOss, dropSigns, dropWorkers, dropTimeArena)
                 End If
 
                 If UserResponse <> DialogResult.Cancel Then
