@@ -2827,8 +2827,8 @@ Public Class frm_TimeArena
                 myPointArray(3) = New Point(PX(4), PY(4))
                 myPointArray(4) = New Point(PX(1), PY(1))
 
-                Using eggs As New Pen(Color.Black, CSng(2))
-                    e.Graphics.DrawLines(eggs, myPointArray)
+                Using borderPen As New Pen(Color.Black, CSng(2))
+                    e.Graphics.DrawLines(borderPen, myPointArray)
                 End Using
 
             Catch ex As Exception
@@ -2889,8 +2889,8 @@ Public Class frm_TimeArena
 
 
                         Dim pts As Point() = {New Point(PX(1), PY(1)), New Point(PX(2), PY(2)), New Point(PX(3), PY(3)), New Point(PX(4), PY(4)), New Point(PX(5), PY(5)), New Point(PX(6), PY(6))}
-                        Using eggs As New Pen(Color.Black, CSng(2))
-                            e.Graphics.DrawLines(eggs, pts)
+                        Using borderPen As New Pen(Color.Black, CSng(2))
+                            e.Graphics.DrawLines(borderPen, pts)
                         End Using
                     Next
                 Next
