@@ -23,14 +23,14 @@ Partial Public Class frm_ChOss1
         Dim s As Integer       'a simple counter
         Dim varMsgTitle As String
         Dim sessionNr As Integer
-        Dim tmphetatdd As Integer
+        Dim heatNr As Integer
         Dim TPItoBeAdded As String
         Dim tmpInt2(0) As Integer
         Dim nrAddedTPI As Integer
         Dim tmpAction As Integer
 
         sessionNr = ActiveSession
-        tmphetatdd = ActiveHeat
+        heatNr = ActiveHeat
 
         If Not ControlEnabled(GroupID("AddPrevTPI"), ActiveSession, ActiveHeat) Then
             tmpAction = 1
@@ -182,8 +182,8 @@ Partial Public Class frm_ChOss1
             Array.Sort(varRflAllTPIDraw)
 
             'Find the unusued Draw Positions
-            Dim nofon As Integer
-            nofon = 0
+            Dim numNames As Integer
+            numNames = 0
             ' A draw from the base session that appears nowhere in the current one is a previously
             ' deleted competitor that can be re-added.
             For s = 1 To NumTotSessTPIs
@@ -195,23 +195,23 @@ Partial Public Class frm_ChOss1
                     End If
                 Next z
                 If DrawExists = False Then
-                    nofon = nofon + 1
-                    ReDim Preserve varRflAddTPINames(nofon)
-                    varRflAddTPINames(nofon) = varRflAllTPIDraw(s)
+                    numNames = numNames + 1
+                    ReDim Preserve varRflAddTPINames(numNames)
+                    varRflAddTPINames(numNames) = varRflAllTPIDraw(s)
                 End If
             Next s
 
-            If nofon > 0 Then
+            If numNames > 0 Then
                 Array.Sort(varRflAddTPINames)
             End If
 
-            If nofon > 0 Then
-                ReDim Preserve varRflAddTPINames(nofon)
+            If numNames > 0 Then
+                ReDim Preserve varRflAddTPINames(numNames)
 
                 ' tmpInt2(0) carries the active heat into the dialog and brings back the heat the
                 ' user chose.
                 ReDim tmpInt2(0)
-                tmpInt2(0) = tmphetatdd
+                tmpInt2(0) = heatNr
 
                 'displays a dialog box with the unused
                 Dim AddTpiDlg As frm_ChOss1Add = New frm_ChOss1Add(1, varRflAddTPINames, Comp.Type, tmpInt2, sessionNr, ChOss.NumHeats(sessionNr))
@@ -423,10 +423,10 @@ Partial Public Class frm_ChOss1
     End Sub
 
     Private Sub Handler_btn_DelTPI_Click(ByVal Sender As Object, ByVal e As System.EventArgs)
-        Dim LsrCount As Integer       'a simple counter used for lines
+        Dim lineCount As Integer       'a simple counter used for lines
         Dim HighestHeat As Integer    'the heat with the highest number of lines
         Dim sessionNr As Integer
-        Dim hetatdd As Integer
+        Dim heatNr As Integer
         Dim lineInHeat As Integer
         Dim aSplitString() As String
         Dim xToDelete As String
@@ -439,7 +439,7 @@ Partial Public Class frm_ChOss1
         aSplitString = CType(Sender, System.Windows.Forms.Button).Name.Split(CChar("."))
 
         sessionNr = CInt(aSplitString(0))
-        hetatdd = CInt(aSplitString(1))
+        heatNr = CInt(aSplitString(1))
 
         lineInHeat = CInt(aSplitString(2))
 
@@ -467,9 +467,9 @@ Partial Public Class frm_ChOss1
             'display a warning msgbox - deleting tpi in a final with points generates
             'a request to make sure all points is correct afterwards
             'Check for if the heat has any points
-            For r = 1 To ChOss.NumRaces(sessionNr, hetatdd)
-                For o = 1 To ChOss.NumLines(sessionNr, hetatdd)
-                    If GPC_StrToDbl(ChOss.RRE(sessionNr, hetatdd, r, o)) > 0 Then
+            For r = 1 To ChOss.NumRaces(sessionNr, heatNr)
+                For o = 1 To ChOss.NumLines(sessionNr, heatNr)
+                    If GPC_StrToDbl(ChOss.RRE(sessionNr, heatNr, r, o)) > 0 Then
                         AFinalHasPoints = True
                         Exit For
                     End If
@@ -498,11 +498,11 @@ Partial Public Class frm_ChOss1
 
         ' The draw id is read before any shifting, because later sessions are searched for this
         ' value rather than for the same heat and line position.
-        xToDelete = ChOss.Draw(sessionNr, hetatdd, lineInHeat)
+        xToDelete = ChOss.Draw(sessionNr, heatNr, lineInHeat)
 
         'Disable all Controls (dont waste time in autoupdate of deleted-to-be-soon Objects)
         VScrollPos = Me.AutoScrollPosition.Y 'find & save scroll position.  
-        DisableAllControls(sessionNr, hetatdd)
+        DisableAllControls(sessionNr, heatNr)
         'restore the vertical scroll position and set the horisontal (leftscroll) to zero
         Me.AutoScrollPosition = New Point(0, System.Math.Abs(VScrollPos))
 
@@ -556,21 +556,21 @@ Partial Public Class frm_ChOss1
                             'If The Name of the unit is the one to deleted
                             'then remove it else nothing happens on that line
                             If ChOss.Draw(s, h, o) = xToDelete Then
-                                For LsrCount = o To ChOss.NumLines(s, h) - 1
+                                For lineCount = o To ChOss.NumLines(s, h) - 1
                                     'move all the lines below the one being deleted
                                     'one step up
-                                    ChOss.Draw(s, h, LsrCount) = ChOss.Draw(s, h, LsrCount + 1)
+                                    ChOss.Draw(s, h, lineCount) = ChOss.Draw(s, h, lineCount + 1)
                                     ' The second double final mirrors the first, so its lines are
                                     ' shifted, cleared and counted in step.
                                     If Comp.isFirstDblFinal(s) Then
-                                        ChOss.Draw(s + 1, h, LsrCount) = ChOss.Draw(s + 1, h, LsrCount + 1)
+                                        ChOss.Draw(s + 1, h, lineCount) = ChOss.Draw(s + 1, h, lineCount + 1)
                                     End If
-                                Next LsrCount
+                                Next lineCount
                                 'Delete the last line in the Heat
                                 'because it has now been moved up one step
-                                ChOss.Draw(s, h, LsrCount) = ""
+                                ChOss.Draw(s, h, lineCount) = ""
                                 If Comp.isFirstDblFinal(s) Then
-                                    ChOss.Draw(s + 1, h, LsrCount) = ""
+                                    ChOss.Draw(s + 1, h, lineCount) = ""
                                 End If
                                 'Dicrease the number of lines in the Heat by one
                                 ChOss.NumLines(s, h) = ChOss.NumLines(s, h) - 1
@@ -603,7 +603,7 @@ Partial Public Class frm_ChOss1
             Next s                         '      - next number of session
 
 
-            ReDisplayHeatPanel(sessionNr, hetatdd)
+            ReDisplayHeatPanel(sessionNr, heatNr)
             ' The True flag is passed only when the user accepted deleting from a final with
             ' points.
             If AFinalHasPoints Then
@@ -613,7 +613,7 @@ Partial Public Class frm_ChOss1
             End If
 
             'if the last line in the heat was deleted
-            If ChOss.NumLines(sessionNr, hetatdd) = 0 Then
+            If ChOss.NumLines(sessionNr, heatNr) = 0 Then
                 For h = 1 To ChOss.NumHeats(sessionNr)   'for every nested heat in the session
                     If ChOss.NumLines(sessionNr, h) > 0 Then
                         'if it is anothe heat in sessions then mova the focus
@@ -623,7 +623,7 @@ Partial Public Class frm_ChOss1
                 Next h
             Else
                 'if not the last line
-                If lineInHeat > ChOss.NumLines(sessionNr, hetatdd) Then
+                If lineInHeat > ChOss.NumLines(sessionNr, heatNr) Then
                     'then if hte line seleted for delete was the last line
                     'Then made the new last line selected (one step up)
                     pnl_TPIName(lineInHeat - 1).Focus()
@@ -637,7 +637,7 @@ Partial Public Class frm_ChOss1
         Else
             ' A redisplay is still needed on cancel, because all controls were disabled before the
             ' confirmation.
-            ReDisplayHeatPanel(sessionNr, hetatdd)
+            ReDisplayHeatPanel(sessionNr, heatNr)
         End If
         'restore the vertical scroll position and set the horisontal (leftscroll) to zero
         Me.AutoScrollPosition = New Point(0, System.Math.Abs(VScrollPos))
