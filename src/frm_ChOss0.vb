@@ -35,12 +35,12 @@ Public Class frm_ChOss0
 
         ' This paragraph is fixed English text, not a language item, so it reads the same in every
         ' language.
-        Dim strTelraRen_F20T103 As String = "It is also highly recommended to create a backup of your SyveVel data before you make any updates to the Online Score Sheets. This is done from the main menu 'File – Backup'."
+        Dim backupAdvice As String = "It is also highly recommended to create a backup of your SyveVel data before you make any updates to the Online Score Sheets. This is done from the main menu 'File – Backup'."
 
         rtbox_Warning.Text = txtF20T301 & vbNewLine & vbNewLine _
                             & txtF20T302 & vbNewLine & vbNewLine _
                             & txtF20T303 & vbNewLine & vbNewLine _
-                            & strTelraRen_F20T103 & vbNewLine & vbNewLine _
+                            & backupAdvice & vbNewLine & vbNewLine _
                             & txtF20T304 & vbNewLine & vbNewLine & vbNewLine _
                             & txtF20T305
 
