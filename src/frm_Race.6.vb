@@ -509,7 +509,7 @@ ExitSubPrintRaces:
     ''' below the last race line. Session is the first index into cbox_Race and NumRaces. If that
     ''' section has no races, only the heading is drawn.
     ''' </summary>
-    Public Sub Print1Column(ByVal lgux As Integer, ByVal xRTPL() As xOriginalRaces, ByVal page As PdfPage, ByVal gfx As XGraphics, ByVal SectionFont As XFont, ByVal RaceFont As XFont, ByVal Session As Integer, ByRef SpaceHCounter As Integer, ByVal SectionHeading As String, ByVal SpaceBeforeSectionHeading As Integer, ByVal SpaceAfterSectionHeading As Integer, ByVal SpaceAfterRaceLine As Integer, ByVal FontSizeSectionHeading As Integer, ByVal FontSizeRacename As Integer)
+    Public Sub Print1Column(ByVal PlguIndex As Integer, ByVal xRTPL() As xOriginalRaces, ByVal page As PdfPage, ByVal gfx As XGraphics, ByVal SectionFont As XFont, ByVal RaceFont As XFont, ByVal Session As Integer, ByRef SpaceHCounter As Integer, ByVal SectionHeading As String, ByVal SpaceBeforeSectionHeading As Integer, ByVal SpaceAfterSectionHeading As Integer, ByVal SpaceAfterRaceLine As Integer, ByVal FontSizeSectionHeading As Integer, ByVal FontSizeRacename As Integer)
         SpaceHCounter = SpaceHCounter + SpaceBeforeSectionHeading
         ' Centres on the page width as reported by the PDF page, truncated to Integer.
         Dim HCenter As Integer = CInt(CDbl(page.Width) / 2)
@@ -527,7 +527,7 @@ ExitSubPrintRaces:
         For race = 1 To NumRaces(Session)
             ' The combo text is passed through MLPRaceName with this language's race tables, so
             ' each language shows its own race names.
-            TxtAsrace = MLPRaceName(lgux, xRTPL, cbox_Race(Session, race).Text)
+            TxtAsrace = MLPRaceName(PlguIndex, xRTPL, cbox_Race(Session, race).Text)
             gfx.DrawString(ValPrtTxt(TxtAsrace), RaceFont, XBrushes.Black, HCenter, SpaceHCounter, XStringFormats.TopCenter)
             ' Each race line moves down by font size plus spacing, e.g. 12 + 3 = 15.
             SpaceHCounter = SpaceHCounter + FontSizeRacename + SpaceAfterRaceLine
