@@ -12,7 +12,7 @@ Partial Public Class frm_Race
 #Region "Reports"
 
 
-    Sub Print2Columns(lgux As Integer, xRTPL() As xOriginalRaces, page As PdfPage,
+    Sub Print2Columns(PlguIndex As Integer, xRTPL() As xOriginalRaces, page As PdfPage,
                       gfx As XGraphics, SectionFont As XFont, RaceFont As XFont,
                       Session As Integer, ByRef SpaceHCounter As Integer,
                       SectionHeading1 As String, SectionHeading2 As String,
@@ -39,7 +39,7 @@ Partial Public Class frm_Race
 
         For i = 1 To Comp.NumRaces(Session)
 
-            RaceNameMLP = MLPRaceName(lgux, xRTPL, cbox_Race(Session, i).Text)
+            RaceNameMLP = MLPRaceName(PlguIndex, xRTPL, cbox_Race(Session, i).Text)
             gfx.DrawString(ValPrtTxt(RaceNameMLP), RaceFont, XBrushes.Black, 2 * spPaperMargin, SpaceHCounter, XStringFormats.TopLeft)
             SpaceHCounter = SpaceHCounter + FontSizeRacename + SpaceAfterRaceLine
 
@@ -49,7 +49,7 @@ Partial Public Class frm_Race
 
         For i = 1 To Comp.NumRaces(Session + 1)
 
-            RaceNameMLP = MLPRaceName(lgux, xRTPL, cbox_Race(Session + 1, i).Text)
+            RaceNameMLP = MLPRaceName(PlguIndex, xRTPL, cbox_Race(Session + 1, i).Text)
             gfx.DrawString(ValPrtTxt(RaceNameMLP), RaceFont, XBrushes.Black, x + 2 * spPaperMargin, SpaceHCounter, XStringFormats.TopLeft)
             SpaceHCounter = SpaceHCounter + FontSizeRacename + SpaceAfterRaceLine
 
