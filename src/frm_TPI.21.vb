@@ -1540,24 +1540,24 @@ Partial Public Class frm_TPI
             If Comp.UseArenaPartyPanelClub Then
                 ClubFraction6 = ((Width * ClubFraction6) / 100)
             End If
-            Dim Hunt As Integer = 1
+            Dim Party As Integer = 1
             ' The test sits at the loop end with the counter starting at 1, so the body runs for
             ' rows 1 and 2. Both array indexes must exist.
             Do
                 NewWother = NewLeft
-                tbox2_ArenaPartyName(Hunt).Visible = True
-                tbox2_ArenaPartyName(Hunt).Location = New System.Drawing.Point(NewWother, NewTop)
-                tbox2_ArenaPartyName(Hunt).Width = NameFraction6
+                tbox2_ArenaPartyName(Party).Visible = True
+                tbox2_ArenaPartyName(Party).Location = New System.Drawing.Point(NewWother, NewTop)
+                tbox2_ArenaPartyName(Party).Width = NameFraction6
                 NewWother = (NewWother + NameFraction6 + OtherGap)
-                tbox2_ArenaPartyClub(Hunt).Visible = Comp.UseArenaPartyPanelClub
+                tbox2_ArenaPartyClub(Party).Visible = Comp.UseArenaPartyPanelClub
                 If Comp.UseArenaPartyPanelClub Then
-                    tbox2_ArenaPartyClub(Hunt).Location = New System.Drawing.Point(NewWother, NewTop)
-                    tbox2_ArenaPartyClub(Hunt).Width = ClubFraction6
+                    tbox2_ArenaPartyClub(Party).Location = New System.Drawing.Point(NewWother, NewTop)
+                    tbox2_ArenaPartyClub(Party).Width = ClubFraction6
                     NewWother = (NewWother + ClubFraction6 + OtherGap)
                 End If
                 NewTop = (NewTop + Too + 5)
-                Hunt += 1
-            Loop While Hunt <= 2
+                Party += 1
+            Loop While Party <= 2
             lbl2_ArenaPartyName.Visible = True
             lbl2_ArenaPartyClub.Visible = Comp.UseArenaPartyPanelClub
             lbl2_ArenaPartyName.Location = New System.Drawing.Point(tbox2_ArenaPartyName(1).Location.X, 2)
@@ -1633,34 +1633,34 @@ Partial Public Class frm_TPI
             End If
             ' The test sits at the loop end, so rows 1 and 2 are always laid out. Both array
             ' indexes must exist.
-            Dim lump As Integer = 1
+            Dim AssRef As Integer = 1
             Do
                 NewWother = NewLeft
-                tbox2_AssRefName(lump).Visible = True
-                tbox2_AssRefName(lump).Location = New System.Drawing.Point(NewWother, NewTop)
-                tbox2_AssRefName(lump).Width = NameFraction7
+                tbox2_AssRefName(AssRef).Visible = True
+                tbox2_AssRefName(AssRef).Location = New System.Drawing.Point(NewWother, NewTop)
+                tbox2_AssRefName(AssRef).Width = NameFraction7
                 NewWother = (NewWother + NameFraction7 + OtherGap)
-                tbox2_AssRefClub(lump).Visible = Comp.UseAssRefPanelClub
+                tbox2_AssRefClub(AssRef).Visible = Comp.UseAssRefPanelClub
                 If Comp.UseAssRefPanelClub Then
-                    tbox2_AssRefClub(lump).Location = New System.Drawing.Point(NewWother, NewTop)
-                    tbox2_AssRefClub(lump).Width = ClubFraction7
+                    tbox2_AssRefClub(AssRef).Location = New System.Drawing.Point(NewWother, NewTop)
+                    tbox2_AssRefClub(AssRef).Width = ClubFraction7
                     NewWother = (NewWother + ClubFraction7 + OtherGap)
                 End If
-                tbox2_AssRefLevel(lump).Visible = Comp.UseAssRefPanelGrade
+                tbox2_AssRefLevel(AssRef).Visible = Comp.UseAssRefPanelGrade
                 If Comp.UseAssRefPanelGrade Then
-                    tbox2_AssRefLevel(lump).Location = New System.Drawing.Point(NewWother, NewTop)
-                    tbox2_AssRefLevel(lump).Width = GradeFraction7
+                    tbox2_AssRefLevel(AssRef).Location = New System.Drawing.Point(NewWother, NewTop)
+                    tbox2_AssRefLevel(AssRef).Width = GradeFraction7
                     NewWother = (NewWother + GradeFraction7 + OtherGap)
                 End If
-                tbox2_AssRefAge(lump).Visible = Comp.UseAssRefPanelAge
+                tbox2_AssRefAge(AssRef).Visible = Comp.UseAssRefPanelAge
                 If Comp.UseAssRefPanelAge Then
-                    tbox2_AssRefAge(lump).Location = New System.Drawing.Point(NewWother, NewTop)
-                    tbox2_AssRefAge(lump).Width = AgeFraction7
+                    tbox2_AssRefAge(AssRef).Location = New System.Drawing.Point(NewWother, NewTop)
+                    tbox2_AssRefAge(AssRef).Width = AgeFraction7
                     NewWother = (NewWother + AgeFraction7 + OtherGap)
                 End If
                 NewTop = (NewTop + Too + 5)
-                lump += 1
-            Loop While lump <= 2
+                AssRef += 1
+            Loop While AssRef <= 2
             lbl2_AssRefName.Visible = True
             lbl2_AssRefClub.Visible = Comp.UseAssRefPanelClub
             lbl2_AssRefLevel.Visible = Comp.UseAssRefPanelGrade
