@@ -394,7 +394,7 @@ Partial Public NotInheritable Class Comp
             Case "TB1_Exists"
                 _tb1_Exists = CBool(VarValue)
             Case "TB1_Status"
-                _tb1_Status = String2TBS(CStr(VarValue))
+                _tb1_Status = String2TBS(VarValue)
             Case "TB1_NumGroups"
                 _tb1_NumGroups = VarValue
             Case "TB1_NumTPIinGroups"
@@ -414,7 +414,7 @@ Partial Public NotInheritable Class Comp
             Case "TB2_Exists"
                 _tb2_Exists = CBool(VarValue)
             Case "TB2_Status"
-                _tb2_Status = String2TBS(CStr(VarValue))
+                _tb2_Status = String2TBS(VarValue)
             Case "TB2_NumGroups"
                 _tb2_NumGroups = VarValue
             Case "TB2_NumTPIinGroups"
