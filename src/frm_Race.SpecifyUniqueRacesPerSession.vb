@@ -164,7 +164,7 @@ Partial Public Class frm_Race
             ResetAllExecuteCode2()
 
             'Process
-            ProcessUserInputTieBreakRaces(SubX, Comp.TB_Race(SubX), CStr(cbox_TieBreakRace(SubX).Text))
+            ProcessUserInputTieBreakRaces(SubX, Comp.TB_Race(SubX), cbox_TieBreakRace(SubX).Text)
             lbl_Heading.Focus() 'Remove focus from last combo box
 
         End If
@@ -313,7 +313,7 @@ Partial Public Class frm_Race
             cbox_NumRaceSes_ExecuteCode2 = False
 
             'Process
-            ProcessUserInputNumRaces("S", CStr(cbox_NumRaceSes.Text))
+            ProcessUserInputNumRaces("S", cbox_NumRaceSes.Text)
             lbl_Heading.Focus() 'Remove focus from last combo box
 
         End If
@@ -325,7 +325,7 @@ Partial Public Class frm_Race
             cbox_NumRaceSemiFin_ExecuteCode2 = False
 
             'Process
-            ProcessUserInputNumRaces("SF", CStr(cbox_NumRaceSemiFin.Text))
+            ProcessUserInputNumRaces("SF", cbox_NumRaceSemiFin.Text)
             lbl_Heading.Focus() 'Remove focus from last combo box
 
         End If
@@ -337,7 +337,7 @@ Partial Public Class frm_Race
             cbox_NumRaceFin_ExecuteCode2 = False
 
             'Process
-            ProcessUserInputNumRaces("F", CStr(cbox_NumRaceFin.Text))
+            ProcessUserInputNumRaces("F", cbox_NumRaceFin.Text)
             lbl_Heading.Focus() 'Remove focus from last combo box
 
         End If
