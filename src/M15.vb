@@ -184,7 +184,7 @@ Public Module M15
     Public txtF04T312 As String = "Number of Teams:"
     Public txtF04T313 As String = "lines per heat in the first session:"
 
-    ' Online Score Sheets (frm_OSS). T321 must hold one space and T322 two (frm_OSS.5 splits them into lines)
+    ' Online Score Sheets (frm_OSS). T321 must hold one space and T322 two (frm_OSS.CloseRaceButtonText splits them into lines)
     Public txtF05T120 As String = "Semi-final Population"
     Public txtF05T121 As String = "Seeding"
     Public txtF05T122 As String = "Draw"
