@@ -1,4 +1,0 @@
-Partial Public Class frm_Start
-    Inherits System.Windows.Forms.Form
-
-End Class
