@@ -1,5 +1,5 @@
 ''' <summary>
-''' Column mapping for the bulk read of one Excel sheet (frm_TPI.4). Each info type has a check box
+''' Column mapping for the bulk read of one Excel sheet (frm_TPI.btn_ReadUKForm_Click). Each info type has a check box
 ''' and one column box, or one per rider for rider-level types. OK fills the caller's arrays in
 ''' place: Fields(code) and ColumnLetter(code), where a rider-level code ends in the rider number
 ''' (211 is rider 1's name, 212 rider 2's), and FirstDataRow(1 to 3) with the rows to read. The
@@ -37,7 +37,7 @@ Public Class frm_03TPIBulkRead
         NumRiders = Comp.NumRidersInUnit()
         ApplyLanguage()
 
-        ' The codes are the ones frm_TPI.4 reads. For Ind, 141 to 191 belong to the rider; for Pair
+        ' The codes are the ones frm_TPI.btn_ReadUKForm_Click reads. For Ind, 141 to 191 belong to the rider; for Pair
         ' and Team, 141 and 151 are the unit's phone and email.
         RowY = 5
         Select Case Comp.Type
