@@ -218,8 +218,7 @@ Public Class frm_CrashDialogue
             Dim bytesToSend() As Byte = System.Text.Encoding.ASCII.GetBytes(ErrorReport)
             Using FileUpStream As IO.Stream = request3.GetRequestStream
                 FileUpStream.Write(bytesToSend, 0, bytesToSend.Length)
-                ' Closing the request stream ends the file transfer.
-                FileUpStream.Close()
+                ' Closing the request stream, at End Using, ends the file transfer.
             End Using
         Catch ex As Exception
             If tpAutoTest = True Then

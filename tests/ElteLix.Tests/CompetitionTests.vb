@@ -228,7 +228,7 @@ Public Class CompetitionTests
     Public Sub TieBreakCheckOfTheFinalsComesBackWhenTheCompetitionIsOpenedAgain()
         Dim id = CreateCompetition("Tie Cup", "Voss")
         Try
-            ' The Finals screen belongs to another job: the flags it leaves are set here directly.
+            ' The Finals screen is tested elsewhere: the flags it leaves are set here directly.
             Program.Run(Sub()
                             Comp.FormIsSaved(5) = True
                             Comp.SfAndOrFinalConfigHaveBeenUpdated = False
