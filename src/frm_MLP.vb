@@ -36,7 +36,7 @@ Public Class frm_MLP
         Me.Text = txtF50T101
         lbl_Heading.Text = txtF50T102
         btn_OK.Text = txtComT010
-        btn_Cancel.Text = txtComT010
+        btn_Cancel.Text = txtComT011
         tbox_Info.Text = txtF50T111
     End Sub
     Sub Handler_chbox_PrintThisLanguage_CheckedChanged(ByVal Sender As Object, ByVal e As System.EventArgs)

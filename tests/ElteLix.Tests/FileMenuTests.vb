@@ -421,4 +421,20 @@ Public Class FileMenuTests
                         End Sub)
         End Try
     End Sub
+    <Fact>
+    Public Sub ThePrintLanguageDialogsCancelButtonSaysCancel()
+        Dim ok = "", cancel = ""
+        Program.Answer(Sub(f As Form)
+                           ok = CType(f, frm_MLP).btn_OK.Text
+                           cancel = CType(f, frm_MLP).btn_Cancel.Text
+                           f.Close()
+                       End Sub)
+        Program.Run(Sub()
+                        Using m As New frm_MLP
+                            m.ShowDialog()
+                        End Using
+                    End Sub)
+        Assert.Equal(txtComT011, cancel)
+        Assert.NotEqual(ok, cancel)
+    End Sub
 End Class
