@@ -584,15 +584,16 @@ Handles tsmi_EquLayoutIntInd.Click
             End If
         End Try
         If t_UpdateAvailable = True Then
-            Dim Path As String = ("D:\MyData\Documents\Visual Studio 2008\Projects\" & "SyveVel45\" & _
-            "SyveVel45\bin\Debug\Data\Prod\Races\" & "Races_Team_Int.dat")
+            ' The current list is the installed race catalogue; where it is missing there is
+            ' nothing to compare with.
+            Dim Path As String = spRacesFolder & "Races_Team_Int.dat"
 
             ' Split treats CR and LF as separate separators, and RemoveEmptyEntries drops the gaps
             ' between them. CRLF, LF-only and CR-only text therefore all split the same way, and
             ' blank lines vanish. For example, "A" & vbCrLf & vbCrLf & "B" gives {"A", "B"}.
             Dim NewStringLines As String() = uploadResponse.Split(vbCrLf.ToCharArray,
                             System.StringSplitOptions.RemoveEmptyEntries)
-            Dim CurrentLines03 As String() = System.IO.File.ReadAllLines(Path)
+            Dim CurrentLines03 As String() = If(System.IO.File.Exists(Path), System.IO.File.ReadAllLines(Path), New String() {})
             Dim Matching As ArrayList
             Matching = New ArrayList
 

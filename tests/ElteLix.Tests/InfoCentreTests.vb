@@ -157,6 +157,18 @@ Public Class InfoCentreTests
     End Sub
 
     <Fact>
+    Public Sub UpdateCheckShowsTheDownloadedRaceListUpdate()
+        Dim server = StartServer()
+        Try
+            File.WriteAllText(Path.Combine(Root, "public_html/download/NewTeamRaces.txt"), "Brand New Team Race" & vbCrLf)
+            Program.Run(Sub() GetType(frm_Start).GetMethod("bgw_DownloadNewestRelease_DoWork", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Program.MainForm, {Nothing, Nothing}))
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Brand New Team Race"))
+        Finally
+            StopServer(server)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ForcedInternalErrorUploadsItsCrashReport()
         Dim server = StartServer()
         Try
