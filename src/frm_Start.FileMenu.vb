@@ -371,13 +371,8 @@ Partial Public Class frm_Start
                     MsgBox(ex.Message)
                     InternalError(20200502010101)
                 Else
-                    Try
-                        System.IO.File.Delete(compFiles(c))
-                    Catch ex2 As Exception
-
-                    End Try
-
-
+                    ' A file that cannot be read or checked (too short for its format, or
+                    ' locked for a moment) is left as it is, so no competition data is lost.
                 End If
             End Try
         Next

@@ -66,4 +66,17 @@ Public Class StartTests
         Assert.Equal("For this Menu to be Enabled you must do one of the following:", lines(0))
         Assert.StartsWith("Open an existing competition", lines(2))
     End Sub
+    <Fact>
+    Public Sub StartUpLeavesACompetitionFileItCannotCheck()
+        Dim file = Program.AppData & "Competitions/1234_Short_Here_20240101.dat"
+        Program.Start()
+        Directory.CreateDirectory(Path.GetDirectoryName(file))
+        Try
+            IO.File.WriteAllLines(file, {"470", "1234", "x"})
+            Program.Run(Sub() GetType(frm_Start).GetMethod("VerifyCompFileNames", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Program.MainForm, Nothing))
+            Assert.True(IO.File.Exists(file))
+        Finally
+            IO.File.Delete(file)
+        End Try
+    End Sub
 End Class
