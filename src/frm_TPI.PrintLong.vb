@@ -40,8 +40,8 @@ Partial Public Class frm_TPI
 
         Dim pdfDocument As PdfSharp.Pdf.PdfDocument = New PdfSharp.Pdf.PdfDocument
         Dim xPdfPage As PdfSharp.Pdf.PdfPage
-        ' These fonts are built once, from the starting sizes 20, 16 and 12. The sizes chosen per
-        ' entry type below only change the vertical spacing, not the size of the drawn text.
+        ' These fonts start at the sizes 20, 16 and 12 and are built again once the sizes for the
+        ' entry type and paper have been chosen below.
         Dim fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
         Dim fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
         Dim fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
@@ -78,6 +78,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 4
                         blankLines = 0
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 14 riders. On A4 each rider moves y down by 12 + 14 + 0 + 12 +
                     ' 7 = 45 points, so 630 points per full page. On Letter it is 8 + 14 + 0 + 11
@@ -137,6 +140,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 10 pairs. On A4 each pair moves y down by 15 + 18 + 2 + 2 x (12
                     ' + 3) = 65 points, so 650 per full page. On Letter it is 10 + 16 + 2 + 30 =
@@ -196,6 +202,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' A page holds 5 teams. On A4 each team moves y down by 15 + 20 + 3 + 6 x (12
                     ' + 4) = 134 points, so 670 per full page. On Letter it is 10 + 16 + 2 + 6 x
@@ -318,8 +327,8 @@ Partial Public Class frm_TPI
         Dim gr() As PdfSharp.Drawing.XGraphics
         Dim pdfDocument As PdfSharp.Pdf.PdfDocument = New PdfSharp.Pdf.PdfDocument
         Dim xPdfPage As PdfSharp.Pdf.PdfPage
-        ' These fonts keep the starting sizes 20, 16 and 12. The per-type sizes below only drive
-        ' vertical spacing.
+        ' These fonts start at the sizes 20, 16 and 12 and are built again from the per-type sizes
+        ' chosen below.
         Dim fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
         Dim fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
         Dim fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
@@ -353,6 +362,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 4
                         blankLines = 0
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' 14 riders per page. On A4 each takes 45 points (12 + 14 + 0 + 12 + 7), and
                     ' on Letter 37 (8 + 14 + 0 + 11 + 4).
@@ -407,6 +419,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' 10 pairs per page. On A4 each takes 65 points (15 + 18 + 2 + 2 x 15), and on
                     ' Letter 58 (10 + 16 + 2 + 2 x 15).
@@ -462,6 +477,9 @@ Partial Public Class frm_TPI
                         lineBetwnBlocks = 3
                         blankLines = 2
                 End Select
+                fontAdmin = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize1, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontEvtName = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize2, PdfSharp.Drawing.XFontStyle.BoldItalic)
+                fontColumns = New PdfSharp.Drawing.XFont(spPaperFontName, pdfFontSize3, PdfSharp.Drawing.XFontStyle.BoldItalic)
                 For i = 1 To (Comp.TotNumTPIs)
                     ' 5 teams per page. On A4 each takes 134 points: 15 + 20 + 3, the trainer row
                     ' of 12 + 4, and five rider rows of 16.

@@ -534,4 +534,25 @@ Public Class ParticipantTests
             Directory.Delete(d, True)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub DetailedRiderListOnA4DrawsTheNameSmallEnoughNotToRunIntoThePonyRow()
+        NewCompetition("Ind")
+        Dim d = NewFolder()
+        Try
+            WriteXlsx(Path.Combine(d, "anna.xlsx"), "Individual", IndNames, New Dictionary(Of String, Object) From {{"IndRiderName", "Anna Berg"}, {"IndPonyName", "Comet"}})
+            ReadRegForms(d)
+            Program.Run(Sub() GlobVar.PaperType = "A4")
+            Program.Run(Sub() Tpi().btn_PrintPDFLong.PerformClick())
+            ' Word boxes of the name row and of the pony row below it, in points from the page top.
+            Dim boxes = Program.PdfText(PdfFile("Riders"), "-bbox ")
+            Dim box = Function(word As String) System.Text.RegularExpressions.Regex.Match(boxes, "yMin=""([\d.]+)"" xMax=""[\d.]+"" yMax=""([\d.]+)"">" & word & "<")
+            Dim name = box("Anna"), pony = box("Comet")
+            Dim ponyMiddle = (CDbl(pony.Groups(1).Value) + CDbl(pony.Groups(2).Value)) / 2
+            Assert.True(CDbl(name.Groups(2).Value) < ponyMiddle, boxes)
+        Finally
+            CloseCompetition()
+            Directory.Delete(d, True)
+        End Try
+    End Sub
 End Class
