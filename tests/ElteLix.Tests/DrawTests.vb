@@ -27,8 +27,8 @@ Public Class DrawTests
         Return lines
     End Function
 
-    ''' <summary>A saved team competition with two (or more) sessions, one final and eight teams, and its Draw screen open.</summary>
-    Friend Shared Sub OpenDrawOfEightTeams(Optional sessions As Integer = 2)
+    ''' <summary>A saved team competition with two (or more) sessions, one final and eight (or another number of) teams, and its Draw screen open.</summary>
+    Friend Shared Sub OpenDrawOfEightTeams(Optional sessions As Integer = 2, Optional teams As Integer = 8)
         Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
         Program.Run(Sub()
                         Dim f = CType(M11.Frm(1, 1), frm_Comp)
@@ -40,7 +40,7 @@ Public Class DrawTests
                         f.btn_Save.PerformClick()
                     End Sub)
         Program.Run(Sub() Program.MainForm.tsmi3.PerformClick())
-        For i = 1 To 8
+        For i = 1 To teams
             Dim n = "Team " & i
             Program.Answer(Sub(f As Form)
                                CType(f, frm_TPIa).tbox_TPI.Text = n
@@ -205,6 +205,34 @@ Public Class DrawTests
                     Assert.Equal(If(meets(k) = 0, "No", CStr(meets(k))), said.Groups(1).Value)
                 Next
             End If
+        Finally
+            CloseComp()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheSelectDrawPanelCountsTheTeamsThatRideInAnEasyHeatTwiceThreeAndFourTimes()
+        OpenDrawOfEightTeams(4, 7)
+        Try
+            Dim info = ""
+            Program.Answer(Sub(f As Form)
+                               info = Ctl(Of Label())(f, "lbl_DrawInfo2")(0).Text
+                               Ctl(Of Button())(f, "btn_SelectThisDraw")(0).PerformClick()
+                           End Sub)
+            Program.Run(Sub() DrawForm().btn_DrawAllSessions.PerformClick())
+            ' How many teams ride in the shorter (easy) heat in exactly 2, 3 and 4 sessions of the draw taken.
+            Dim rides As New Dictionary(Of Integer, Integer) From {{0, 0}, {1, 0}, {2, 0}, {3, 0}, {4, 0}}
+            Program.Run(Sub()
+                            For a = 1 To 7
+                                rides(Enumerable.Range(1, 4).Count(Function(s) Enumerable.Range(1, Comp.NumHeats(s)).Any(Function(h) Comp.NumLines(s, h) < Comp.MaxUsedNumLines(s) AndAlso
+                                                                                                                           Enumerable.Range(1, Comp.NumLines(s, h)).Any(Function(l) Comp.Draw(s, h, l) = "u" & a)))) += 1
+                            Next
+                        End Sub)
+            For k = 2 To 4
+                Dim said = System.Text.RegularExpressions.Regex.Match(info, "(\d+|No) Team\S* ride in an? easy heat " & If(k = 2, "twice", k & " times"))
+                Assert.True(said.Success, info)
+                Assert.Equal(If(rides(k) = 0, "No", CStr(rides(k))), said.Groups(1).Value)
+            Next
         Finally
             CloseComp()
         End Try
