@@ -217,7 +217,7 @@ Partial Public Class frm_OSS
             ' at 1.
             PPN = SesPreResUnitID(Comp.TotNumSessions, ThisTPI)
             ' Every rider of one unit prints the same rank, taken from ResultNumber when the unit
-            ' starts. ResultNumber itself rises once per printed rider.
+            ' starts. ResultNumber itself rises once per unit.
             PLI = ResultNumber
             R9 = FinalLetter2(True, ThisH)
             For ThisPony = 1 To NumRidersInUnit() Step 1
@@ -283,8 +283,8 @@ Partial Public Class frm_OSS
                     NewPage = True
                 End If
 
-                ResultNumber += 1
             Next ThisPony
+            ResultNumber += 1
             ' ThisS counts units placed in the current heat of the last session. Example: if heat
             ' 1 has 4 lines, units 1 to 4 carry heat 1's letter and the fifth moves ThisH to 2 and
             ' refreshes R9. This assumes the ranking lists units heat by heat.

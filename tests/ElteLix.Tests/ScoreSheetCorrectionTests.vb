@@ -294,7 +294,8 @@ Public Class ScoreSheetCorrectionTests
         End Try
     End Sub
 
-    ' After the last session, the individual end results rank the teams by their points.
+    ' After the last session, the individual end results rank the teams by their points, every
+    ' rider of a team under the team's rank.
     <Fact>
     Public Sub IndividualEndResultsRankByPoints()
         Dim oss = ScoreSheetTests.OpenScoreSheets()
@@ -308,6 +309,8 @@ Public Class ScoreSheetCorrectionTests
             Dim text = Program.PdfText(PrintFolder() & "Individual End Results.pdf")
             Dim at = Function(s As String) text.IndexOf(s, StringComparison.Ordinal)
             Assert.True(at("58 points") > 0 AndAlso at("58 points") < at("46 points") AndAlso at("46 points") < at("34 points") AndAlso at("34 points") < at("22 points"), text)
+            Dim ranks = Program.PdfText(PrintFolder() & "Individual End Results.pdf", "-layout ").Split(ChrW(10)).Where(Function(l) l.Contains(" points")).Select(Function(l) l.Trim().Split(")"c)(0)).Distinct().ToArray()
+            Assert.Equal({"1", "2", "3", "4", "5", "6", "7", "8"}, ranks)
         Finally
             CloseComp()
         End Try
