@@ -407,16 +407,17 @@ Partial Public Class frm_OSS
         ' send only the detailed results through UpdateDetailedResults.
         If Not CountryCompHasBeenValidated Then
             M4.FtpUpload(False, 1, GlobVar.Country, Comp.ID, webCompInfoByte, DetailedResultsByte, PdfFileName, SaveAs)
+            ' FtpUpload reports no failure, so the competition folder it makes is looked up instead.
+            Failed = Not M4.CompFolderExists(GlobVar.Country, Comp.ID, Failed, ErrMsg)
         Else
             M4.UpdateDetailedResults(GlobVar.Country, Comp.ID, DetailedResultsByte, SaveAs, Failed, ErrMsg)
         End If
 
-        ' Failed is passed only to UpdateDetailedResults. After an FtpUpload run it is still
-        ' False, so the flag is set without a failure report.
+        ' After an FtpUpload run, Failed is True when the competition folder is not on the server.
         If Not Failed Then
             CountryCompHasBeenValidated = True
         Else
-            ' On failure the flag stays True, so the next run again uses UpdateDetailedResults.
+            ' On failure the flag keeps its value, so the next run takes the same path again.
             e.Result = "It is currently not possible to connect to the web. Detaild Results including the last heat was not updated!"
         End If
     End Sub

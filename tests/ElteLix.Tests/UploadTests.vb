@@ -152,6 +152,29 @@ Public Class UploadTests
         End Try
     End Sub
 
+    ' A first detailed-results upload that cannot reach the server leaves the competition to be
+    ' sent in full, so the next upload makes its folder with the competition info.
+    <Fact>
+    Public Sub FailedFirstDetailedResultsUploadIsSentInFullNextTime()
+        Dim server As Process = Nothing
+        Try
+            Dim oss = OpenScoreSheets(False)
+            Program.Run(Sub()
+                            GlobVar.FtpPublicPath = "ftp://127.0.0.1:1/public_html/doc/"
+                            GlobVar.Country = InfoCentreTests.Country
+                            Ctl(Of Button)(oss, "btn_TestUpload").PerformClick()
+                        End Sub)
+            WaitForUploads(oss)
+            server = InfoCentreTests.StartServer()
+            Program.Run(Sub() Ctl(Of Button)(oss, "btn_TestUpload").PerformClick())
+            WaitForUploads(oss)
+            Assert.True(File.Exists(InfoCentreTests.Uploaded("CompInfo.txt")))
+            Assert.True(File.Exists(InfoCentreTests.Uploaded("DetailedResults.txt")))
+        Finally
+            If server IsNot Nothing Then InfoCentreTests.StopServer(server) Else Program.CloseCompetition()
+        End Try
+    End Sub
+
     ' With live stream on, the wide screen hears that a heat is in progress when
     ' its first race closes, and that none is when the heat closes.
     <Fact>
