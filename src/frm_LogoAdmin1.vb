@@ -55,7 +55,8 @@ Public Class frm_LogoAdmin1
         If Me.AccessibleName = "Default" Then
             LeftLogoPath = LogoFullPathNameToDisplay(GlobVar.DefaultLeftLogo)
             RightLogoPath = LogoFullPathNameToDisplay(GlobVar.DefaultRightLogo)
-            If String.IsNullOrEmpty(sp_CompID) Then
+            ' Same rule as in ConfigureButtons: only a competition already saved once is offered.
+            If String.IsNullOrEmpty(sp_CompID) Or sp_CompNotYetSaved1stTime = True Then
                 chbox_AlsoUseThisComp.Visible = False
             Else
                 chbox_AlsoUseThisComp.Visible = True

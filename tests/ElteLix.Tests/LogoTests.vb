@@ -224,6 +224,22 @@ Public Class LogoTests
     End Sub
 
     <Fact>
+    Public Sub DefaultLogosOfferNoCopyToACompetitionNotYetSaved()
+        Dim offered As Boolean = True
+        Try
+            Program.Run(Sub() Program.MainForm.tsmi_FileCreateNewComp.PerformClick())
+            Program.Answer(Sub(f As Form)
+                               offered = CType(f, frm_LogoAdmin1).chbox_AlsoUseThisComp.Visible
+                               CType(f, frm_LogoAdmin1).btn_CancelClose.PerformClick()
+                           End Sub)
+            FileMenu(Program.MainForm.DefaultLogosToolStripMenuItem)
+            Assert.False(offered)
+        Finally
+            CompetitionTests.CloseCompetition()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AMissingImportedLogosFileIsReportedAndWrittenAgainEmpty()
         Dim list = Sys & "ImportedLogos.dat"
         File.Delete(list)
