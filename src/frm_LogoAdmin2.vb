@@ -77,10 +77,9 @@ Public Class frm_LogoAdmin2
 
         Me.pnl_Logos.Location = New Point(20, 20 + 80)
 
-        ' Runs only after CreateControls, because it reads gbox_Logo(0), which exists only once at
-        ' least one logo was created. Example: 20 + 6 * (160 + 20) + 30 = 1130 px, so the form
-        ' becomes 1180 px wide.
-        Me.pnl_Logos.Width = pnlMarginBetweenCols + (NumColumns) * (gbox_Logo(0).Width + pnlMarginBetweenCols) + 30
+        ' A logo's group box is as wide as CreateControls makes it, also when there is no logo at
+        ' all. Example: 20 + 6 * (160 + 20) + 30 = 1130 px, so the form becomes 1180 px wide.
+        Me.pnl_Logos.Width = pnlMarginBetweenCols + (NumColumns) * (gboxMarginLeftInside + gboxLogoWidth + gboxMarginRightInside + pnlMarginBetweenCols) + 30
 
 
         ' The Form is to always start in the top left of the screen

@@ -239,6 +239,40 @@ Public Class LogoTests
         End Try
     End Sub
 
+    ''' <summary>Opens the logo picker over the given official logo folders and returns the names of the logos it shows.</summary>
+    Private Shared Function PickerLogos(folder As String) As String
+        Dim installed = M12.spOfficialLogosFolder
+        Dim names = "not shown"
+        Program.Run(Sub() M12.spOfficialLogosFolder = folder & "/")
+        Try
+            Program.Run(Sub() Assert.Equal(0, ImportedLogos.NumImportedLogos))
+            Program.Answer(Sub(f As Form) f.BeginInvoke(Sub()
+                                                            CType(f, frm_LogoAdmin1).btn_AddLeftLogo.PerformClick()
+                                                            CType(f, frm_LogoAdmin1).btn_CancelClose.PerformClick()
+                                                        End Sub))
+            Program.Answer(Sub(f As Form)
+                               names = String.Join("|", CType(f, frm_LogoAdmin2).pnl_Logos.Controls.OfType(Of GroupBox).Select(Function(g) g.Text))
+                               CType(f, frm_LogoAdmin2).btn_Cancel.PerformClick()
+                           End Sub)
+            FileMenu(Program.MainForm.DefaultLogosToolStripMenuItem)
+        Finally
+            Program.Run(Sub() M12.spOfficialLogosFolder = installed)
+        End Try
+        Return names
+    End Function
+
+    <Fact>
+    Public Sub ThePickerOpensWithNoLogosAnywhere()
+        Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "ImgaOfficialLogos"))
+        Directory.CreateDirectory(Path.Combine(dir, "SecondaryOfficialLogos"))
+        Try
+            Assert.Equal("", PickerLogos(dir))
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub AMissingImportedLogosFileIsReportedAndWrittenAgainEmpty()
         Dim list = Sys & "ImportedLogos.dat"
