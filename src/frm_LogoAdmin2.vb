@@ -156,8 +156,8 @@ Public Class frm_LogoAdmin2
 
         ' spOfficialLogosFolder is joined without a separator, so it must end with one. GetFiles
         ' throws if the folder is missing, and gives an empty array, not Nothing, for an empty
-        ' folder.
-        Logos = Directory.GetFiles(spOfficialLogosFolder + "ImgaOfficialLogos", "*.*")
+        ' folder. Only picture files are logos; a folder may also hold others, such as Thumbs.db.
+        Logos = Directory.GetFiles(spOfficialLogosFolder + "ImgaOfficialLogos", "*.*").Where(AddressOf IsPicture).ToArray()
         If Logos IsNot Nothing Then
             NumLogos(1) = Logos.Count
         Else
@@ -166,7 +166,7 @@ Public Class frm_LogoAdmin2
 
         Dim SecondaryLogos() As String
 
-        SecondaryLogos = Directory.GetFiles(spOfficialLogosFolder + "SecondaryOfficialLogos", "*.*")
+        SecondaryLogos = Directory.GetFiles(spOfficialLogosFolder + "SecondaryOfficialLogos", "*.*").Where(AddressOf IsPicture).ToArray()
         If SecondaryLogos IsNot Nothing Then
             NumLogos(2) = SecondaryLogos.Count
         Else
@@ -263,8 +263,8 @@ Public Class frm_LogoAdmin2
 
 
                     ' Official logos come straight from a directory listing. Imported logos come
-                    ' from a stored list and may point to files that are gone.
-                    If File.Exists(FileName) Then
+                    ' from a stored list and may point to files that are gone or hold no picture.
+                    If File.Exists(FileName) AndAlso IsPicture(FileName) Then
                         ImageExists = True
                     Else
                         ImageExists = False
@@ -522,5 +522,18 @@ Public Class frm_LogoAdmin2
         End If
 
         Return New Size(_bitmap.Width * scale, _bitmap.Height * scale)
+    End Function
+
+    ''' <summary>
+    ''' A file is a picture when a Bitmap can be made from it, as frm_LogoAdmin3 tells on import.
+    ''' </summary>
+    Private Function IsPicture(ByVal FileName As String) As Boolean
+        Try
+            Using bm As New Bitmap(IO.Path.GetFullPath(FileName))
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 End Class

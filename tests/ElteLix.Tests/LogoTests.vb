@@ -274,6 +274,52 @@ Public Class LogoTests
     End Sub
 
     <Fact>
+    Public Sub AFileThatIsNoPictureInALogoFolderIsNotOffered()
+        Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "SecondaryOfficialLogos"))
+        Directory.CreateDirectory(Path.Combine(dir, "ImgaOfficialLogos"))
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Logos", "ImgaOfficialLogos", "OfficialLogo.png"), Path.Combine(dir, "ImgaOfficialLogos", "OfficialLogo.png"))
+        File.WriteAllText(Path.Combine(dir, "ImgaOfficialLogos", "Thumbs.db"), "thumbnail cache")
+        Try
+            Assert.Equal("OfficialLogo", PickerLogos(dir))
+        Finally
+            Directory.Delete(dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AnImportedLogoThatIsNoPictureIsShownAsNotFound()
+        Dim fake = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"), "Old-Crest.png")
+        Directory.CreateDirectory(Path.GetDirectoryName(fake))
+        File.WriteAllText(fake, "not a picture")
+        Dim installed = UseShippedLogos()
+        Dim names = "not shown"
+        Try
+            Program.Run(Sub() ImportedLogos.InsertAsFirstLogo(fake))
+            Program.Answer(Sub(f As Form) f.BeginInvoke(Sub()
+                                                            CType(f, frm_LogoAdmin1).btn_AddLeftLogo.PerformClick()
+                                                            CType(f, frm_LogoAdmin1).btn_CancelClose.PerformClick()
+                                                        End Sub))
+            Program.Answer(Sub(f As Form) AddHandler f.Shown, Sub() f.BeginInvoke(Sub()
+                                                                                     names = String.Join("|", CType(f, frm_LogoAdmin2).pnl_Logos.Controls.OfType(Of GroupBox).Select(Function(g) g.Text))
+                                                                                     CType(f, frm_LogoAdmin2).btn_Cancel.PerformClick()
+                                                                                 End Sub))
+            Program.Answer(Sub(f As Form) f.Close())
+            Program.Messages.Clear()
+            FileMenu(Program.MainForm.DefaultLogosToolStripMenuItem)
+            Assert.Contains(Program.Messages, Function(m) m.Contains("Imported Logos not found"))
+            Assert.Equal("OfficialLogo|SecondaryLogo|Old Crest", names)
+        Finally
+            Program.Run(Sub()
+                            ImportedLogos.DeleteLogo(fake)
+                            ImportedLogos.SaveToFile()
+                            M12.spOfficialLogosFolder = installed
+                        End Sub)
+            Directory.Delete(Path.GetDirectoryName(fake), True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub AMissingImportedLogosFileIsReportedAndWrittenAgainEmpty()
         Dim list = Sys & "ImportedLogos.dat"
         File.Delete(list)
