@@ -323,9 +323,8 @@ Public NotInheritable Class RaceAdm
         Next
         numberList.Sort()
         ' The number is not zero-padded, so after "r0007" the result is "r8", which is a different
-        ' key from "r0008". At least one race must be loaded, because Last throws on an empty
-        ' list.
-        outputID = "r" & numberList.Last + 1
+        ' key from "r0008". With no race loaded the result is "r1".
+        outputID = "r" & numberList.DefaultIfEmpty(0).Last + 1
 
         ' Flush the id in the dictionaries
         If _name.ContainsKey(outputID) Then _name.Remove(outputID)

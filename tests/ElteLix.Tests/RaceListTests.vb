@@ -193,6 +193,17 @@ Public Class RaceListTests
         End Try
     End Sub
 
+    ' A race catalogue with no race yet (first use, or its file missing) gets a first race ID.
+    <Fact>
+    Public Sub EmptyRaceCatalogueGivesAFreeIDForItsFirstRace()
+        Program.Run(Sub()
+                        RaceAdm.ClearAllRaces()
+                        Assert.True(RaceAdm.AddNewUniqueRaceID(RaceAdm.NextFreeRaceID()))
+                        Assert.Equal(1, RaceAdm.NumRaces())
+                        RaceAdm.ClearAllRaces()
+                    End Sub)
+    End Sub
+
     <Fact>
     Public Sub RaceListAndEquipmentLayoutArePrintedToPdf()
         Try
