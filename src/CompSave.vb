@@ -225,7 +225,7 @@ Partial Public NotInheritable Class Comp
                 sw.Write(SaveVariable("NumUpperFinals", _numUpperFinals))
                 sw.Write(SaveVariable("NumLowerFinals", _numLowerFinals))
                 sw.Write(SaveVariable("B_FinalNum", _b_FinalNum))
-                sw.Write(SaveVariable("SfAndOrFinalConfigHaveBeenUpdated", _finalCheckForTieBreaks))
+                sw.Write(SaveVariable("FinalCheckForTieBreaks", _finalCheckForTieBreaks))
             End If
 
             'Form 6

@@ -127,7 +127,7 @@ Public Class frm_ConfRace
 
         If NameIsValid(NewName, -1) = False Then Exit Sub
 
-        ' NextFreeRaceID needs at least one race, so the first race of an empty catalogue gets r0001.
+        ' The first race of an empty catalogue gets r0001.
         If RaceAdm.NumRaces = 0 Then
             RaceID = "r" & PrefixInteger(1, 4, "0"c)
         Else
