@@ -132,12 +132,12 @@ Partial Public Class frm_OSS
 
         ConnectMsg = ""
 
-        ' FtpUpload does not receive Connect_WebSite, so after that path the flag stays False and
-        ' the competition counts as validated.
+        ' FtpUpload reports no failure, so the competition folder it makes is looked up instead.
         If CountryCompHasBeenValidated Then
             UploadLastHeat(GlobVar.Country, Comp.ID, scoreInfo, remoteFilename, Connect_WebSite, ConnectMsg)
         Else
             FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename)
+            Connect_WebSite = Not CompFolderExists(GlobVar.Country, Comp.ID, Connect_WebSite, ConnectMsg)
         End If
 
 
@@ -524,6 +524,7 @@ Partial Public Class frm_OSS
             UploadLastHeat(GlobVar.Country, Comp.ID, scoreInfo, remoteFilename, Connect_WebSite, ConnectMsg)
         Else
             FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename)
+            Connect_WebSite = Not CompFolderExists(GlobVar.Country, Comp.ID, Connect_WebSite, ConnectMsg)
         End If
 
 
