@@ -175,6 +175,24 @@ Public Class UploadTests
         End Try
     End Sub
 
+    ' A live stream that could not be sent at the start goes in full, folder and all, with the next race.
+    <Fact>
+    Public Sub FailedFirstLiveStreamUploadIsSentInFullWithTheNextRace()
+        Dim server As Process = Nothing
+        Try
+            Program.Run(Sub()
+                            GlobVar.FtpPublicPath = "ftp://127.0.0.1:1/public_html/doc/"
+                            GlobVar.Country = InfoCentreTests.Country
+                        End Sub)
+            Dim oss = OpenScoreSheets(True)
+            server = InfoCentreTests.StartServer()
+            ScoreSheetTests.RunHeat(oss, 1, 1, Sub() WaitForUploads(oss))
+            Assert.True(File.Exists(InfoCentreTests.Uploaded("LastHeat.txt")))
+        Finally
+            If server IsNot Nothing Then InfoCentreTests.StopServer(server) Else Program.CloseCompetition()
+        End Try
+    End Sub
+
     ' With live stream on, the wide screen hears that a heat is in progress when
     ' its first race closes, and that none is when the heat closes.
     <Fact>
