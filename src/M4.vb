@@ -433,8 +433,11 @@ AA:
     'FTP Module (Used: DoCoThiL , SlUpl, SlMInfo, SlPrnInfo) BEGINNING
     '******************************************************
     Public Sub FtpUpload(ByVal DoWait As Boolean, ByVal SlotNum As Integer, ByVal Country As String, ByVal CompID As String, _
-                         ByVal CompInfo() As Byte, ByVal TextFile() As Byte, ByVal PdfFile As String, ByVal FileName As String)
+                         ByVal CompInfo() As Byte, ByVal TextFile() As Byte, ByVal PdfFile As String, ByVal FileName As String, _
+                         Optional ByRef Failed As Boolean = False)
 
+        ' Failed stays True unless the files are uploaded.
+        Failed = True
         If tpAutoTest = True AndAlso Country <> "Testing" Then
             MessageBox.Show("AutoTesting is ON, but Area/Country is set for " & Country & "!" & vbNewLine & vbNewLine & "IT MUST BE SET FOR TESTING!!" & vbNewLine & vbNewLine & "SyveVel will exit.", "Area/Country is NOT set for Testing!", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End
@@ -453,6 +456,7 @@ AA:
                 If FtpTesting = True Then MsgBox("An existing competition folder was found.")
                 If FilesUploaded(SlotNum, Country, CompID, CompInfo, TextFile, PdfFile, FileName, FoundCountryFolderError, ErrMsg) = True Then
                     If FtpTesting = True Then MsgBox("All files successfully uploaded.")
+                    Failed = False
                 Else
                     If FoundCountryFolderError = False Then
                         If FtpTesting = True Then MsgBox("Unknown error while uploading files!!")
@@ -469,6 +473,7 @@ AA:
                         If FtpTesting = True Then MsgBox("The new competition folder has been created.")
                         If FilesUploaded(SlotNum, Country, CompID, CompInfo, TextFile, PdfFile, FileName, FoundCountryFolderError, ErrMsg) = True Then
                             If FtpTesting = True Then MsgBox("All files successfully uploaded.")
+                            Failed = False
                         Else
                             If FoundCountryFolderError = False Then
                                 If FtpTesting = True Then MsgBox("Unknown error while uploading files!!")
@@ -501,6 +506,7 @@ AA:
                         If FtpTesting = True Then MsgBox("The new competition folder has been created.")
                         If FilesUploaded(SlotNum, Country, CompID, CompInfo, TextFile, PdfFile, FileName, FoundCountryFolderError, ErrMsg) = True Then
                             If FtpTesting = True Then MsgBox("All files successfully uploaded.")
+                            Failed = False
                         Else
                             If FoundCountryFolderError = False Then
                                 If FtpTesting = True Then MsgBox("Unknown error while uploading files!!")

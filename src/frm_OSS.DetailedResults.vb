@@ -406,14 +406,12 @@ Partial Public Class frm_OSS
         ' The first run sends the competition info with "NoPdfFile" through FtpUpload. Later runs
         ' send only the detailed results through UpdateDetailedResults.
         If Not CountryCompHasBeenValidated Then
-            M4.FtpUpload(False, 1, GlobVar.Country, Comp.ID, webCompInfoByte, DetailedResultsByte, PdfFileName, SaveAs)
-            ' FtpUpload reports no failure, so the competition folder it makes is looked up instead.
-            Failed = Not M4.CompFolderExists(GlobVar.Country, Comp.ID, Failed, ErrMsg)
+            M4.FtpUpload(False, 1, GlobVar.Country, Comp.ID, webCompInfoByte, DetailedResultsByte, PdfFileName, SaveAs, Failed)
         Else
             M4.UpdateDetailedResults(GlobVar.Country, Comp.ID, DetailedResultsByte, SaveAs, Failed, ErrMsg)
         End If
 
-        ' After an FtpUpload run, Failed is True when the competition folder is not on the server.
+        ' Both paths set Failed when the upload did not go through.
         If Not Failed Then
             CountryCompHasBeenValidated = True
         Else

@@ -132,12 +132,10 @@ Partial Public Class frm_OSS
 
         ConnectMsg = ""
 
-        ' FtpUpload reports no failure, so the competition folder it makes is looked up instead.
         If CountryCompHasBeenValidated Then
             UploadLastHeat(GlobVar.Country, Comp.ID, scoreInfo, remoteFilename, Connect_WebSite, ConnectMsg)
         Else
-            FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename)
-            Connect_WebSite = Not CompFolderExists(GlobVar.Country, Comp.ID, Connect_WebSite, ConnectMsg)
+            FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename, Connect_WebSite)
         End If
 
 
@@ -523,8 +521,7 @@ Partial Public Class frm_OSS
         If CountryCompHasBeenValidated Then
             UploadLastHeat(GlobVar.Country, Comp.ID, scoreInfo, remoteFilename, Connect_WebSite, ConnectMsg)
         Else
-            FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename)
-            Connect_WebSite = Not CompFolderExists(GlobVar.Country, Comp.ID, Connect_WebSite, ConnectMsg)
+            FtpUpload(False, 1, GlobVar.Country, Comp.ID, compInfo, scoreInfo, pdfFile, remoteFilename, Connect_WebSite)
         End If
 
 
