@@ -393,8 +393,11 @@ Public Class FileMenuTests
                             FC6.btn_Close.PerformClick()
                         End Sub)
             Dim offered As New List(Of String)
+            Dim ok = "", cancel = ""
             Program.Answer(Sub(f As Form)
                                offered.AddRange(f.Controls.OfType(Of CheckBox).Select(Function(c) c.Text))
+                               ok = CType(f, frm_MLP).btn_OK.Text
+                               cancel = CType(f, frm_MLP).btn_Cancel.Text
                                f.Close()
                            End Sub)
             Program.Run(Sub()
@@ -407,6 +410,8 @@ Public Class FileMenuTests
             Assert.True(IO.File.Exists(file))
             Assert.Equal("Runde", PL(spNumPrintLanguages).RL_Session)
             Assert.Contains("Testish", offered)
+            Assert.Equal(txtComT011, cancel)
+            Assert.NotEqual(ok, cancel)
             Assert.Contains("Testish", Program.MainForm.tsmi_ConfPrintLanguages.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
         Finally
             IO.File.Delete(file)
@@ -420,21 +425,5 @@ Public Class FileMenuTests
                             ReDim Preserve spUseThisLanguage(before)
                         End Sub)
         End Try
-    End Sub
-    <Fact>
-    Public Sub ThePrintLanguageDialogsCancelButtonSaysCancel()
-        Dim ok = "", cancel = ""
-        Program.Answer(Sub(f As Form)
-                           ok = CType(f, frm_MLP).btn_OK.Text
-                           cancel = CType(f, frm_MLP).btn_Cancel.Text
-                           f.Close()
-                       End Sub)
-        Program.Run(Sub()
-                        Using m As New frm_MLP
-                            m.ShowDialog()
-                        End Using
-                    End Sub)
-        Assert.Equal(txtComT011, cancel)
-        Assert.NotEqual(ok, cancel)
     End Sub
 End Class

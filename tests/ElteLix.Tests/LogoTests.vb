@@ -239,11 +239,15 @@ Public Class LogoTests
         End Try
     End Sub
 
-    ''' <summary>Opens the logo picker over the given official logo folders and returns the names of the logos it shows.</summary>
-    Private Shared Function PickerLogos(folder As String) As String
+    ''' <summary>Opens the logo picker over new official logo folders, after fill has put files into the first, and returns the names of the logos it shows.</summary>
+    Private Shared Function PickerLogos(Optional fill As Action(Of String) = Nothing) As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "ImgaOfficialLogos"))
+        Directory.CreateDirectory(Path.Combine(dir, "SecondaryOfficialLogos"))
+        If fill IsNot Nothing Then fill(Path.Combine(dir, "ImgaOfficialLogos"))
         Dim installed = M12.spOfficialLogosFolder
         Dim names = "not shown"
-        Program.Run(Sub() M12.spOfficialLogosFolder = folder & "/")
+        Program.Run(Sub() M12.spOfficialLogosFolder = dir & "/")
         Try
             Program.Run(Sub() Assert.Equal(0, ImportedLogos.NumImportedLogos))
             Program.Answer(Sub(f As Form) f.BeginInvoke(Sub()
@@ -257,34 +261,22 @@ Public Class LogoTests
             FileMenu(Program.MainForm.DefaultLogosToolStripMenuItem)
         Finally
             Program.Run(Sub() M12.spOfficialLogosFolder = installed)
+            Directory.Delete(dir, True)
         End Try
         Return names
     End Function
 
     <Fact>
     Public Sub ThePickerOpensWithNoLogosAnywhere()
-        Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(dir, "ImgaOfficialLogos"))
-        Directory.CreateDirectory(Path.Combine(dir, "SecondaryOfficialLogos"))
-        Try
-            Assert.Equal("", PickerLogos(dir))
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        Assert.Equal("", PickerLogos())
     End Sub
 
     <Fact>
     Public Sub AFileThatIsNoPictureInALogoFolderIsNotOffered()
-        Dim dir = Path.Combine(Path.GetTempPath(), "rlogo-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(Path.Combine(dir, "SecondaryOfficialLogos"))
-        Directory.CreateDirectory(Path.Combine(dir, "ImgaOfficialLogos"))
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Logos", "ImgaOfficialLogos", "OfficialLogo.png"), Path.Combine(dir, "ImgaOfficialLogos", "OfficialLogo.png"))
-        File.WriteAllText(Path.Combine(dir, "ImgaOfficialLogos", "Thumbs.db"), "thumbnail cache")
-        Try
-            Assert.Equal("OfficialLogo", PickerLogos(dir))
-        Finally
-            Directory.Delete(dir, True)
-        End Try
+        Assert.Equal("OfficialLogo", PickerLogos(Sub(official)
+                                                     File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Logos", "ImgaOfficialLogos", "OfficialLogo.png"), Path.Combine(official, "OfficialLogo.png"))
+                                                     File.WriteAllText(Path.Combine(official, "Thumbs.db"), "thumbnail cache")
+                                                 End Sub))
     End Sub
 
     <Fact>
